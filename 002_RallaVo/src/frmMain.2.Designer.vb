@@ -1,0 +1,52 @@
+Partial Class frmMain
+    Inherits DevComponents.DotNetBar.Office2007RibbonForm
+
+    Friend WithEvents rib_ctrl As DevComponents.DotNetBar.RibbonControl
+    Friend WithEvents bt_office_startbutton As DevComponents.DotNetBar.Office2007StartButton
+    Friend WithEvents sl_statusleiste As System.Windows.Forms.StatusStrip
+    Friend WithEvents sl_rezept_no As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents sl_rezept_name As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents sl_status As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents sl_rezept_no_bez As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents sl_rezept_name_bez As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents sl_rezept_status_bez As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents sl_spacer_vorne As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents my_rezept_editor As BralaRen.ProgramManager.CtrlRecipeEditor.CtrlRecipeEditor
+    Friend WithEvents pic_watermark As System.Windows.Forms.PictureBox
+    Friend WithEvents RibbonPanel1 As DevComponents.DotNetBar.RibbonPanel
+    Friend WithEvents rti_rezept As DevComponents.DotNetBar.RibbonTabItem
+    Friend WithEvents rib_uebertragung As DevComponents.DotNetBar.RibbonBar
+    Friend WithEvents rib_rezept As DevComponents.DotNetBar.RibbonBar
+    Friend WithEvents RibbonPanel3 As DevComponents.DotNetBar.RibbonPanel
+    Friend WithEvents RibbonPanel2 As DevComponents.DotNetBar.RibbonPanel
+    Friend WithEvents rti_verwaltung As DevComponents.DotNetBar.RibbonTabItem
+    Friend WithEvents rti_hilfe As DevComponents.DotNetBar.RibbonTabItem
+    Friend WithEvents bi_neues_rezept As DevComponents.DotNetBar.ButtonItem
+    Friend WithEvents rib_hilfe As DevComponents.DotNetBar.RibbonBar
+    Friend WithEvents bi_rezept_speichern As DevComponents.DotNetBar.ButtonItem
+    Friend WithEvents bi_rezept_schliessen As DevComponents.DotNetBar.ButtonItem
+    Friend WithEvents bi_rezept_loeschen As DevComponents.DotNetBar.ButtonItem
+    Friend WithEvents bi_rezept_kopieren As DevComponents.DotNetBar.ButtonItem
+    Friend WithEvents bi_geraetezuordnung As DevComponents.DotNetBar.ButtonItem
+    Friend WithEvents bi_geräteprogrammliste As DevComponents.DotNetBar.ButtonItem
+    Friend WithEvents bi_rezept_download_senden As DevComponents.DotNetBar.ButtonItem
+    Friend WithEvents bi_rezept_upload_empfangen As DevComponents.DotNetBar.ButtonItem
+    Friend WithEvents RibbonPanel4 As DevComponents.DotNetBar.RibbonPanel
+    Friend WithEvents rib_drucken As DevComponents.DotNetBar.RibbonBar
+    Friend WithEvents rti_drucken As DevComponents.DotNetBar.RibbonTabItem
+    Friend WithEvents bi_seitenvorschau_drucken As DevComponents.DotNetBar.ButtonItem
+    Friend WithEvents cb_drucken_rezeptdaten As DevComponents.DotNetBar.CheckBoxItem
+    Friend WithEvents cb_drucken_rezeptgrid As DevComponents.DotNetBar.CheckBoxItem
+    Friend WithEvents cb_drucken_graphen As DevComponents.DotNetBar.CheckBoxItem
+    Friend WithEvents bi_hilfe_sub As DevComponents.DotNetBar.ButtonItem
+    Friend WithEvents bi_hotline As DevComponents.DotNetBar.ButtonItem
+    Friend WithEvents bi_info As DevComponents.DotNetBar.ButtonItem
+    Friend WithEvents rib_verwaltung As DevComponents.DotNetBar.RibbonBar
+    Friend WithEvents bi_rezept_laden As DevComponents.DotNetBar.ButtonItem
+    Friend WithEvents bi_daten_reorganisieren As DevComponents.DotNetBar.ButtonItem
+    Friend WithEvents bi_arbeitsverzeichnis_aendern As DevComponents.DotNetBar.ButtonItem
+    Friend WithEvents bi_werkstoffe_sichern As DevComponents.DotNetBar.ButtonItem
+    Friend WithEvents bi_rezepte_sichern As DevComponents.DotNetBar.ButtonItem
+    Friend WithEvents bi_werkstoffe_wiederherstellen As DevComponents.DotNetBar.ButtonItem
+    Friend WithEvents bi_rezepte_wiederherstellen As DevComponents.DotNetBar.ButtonItem
+End Class

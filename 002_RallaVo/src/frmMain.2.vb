@@ -1,0 +1,197 @@
+Imports CalleBex
+Imports System.ComponentModel
+Imports BralaRen.ProgramManager.CtrlRecipeEditor
+Imports BralaRen.ProgramManager.ProgramManagerCommon
+Imports DevComponents.DotNetBar
+Imports DevComponents.DotNetBar.Controls
+Imports System.Threading
+Imports DORDANOR2000.Common
+
+Partial Public Class frmMain
+    Inherits Office2007RibbonForm
+
+#Region "Controls"
+
+#End Region
+
+#Region "Members"
+
+    Private WithEvents m_CalleBexInfo As cLoginLevelInfo
+
+#End Region
+
+#Region "Props"
+
+    Public ReadOnly Property UserLoginLevel() As Integer
+        Get
+            Return m_DORDANOR_CurUserData.UserLoginLevel
+        End Get
+    End Property
+
+#End Region
+
+    Private m_aktueller_Status As AnwDORDANORRegistry.enAnwStatus = AnwDORDANORRegistry.enAnwStatus.Unbekannt
+    Public ReadOnly Property AktuellerAnwStatus() As AnwDORDANORRegistry.enAnwStatus
+        Get
+            Return m_aktueller_Status
+        End Get
+    End Property
+
+#Region "INIT"
+
+    Private m_nur_Lesemodus As Boolean = False
+    Private m_DORDANOR_Export As AnwDORDANORExport = New AnwDORDANORExport()
+
+    Private m_DORDANOR_User_Logged_In As Boolean = True
+    Private m_DORDANOR_User_hat_Rechte As Boolean = True
+    ''' <summary>
+    ''' Starts True so the first status refresh runs even when no user is logged in.
+    ''' </summary>
+    Private m_DORDANOR_User_first_refresh As Boolean = True  ' soll mindestens 1 mal ausgeführt werden um z.B. Login über eine Recipe und einen Schlüsselschalter auch bei UNLOGGED_IN User automatische durchzuführen
+
+    Private m_keine_Nachfrage_fuer_Anwendung_schliessen As Boolean = False
+    Private m_beende_die_Anwendung_sobald_wie_moeglich As Boolean = False
+
+    ''' <summary>
+    ''' Each startup check sits in its own Try and only sets the two exit flags on failure, so later
+    ''' checks still run and can report further problems. The constructor ends early only when
+    ''' building the controls fails.
+    ''' </summary>
+    Public Sub New()
+        Dim sprachzugriff As DORDANOR_Sprachzugriff
+        Dim startErrorState As enStartErrorState = enStartErrorState.ok
+
+        Try
+            Se.Monitor.Initialize()
+        Catch ex As Exception
+            Debug.WriteLine(ex.ToString())
+            MessageBox.Show(ex.ToString(), "Unexpected error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            m_keine_Nachfrage_fuer_Anwendung_schliessen = True
+            m_beende_die_Anwendung_sobald_wie_moeglich = True
+        End Try
+
+        Try
+            ' Both objects are created in one Try. If the first constructor throws,
+            ' m_CalleBex is never assigned.
+            m_CalleBexInfo = New cLoginLevelInfoClass()
+            m_CalleBex = New cLoginLevelClass()
+        Catch ex As Exception
+            Debug.WriteLine(ex.ToString())
+            MessageBox.Show("VB-CLASS_ID error!?", "Unexpected error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            m_keine_Nachfrage_fuer_Anwendung_schliessen = True
+            m_beende_die_Anwendung_sobald_wie_moeglich = True
+        End Try
+
+        Dim fehlerText As String
+
+        Try
+            ' An unrecognised saved mode is overwritten with 1 before anything else reads
+            ' My.Settings.aktuellerModus.
+            If Not istModusStatusGueltig(My.Settings.aktuellerModus) Then
+                My.Settings.aktuellerModus = 1
+            End If
+        Catch ex As Exception
+            Debug.WriteLine(ex.ToString())
+            MessageBox.Show(ex.ToString(), "Unexpected error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Se.Monitor.Write(ex)
+            m_keine_Nachfrage_fuer_Anwendung_schliessen = True
+            m_beende_die_Anwendung_sobald_wie_moeglich = True
+        End Try
+
+        Try
+            ' Cleared before the call so the message shows only text from this registry check.
+            fehlerText = ""
+            If Not AnwDORDANORRegistry.initRegistryKeysFuerRezeptverwaltung(fehlerText) Then
+                MessageBox.Show("You have no access to the Windows Registry database! (" & fehlerText & ")", "Unexpected error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                m_keine_Nachfrage_fuer_Anwendung_schliessen = True
+                m_beende_die_Anwendung_sobald_wie_moeglich = True
+            End If
+        Catch ex As Exception
+            Se.Monitor.Write(ex)
+            Debug.WriteLine(ex.ToString())
+            MessageBox.Show("You have no access to the Windows Registry database!", "Unexpected error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            m_keine_Nachfrage_fuer_Anwendung_schliessen = True
+            m_beende_die_Anwendung_sobald_wie_moeglich = True
+        End Try
+
+        sprachzugriff = DORDANOR_Sprachzugriff.getInstance()
+        Try
+            ' A missing language database is reported twice: once to the monitor log and once to
+            ' the user.
+            If sprachzugriff Is Nothing Then
+                Se.Monitor.Msg(Se.Monitor.Type.Error, "The DORDANOR-Language-Database of this application is not available! (" & AnwDORDANORRegistry.getSprachMDBDateiname() & ")")
+                MessageBox.Show("The DORDANOR-Language-Database of this application is not available! (" & AnwDORDANORRegistry.getSprachMDBDateiname() & ")", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                m_keine_Nachfrage_fuer_Anwendung_schliessen = True
+                m_beende_die_Anwendung_sobald_wie_moeglich = True
+            End If
+        Catch ex As Exception
+            Se.Monitor.Write(ex)
+            MessageBox.Show("The DORDANOR-Language-Database of this application is not available! (" & AnwDORDANORRegistry.getSprachMDBDateiname() & ")", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            m_keine_Nachfrage_fuer_Anwendung_schliessen = True
+            m_beende_die_Anwendung_sobald_wie_moeglich = True
+        End Try
+
+        Try
+            ' startErrorState names the step that was running, so the log entry in the handler
+            ' tells which of the three calls failed.
+            startErrorState = enStartErrorState.InitializeComponent
+            InitializeComponent()
+            ' This must follow InitializeComponent, because the WithEvents controls are Nothing
+            ' until it has run.
+            startErrorState = enStartErrorState.editor_sichtbar_umschalten
+            editor_sichtbar_umschalten(False)
+            startErrorState = enStartErrorState.aktualisiereStatus
+            aktualisiereStatus(AnwDORDANORRegistry.enAnwStatus.Unbekannt, True, False, Nothing, False, False)
+        Catch ex As Exception
+            Se.Monitor.Write(ex)
+            Se.Monitor.Msg(Se.Monitor.Type.Error, startErrorState.ToString(), startErrorState)
+            MessageBox.Show(ex.ToString(), "Unexpected error!", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            m_keine_Nachfrage_fuer_Anwendung_schliessen = True
+            m_beende_die_Anwendung_sobald_wie_moeglich = True
+            ' Returns before the final check, so sprachzugriff is left as it is when the controls
+            ' could not be built.
+            Return
+        End Try
+
+        If Not m_beende_die_Anwendung_sobald_wie_moeglich Then
+            sprachzugriff = Nothing
+        End If
+    End Sub
+
+#End Region
+
+#Region "Neue Farbschemen"
+
+    ''' <summary>
+    ''' Takes a Byte, so any stored value from 0 to 255 can be tested. Only the three listed modes
+    ''' return True. Or evaluates all three comparisons, which is harmless here.
+    ''' </summary>
+    Public Shared Function istModusStatusGueltig(ByVal modus As Byte) As Boolean
+        Return (modus = enModusStatus.Modus_Normale_Rezeptverwaltung) Or (modus = enModusStatus.Modus_Offline_Diffusion) Or (modus = enModusStatus.Modus_OPTIPRO_OCCS)
+    End Function
+
+    ''' <summary>
+    ''' gibt abhängig vom aktuellen ANWENDUNGS-MODUS das Freischaltbit zurück
+    ''' </summary>
+    ''' <returns>Das Freischaltbit als MODULE</returns>
+    Public Shared Function getFreischaltbitFromModus(ByVal modus As enModusStatus) As CLS_SWModuleQuery.ENUM_ApplicationBit
+
+        ' Any mode other than these three throws, so callers should pass only values that
+        ' istModusStatusGueltig accepts.
+        If modus = enModusStatus.Modus_Normale_Rezeptverwaltung Then
+            Return CLS_SWModuleQuery.ENUM_ApplicationBit.ApplBit_ProgramManager
+        ElseIf modus = enModusStatus.Modus_Offline_Diffusion Then
+            Return CLS_SWModuleQuery.ENUM_ApplicationBit.ApplBit_FarbFormel
+        ElseIf modus = enModusStatus.Modus_OPTIPRO_OCCS Then
+            Return CLS_SWModuleQuery.ENUM_ApplicationBit.ApplBit_Optipro
+        Else
+            Throw New Exception("Unknown App.Mod: " & modus)
+        End If
+
+    End Function
+
+
+#End Region
+
+
+End Class

@@ -1,0 +1,51 @@
+Partial Public Class CtrlRecipeEditor
+    Inherits System.Windows.Forms.UserControl
+
+    Friend WithEvents tb_loops_wiederholungen_7 As NumericTextbox
+    Friend WithEvents tb_loops_wiederholungen_6 As NumericTextbox
+    Friend WithEvents tb_loops_wiederholungen_5 As NumericTextbox
+    Friend WithEvents tb_loops_wiederholungen_4 As NumericTextbox
+    Friend WithEvents tb_loops_wiederholungen_3 As NumericTextbox
+    Friend WithEvents tb_loops_wiederholungen_2 As NumericTextbox
+    Friend WithEvents tb_loops_wiederholungen_1 As NumericTextbox
+    Friend WithEvents tb_loops_bis_8 As NumericTextbox
+    Friend WithEvents tb_loops_bis_7 As NumericTextbox
+    Friend WithEvents tb_loops_bis_6 As NumericTextbox
+    Friend WithEvents tb_loops_bis_5 As NumericTextbox
+    Friend WithEvents tb_loops_bis_4 As NumericTextbox
+    Friend WithEvents tb_loops_bis_3 As NumericTextbox
+    Friend WithEvents tb_loops_bis_2 As NumericTextbox
+    Friend WithEvents tb_loops_bis_1 As NumericTextbox
+    Friend WithEvents bt_loops_check As DevComponents.DotNetBar.ButtonX
+    Friend WithEvents ch_schleifen As MySchleifenChart
+    Friend WithEvents bt_schritt_kopieren As System.Windows.Forms.Button
+    Friend WithEvents lb_rezept_gesamtzeit As System.Windows.Forms.Label
+    Friend WithEvents tb_rezept_gesamtzeit As System.Windows.Forms.TextBox
+    Friend WithEvents bt_excel_diff_export As System.Windows.Forms.Button
+    Friend WithEvents spc_editor As System.Windows.Forms.SplitContainer
+    Friend WithEvents bt_werkstoffdurchmesser_berechnen As System.Windows.Forms.Button
+    Friend WithEvents s_grenzhaerte As Steema.TeeChart.Styles.Points
+    Friend WithEvents s_carbidgrenze_temperatur As Steema.TeeChart.Styles.FastLine
+    Friend WithEvents s_cgehalt_grenzhaerte As Steema.TeeChart.Styles.Points
+    Friend WithEvents stt_kopfdaten As DevComponents.DotNetBar.SuperTooltip
+    Friend WithEvents stt_werkstoff As DevComponents.DotNetBar.SuperTooltip
+    Friend WithEvents stt_carbidgrenze As DevComponents.DotNetBar.SuperTooltip
+    Friend WithEvents stt_russgrenze As DevComponents.DotNetBar.SuperTooltip
+    Friend WithEvents stt_prozessverlauf As DevComponents.DotNetBar.SuperTooltip
+    Friend WithEvents stt_haerteverlauf As DevComponents.DotNetBar.SuperTooltip
+    Friend WithEvents gp_graph_optionen As DevComponents.DotNetBar.Controls.GroupPanel
+    Friend WithEvents cb_carbidgrenze_graph_anzeigen As System.Windows.Forms.CheckBox
+    Friend WithEvents cb_russgrenze_graph_anzeigen As System.Windows.Forms.CheckBox
+    Friend WithEvents bt_hilfe_prozessverlauf As System.Windows.Forms.Button
+    Friend WithEvents bt_hilfe_haerteverlauf As System.Windows.Forms.Button
+    Friend WithEvents stt_sollwert_maxmin As System.Windows.Forms.ToolTip
+    Friend WithEvents bt_schritt_rechts_verschieben As System.Windows.Forms.Button
+    Friend WithEvents bt_schritt_links_verschieben As System.Windows.Forms.Button
+    Friend WithEvents gp_datenfelder As myGrpDatenfelder
+    Friend WithEvents tcp_datenfelder As DevComponents.DotNetBar.TabControlPanel
+    Friend WithEvents ti_datenfelder As DevComponents.DotNetBar.TabItem
+    Friend WithEvents tb_rezept_versuchsrezept As System.Windows.Forms.TextBox
+    Friend WithEvents lb_rezept_versuchsrezept As System.Windows.Forms.Label
+    Friend WithEvents tcp_userdaten As DevComponents.DotNetBar.TabControlPanel
+    Friend WithEvents ti_userdaten As DevComponents.DotNetBar.TabItem
+End Class

@@ -1,0 +1,54 @@
+Partial Class CtrlRecipeEditor
+    Inherits System.Windows.Forms.UserControl
+
+    Friend WithEvents timer_diffsimulation As System.Windows.Forms.Timer
+    Friend WithEvents s_upperbound As Steema.TeeChart.Styles.FastLine
+    Friend WithEvents s_russgrenze As Steema.TeeChart.Styles.FastLine
+    Friend WithEvents s_cprofil As Steema.TeeChart.Styles.Area
+    Friend WithEvents s_carbidgrenze As Steema.TeeChart.Styles.FastLine
+    Friend WithEvents s_einsatzhaertetiefe As Steema.TeeChart.Styles.Points
+    Friend WithEvents s_aufkohlungstiefe As Steema.TeeChart.Styles.Points
+    Friend WithEvents s_haerteverlauf As Steema.TeeChart.Styles.FastLine
+    Friend WithEvents s_randC As Steema.TeeChart.Styles.FastLine
+    Friend WithEvents s_cpegel As Steema.TeeChart.Styles.FastLine
+    Friend WithEvents s_temperatur As Steema.TeeChart.Styles.FastLine
+    Friend WithEvents tab_ctrl As DevComponents.DotNetBar.TabControl
+    Friend WithEvents tcp_programmkopf As DevComponents.DotNetBar.TabControlPanel
+    Friend WithEvents bt_werkstoffDB As System.Windows.Forms.Button
+    Friend WithEvents lb_berechnungsdaten As System.Windows.Forms.Label
+    Friend WithEvents lb_werkstoff As System.Windows.Forms.Label
+    Friend WithEvents ti_programmkopf As DevComponents.DotNetBar.TabItem
+    Friend WithEvents tcp_programmdaten As DevComponents.DotNetBar.TabControlPanel
+    Friend WithEvents cb_disabled_sichtbar As DevComponents.DotNetBar.Controls.CheckBoxX
+    Friend WithEvents cb_kopfdatensollwerte_anzeigen As DevComponents.DotNetBar.Controls.CheckBoxX
+    Friend WithEvents lb_programmabschnitt As System.Windows.Forms.Label
+    Friend WithEvents bt_schritt_links_einfuegen As System.Windows.Forms.Button
+    Friend WithEvents bt_schritt_loeschen As System.Windows.Forms.Button
+    Friend WithEvents bt_schritt_einfuegen As System.Windows.Forms.Button
+    Friend WithEvents ti_programmeditor As DevComponents.DotNetBar.TabItem
+    Friend WithEvents lb_ch_haerte As System.Windows.Forms.Label
+    Friend WithEvents lb_ch_prozessverlauf As System.Windows.Forms.Label
+    Friend WithEvents gp_simulation As DevComponents.DotNetBar.Controls.GroupPanel
+    Friend WithEvents lb_aktueller_abschnitt As System.Windows.Forms.Label
+    Friend WithEvents tb_abschnittsbezeichnung As System.Windows.Forms.TextBox
+    Friend WithEvents bt_abschnitt_vor As System.Windows.Forms.Button
+    Friend WithEvents bt_abschnitt_zurueck As System.Windows.Forms.Button
+    Friend WithEvents lb_simzeit As System.Windows.Forms.Label
+    Friend WithEvents bt_pause As System.Windows.Forms.Button
+    Friend WithEvents bt_start As System.Windows.Forms.Button
+    Friend WithEvents tb_simminute As System.Windows.Forms.TextBox
+    Friend WithEvents ch_haerte As Steema.TeeChart.TChart
+    Friend WithEvents ch_prozessverlauf As Steema.TeeChart.TChart
+    Friend WithEvents tcp_graph As DevComponents.DotNetBar.TabControlPanel
+    Friend WithEvents lb_referenz_sollwert As System.Windows.Forms.Label
+    Friend WithEvents cob_graph_sollwerte As DevComponents.DotNetBar.Controls.ComboBoxEx
+    Friend WithEvents lb_graphdarstellung As System.Windows.Forms.Label
+    Friend WithEvents cob_graph As DevComponents.DotNetBar.Controls.ComboBoxEx
+    Friend WithEvents bt_sollwerte_spuren_auswaehlen As System.Windows.Forms.Button
+    Friend WithEvents lb_referenz_steuerspur As System.Windows.Forms.Label
+    Friend WithEvents cob_graph_steuerspur As DevComponents.DotNetBar.Controls.ComboBoxEx
+    Friend WithEvents ti_graph As DevComponents.DotNetBar.TabItem
+    Friend WithEvents tcp_bezeichnung As DevComponents.DotNetBar.TabControlPanel
+    Friend WithEvents tb_ofengruppe As System.Windows.Forms.TextBox
+    Friend WithEvents lb_ofengruppen As System.Windows.Forms.Label
+End Class

@@ -1,0 +1,3 @@
+Public Class HlpForm
+
+End Class

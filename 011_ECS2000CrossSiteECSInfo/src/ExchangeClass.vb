@@ -1,0 +1,4 @@
+<Serializable()> _
+Public Class ExchangeClass
+    Public Command$
+End Class
