@@ -11,6 +11,9 @@ Public MustInherit Class WellKnownResources
     LogoPrint
     LogoBackground
     LogoTransparent
+    ' Names used by the splash screen (007) and the watermark (002).
+    SplashScreen = EcsIntroImage
+    DORDANORLogo256Color = LogoBackground
   End Enum
   ''' <summary>
   ''' Unnumbered members continue from the one before, e.g. IntroTextLine2_PositionY is 11 and
@@ -40,6 +43,14 @@ Public MustInherit Class WellKnownResources
     CustomerLogoY = 251
     CustomerLogoWidth = 252
     CustomerLogoHeigth = 253
+    ' Names used by the splash screen (007).
+    SplashScreenApplicationWidth = IntroImageWidth
+    SplashScreenApplicationHeight = IntroImageHeigth
+    IntroCopyRight = IntroTextCopyright
+    SplashScreenLogo_Customer_Left = CustomerLogoX
+    SplashScreenLogo_Customer_Top = CustomerLogoY
+    SplashScreenLogo_Customer_Width = CustomerLogoWidth
+    SplashScreenLogo_Customer_Height = CustomerLogoHeigth
   End Enum
 #End Region
 
@@ -112,6 +123,43 @@ Public MustInherit Class WellKnownResources
   End Function
 #End Region
 
+#Region "INTRO"
+  ''' <summary>
+  ''' Writes the intro texts onto the splash image: text lines 1 and 2, the application name and the
+  ''' version at the positions, colours and shadows of the current ResourceSet, the copyright at the
+  ''' bottom.
+  ''' </summary>
+  Public Shared Sub PrintIntro(ByVal Intro As Image, ByVal sVersion As String, ByVal sApplication As String, ByVal sCopyright As String)
+    If Intro Is Nothing Then Exit Sub
+    Dim x As Single = CSng(GetResourceText(WellKnownTextResources.IntroText_PositionX))
+    Dim cShadow12 As Color = ColorTranslator.FromHtml(GetResourceText(WellKnownTextResources.IntroTextShadowColorLine1And2))
+    Dim cText As Color = ColorTranslator.FromHtml(GetResourceText(WellKnownTextResources.IntroTextColorLine1And2))
+    Dim cShadow3 As Color = ColorTranslator.FromHtml(GetResourceText(WellKnownTextResources.IntroTextShadowColorLine3))
+    Using g As Graphics = Graphics.FromImage(Intro)
+      g.TextRenderingHint = Text.TextRenderingHint.AntiAlias
+      p_PrintText(g, GetResourceText(WellKnownTextResources.IntroTextLine1), 24, FontStyle.Bold, x, WellKnownTextResources.IntroTextLine1_PositionY, cText, cShadow12)
+      p_PrintText(g, GetResourceText(WellKnownTextResources.IntroTextLine2), 14, FontStyle.Bold, x, WellKnownTextResources.IntroTextLine2_PositionY, cText, cShadow12)
+      p_PrintText(g, sApplication, 14, FontStyle.Regular, x, WellKnownTextResources.IntroTextApplicationName_PositionY, cText, cShadow3)
+      p_PrintText(g, sVersion, 10, FontStyle.Regular, x, WellKnownTextResources.IntroTextVersion_PositionY, cText, cShadow3)
+      Using f As New Font(FontFamily.GenericSansSerif, 8)
+        Using b As New SolidBrush(ColorTranslator.FromHtml(GetResourceText(WellKnownTextResources.IntroTextColorCopyright)))
+          g.DrawString(sCopyright, f, b, x, Intro.Height - 2 * f.GetHeight(g))
+        End Using
+      End Using
+    End Using
+  End Sub
+  Private Shared Sub p_PrintText(ByVal g As Graphics, ByVal sText As String, ByVal sngSize As Single, ByVal Style As FontStyle, ByVal x As Single, _
+                                 ByVal PositionY As WellKnownTextResources, ByVal cText As Color, ByVal cShadow As Color)
+    If String.IsNullOrEmpty(sText) Then Exit Sub
+    Dim y As Single = CSng(GetResourceText(PositionY))
+    Using f As New Font(FontFamily.GenericSansSerif, sngSize, Style)
+      Using bShadow As New SolidBrush(cShadow), bText As New SolidBrush(cText)
+        g.DrawString(sText, f, bShadow, x + 2, y + 2)
+        g.DrawString(sText, f, bText, x, y)
+      End Using
+    End Using
+  End Sub
+#End Region
 
   Private Shared Function p_GetImageResourceName(ByVal Resources As WellKnownResources.WellKnownImageResources) As String
     Select Case Resources

@@ -1,5 +1,5 @@
 Imports Eldetix.Network.TcpTransfer
-Imports Se
+Imports Monitor = Se.Monitor
 
 Public Class ExchangeSyncManager
     Delegate Sub WizardConnectionStateChangedEventHandler(ByVal bConnected As Boolean)

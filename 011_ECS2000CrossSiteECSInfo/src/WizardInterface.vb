@@ -13,6 +13,8 @@ Public Class WizardInterface
     Public Enum ENUM_SyncRequestAnswer
         WaitForClosing
         Deny
+        syncRequestTypeAnswerYes = WaitForClosing
+        syncRequestTypeAnswerNo = Deny
     End Enum
 
     Public Sub New(Optional ByVal bUseSyncForm As Boolean = True)
@@ -32,6 +34,7 @@ Public Class WizardInterface
     End Sub
 
     Public Sub Terminate()
+        If Not m_Watch4SlaveTimer Is Nothing Then m_Watch4SlaveTimer.Stop()
         m_cConfigXML.Clear()
         m_cConfigXML = Nothing
 

@@ -406,6 +406,11 @@ Partial Public Class Ecs2000Data
                 Return -1
             End Get
         End Property
+        Public ReadOnly Property NumTolerances() As Integer
+            Get
+                Return -1
+            End Get
+        End Property
         Public ReadOnly Property MaxAnalogOut() As Integer
             Get
                 Return -1
@@ -3720,6 +3725,16 @@ Partial Public Class Ecs2000Data
         ' removed and leading whitespace is kept.
         value = CStr(ReaderObject).TrimEnd
         Return True
+    End Function
+    Private Function _getData(ByVal ReaderObject As Object, ByRef value As System.Guid) As Boolean
+        If ReaderObject Is Nothing Then Return False
+        If ReaderObject Is DBNull.Value Then Return False
+        ' Jet hands a GUID column over as System.Guid; a text column is parsed.
+        If TypeOf ReaderObject Is System.Guid Then
+            value = CType(ReaderObject, System.Guid)
+            Return True
+        End If
+        Return System.Guid.TryParse(ReaderObject.ToString, value)
     End Function
     Private Function _getData(ByVal ReaderObject As Object, ByRef value As Boolean) As Boolean
         If ReaderObject Is Nothing Then Return False

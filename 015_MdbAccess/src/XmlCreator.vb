@@ -3,7 +3,7 @@ Imports Se.Exception
 Imports System.IO
 Imports System.Xml
 Imports System.Xml.Schema
-Imports Ecs2000Data
+Imports MdbAccess.Ecs2000Data
 
 Public Class XmlCreator
     Private _unitlist As Dictionary(Of Integer, Unit)
@@ -192,7 +192,7 @@ Public Class XmlCreator
                 xmlNodeInterlock = xmlDoc.CreateNode(XmlNodeType.Element, "Interlock", Nothing)
                 xmlNodeInterlock.Attributes.Append(xmlAttribute)
                 xmlNodeTrackNo = xmlDoc.CreateNode(XmlNodeType.Element, "TrackNo", Nothing)
-                xmlNodeTrackNo.InnerText = track(index).ToString()
+                xmlNodeTrackNo.InnerText = track.InterLock(index).ToString()
                 xmlNodeInterlock.AppendChild(xmlNodeTrackNo)
                 xmlNodeInterlocks.AppendChild(xmlNodeInterlock)
             Next

@@ -14,8 +14,7 @@ Namespace ECS2000.Config
 ''' Class is interface for common configuration
 ''' </summary>
 ''' -----------------------------------------------------------------------------
-<ComClass(CLS_File.ClassId, CLS_File.InterfaceId, CLS_File.EventsId), _
-Guid(CLS_File.ClassId)>  _
+<ComClass(CLS_File.ClassId, CLS_File.InterfaceId, CLS_File.EventsId)> _
 Public Class CLS_File
 
 #Region " COM GUIDs "
@@ -177,7 +176,11 @@ Public Class CLS_File
             End Try
         End Get
         Set(ByVal Value As String)
-            ' Do not allow to write
+            Try
+                m_cReadWrite(sItem, -1, sDefValue) = Value
+            Catch ex As Exception
+                Throw New Exception("Cannot write StrValue! " & ex.Message)
+            End Try
         End Set
     End Property
 

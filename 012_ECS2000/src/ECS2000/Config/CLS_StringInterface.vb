@@ -509,7 +509,11 @@ Namespace ECS2000.Config
             dirRights = FileSystemRights.FullControl
 
             'Grant full access to all users
-            cDirAcl.ACE_DirAddAccessRule(sDirName, cWorldSid, dirRights)
+            Try
+                cDirAcl.ACE_DirAddAccessRule(sDirName, cWorldSid, dirRights)
+            Catch ex As PlatformNotSupportedException
+                ' No NTFS access lists on this platform (Mono on Linux): the folder keeps the rights it was created with.
+            End Try
         End Sub
 
         '************************************************************************************************

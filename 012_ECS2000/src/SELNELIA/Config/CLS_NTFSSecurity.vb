@@ -2,7 +2,7 @@ Imports System.Security.AccessControl
 Imports System.Security.Principal
 
 
-Namespace SELNELIA.Config
+Namespace ECS2000.Config
 ''' <summary>
 ''' Class that handle NTFS file security.
 ''' </summary>

@@ -1,6 +1,6 @@
 Imports System.Xml
 
-Namespace SELNELIA.Config
+Namespace ECS2000.Config
 ''' <summary>
 ''' Handles reading/writing of values from an external config-file.
 ''' </summary>

@@ -1,0 +1,82 @@
+Imports Xunit
+
+' Infrastructure parts: 012 configuration store, 016 monitor, 009/007 resources and splash screen.
+Public Class InfraTests
+
+  Private Shared Function NewTempFolder() As String
+    Dim sFolder As String = IO.Path.Combine(IO.Path.GetTempPath(), "InfraTests_" & Guid.NewGuid().ToString("N"))
+    Return sFolder
+  End Function
+
+  <Fact> Public Sub ConfigValueWrittenIsReadBackByAnotherInstance()
+    Dim sFolder As String = NewTempFolder()
+    Try
+      Dim cWrite As New ECS2000.Config.CLS_File(sFolder, "Test.Config", "", "")
+      cWrite.StrValue("rallavo.language") = "de"
+      cWrite.IntValue("system.timeout") = 42
+      cWrite.Clear()
+      Dim cRead As New ECS2000.Config.CLS_File(sFolder, "Test.Config", "", "")
+      Assert.Equal("de", cRead.StrValue("RallaVo.Language", "en"))
+      Assert.Equal(42, cRead.IntValue("System.Timeout"))
+      cRead.Clear()
+    Finally
+      IO.Directory.Delete(sFolder, True)
+    End Try
+  End Sub
+
+  <Fact> Public Sub ConfigMissingItemStoresDefaultAndTypeIsFixed()
+    Dim sFolder As String = NewTempFolder()
+    Try
+      Dim cFile As New ECS2000.Config.CLS_File(sFolder, "Test.Config", "", "")
+      Assert.Equal(7, cFile.IntValue("a.count", 7))
+      Assert.Equal(7, cFile.IntValue("a.count", 9))
+      Dim ex As Exception = Assert.ThrowsAny(Of Exception)(Function() cFile.DblValue("a.count"))
+      Assert.Contains("Data types are not equal", ex.Message)
+      cFile.Clear()
+    Finally
+      IO.Directory.Delete(sFolder, True)
+    End Try
+  End Sub
+
+  <Fact> Public Sub MonitorWritesEntryToItsLog()
+    Dim sText As String = "InfraTests " & Guid.NewGuid().ToString()
+    Se.Monitor.Msg(Se.Monitor.Type.Warning, sText, 1, "two")
+    Dim sLog As String = IO.File.ReadAllText(Se.Monitor.LogFile)
+    Assert.Contains("Warning " & sText & " 1; two", sLog)
+  End Sub
+
+  <Fact> Public Sub ResourceLookedUpInTheFileOfTheCurrentSet()
+    Dim eOld As ECS2000.ResourcesAccess.ResourceSets = ECS2000.ResourcesAccess.ResourceSet
+    Try
+      ECS2000.ResourcesAccess.ResourceSet = ECS2000.ResourcesAccess.ResourceSets.ELDETIX
+      Assert.Equal("Eldetix", ECS2000.ResourcesAccess.GetTextFromResourceOfFile("str200"))
+      Assert.NotNull(ECS2000.ResourcesAccess.GetBitmapFromResourceOfFile("bmp303"))
+      Assert.Equal("", ECS2000.ResourcesAccess.GetTextFromResourceOfFile("str999"))
+      ECS2000.ResourcesAccess.ResourceSet = ECS2000.ResourcesAccess.ResourceSets.TALDALOR
+      Assert.Equal("TaldaLor", ECS2000.ResourcesAccess.GetTextFromResourceOfFile("str200"))
+      Assert.Equal(622, ECS2000.WellKnownResources.GetResourceImage(ECS2000.WellKnownResources.WellKnownImageResources.SplashScreen).Width)
+    Finally
+      ECS2000.ResourcesAccess.ResourceSet = eOld
+    End Try
+  End Sub
+
+  <Fact> Public Sub SplashScreenOpensOverItsMainFormAndClosesOnItsTimer()
+    Using frmMain As New Form
+      frmMain.Show()
+      ECS2000.SplashScreen.SplashTime = 300
+      ECS2000.SplashScreen.Show(frmMain, "InfraTests")
+      Dim frmSplash As ECS2000.FRM_SplashScreen = Application.OpenForms.OfType(Of ECS2000.FRM_SplashScreen)().Single()
+      Assert.True(frmSplash.Visible)
+      Assert.Equal("InfraTests", frmSplash.ApplicationName)
+      Assert.NotNull(frmSplash.BackgroundImage)
+      ECS2000.SplashScreen.StartCloseTimer(True)
+      Dim dtEnd As Date = Now.AddSeconds(10)
+      While Not frmSplash.IsDisposed AndAlso Now < dtEnd
+        Application.DoEvents()
+        Threading.Thread.Sleep(20)
+      End While
+      Assert.True(frmSplash.IsDisposed)
+    End Using
+  End Sub
+
+End Class
