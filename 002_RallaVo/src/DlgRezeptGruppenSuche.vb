@@ -1,7 +1,7 @@
 Imports BralaRen
 Imports BralaRen.ProgramManager.ProgramManagerCommon
 Imports BralaRen.ProgramManager.CtrlRecipeEditor
-Imports DORDANOR2000.OPCConnectionKeeper
+Imports ECS2000.OPCConnectionKeeper
 
 Public Class DlgRezeptGruppenSuche
     Inherits DevComponents.DotNetBar.Office2007Form

@@ -1,7 +1,7 @@
 Imports BralaRen.ProgramManager.ProgramManagerCommon
 Imports BralaRen.ProgramManager.CtrlRecipeEditor
 Imports BralaRen.ProgramManager.CtrlRecipeSelection
-Imports DORDANOR2000.OPCConnectionKeeper
+Imports ECS2000.OPCConnectionKeeper
 
 Public Class DlgRezeptSuchen
     Inherits DevComponents.DotNetBar.Office2007RibbonForm

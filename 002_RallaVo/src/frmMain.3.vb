@@ -169,7 +169,7 @@ Partial Public Class frmMain
             start_error_state = enStartErrorState.cb_drucken_graphen
             cb_drucken_graphen.Checked = My.Settings.Drucken_Graph
             start_error_state = enStartErrorState.m_OPCConnectionKeeper
-            m_OPCConnectionKeeper = New OPCConnectionKeeper.OPCConnect
+            m_OPCConnectionKeeper = New ECS2000.OPCConnectionKeeper.OPCConnect
             If m_OPCConnectionKeeper Is Nothing Then Throw New Exception("Couldn't get an instance from DORDANOR2000.OPCConnectionKeeper.OPCConnect")
             '
             '

@@ -4,7 +4,7 @@ Imports BralaRen.ProgramManager.ProgramManagerCommon
 Imports System.Runtime.InteropServices
 Imports System.Threading
 Imports DevComponents.DotNetBar
-Imports DORDANOR2000.OPCConnectionKeeper
+Imports ECS2000.OPCConnectionKeeper
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class frmMain

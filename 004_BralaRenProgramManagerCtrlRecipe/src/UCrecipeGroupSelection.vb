@@ -7,7 +7,7 @@ Public Class UCRecipeGroupSelection
     Implements InfRezepteSuchenEvents
 
     Private m_nur_Lesemodus As Boolean = False
-    Private m_OPCConnectionKeeper As SELNELIA.OPCConnectionKeeper.OPCConnect = Nothing
+    Private m_OPCConnectionKeeper As ECS2000.OPCConnectionKeeper.OPCConnect = Nothing
     Private m_ECS_Export As BralaRen.ProgramManager.ProgramManagerCommon.AnwECSExport
     Private m_suche_gesperrt As Boolean = True
 

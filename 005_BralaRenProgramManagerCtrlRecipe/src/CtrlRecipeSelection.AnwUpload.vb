@@ -48,7 +48,7 @@ Public Class AnwUpload
 	''' p_upload_Prozess holds the running process and the timer is running.
 	''' </summary>
 	Public Shared Function starteUpload(ByVal p_DORDANOR_Sprachkuerzel As String _
-			, ByVal p_anlagen_nr As Integer, ByVal p_anlagen_name As String, ByVal p_OPCConnectionKeeper As DORDANOR2000.OPCConnectionKeeper.OPCConnect _
+			, ByVal p_anlagen_nr As Integer, ByVal p_anlagen_name As String, ByVal p_OPCConnectionKeeper As ECS2000.OPCConnectionKeeper.OPCConnect _
 			, ByRef p_upload_Prozess As Process, ByRef p_upload_timer As HlpTimer _
 			, ByVal p_auswahl_ueber_geraeteliste As Boolean, ByVal p_programmnr As UInt32, ByVal p_programmname As String _
 			, ByRef p_zu_loeschende_temporaere_Dateien As List(Of String) _

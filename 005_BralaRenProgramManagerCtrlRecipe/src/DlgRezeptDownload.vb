@@ -16,7 +16,7 @@ Public Class DlgRezeptDownload
     ''' Set by getNextToDownload; the timer ticks read the multiple-download target from it.
     ''' </summary>
     Private m_aktuelles_download_programm As AnwDownload.ICProgramInfo = Nothing
-    Private m_OPCConnectionKeeper As SELNELIA.OPCConnectionKeeper.OPCConnect = Nothing
+    Private m_OPCConnectionKeeper As ECS2000.OPCConnectionKeeper.OPCConnect = Nothing
 
     ''' <summary>
     ''' Collected during download and upload, and deleted by AnwDownload.beendeAnwendung on finish
@@ -43,7 +43,7 @@ Public Class DlgRezeptDownload
 #Region "KONSTRUKTOR"
 
     Public Sub New(ByVal p_ecs_export As AnwECSExport, ByVal p_rezepte As List(Of HlpRezeptInfo), ByVal p_ecs_sprachkuerzel As String,
-                   ByVal p_ecs_username As String, ByRef p_OPCConnectionKeeper As SELNELIA.OPCConnectionKeeper.OPCConnect,
+                   ByVal p_ecs_username As String, ByRef p_OPCConnectionKeeper As ECS2000.OPCConnectionKeeper.OPCConnect,
                    ByRef p_procstep_catalog As CtrlRecipeEditor.XMLProcstepCatalog,
                    ByVal p_loginLevel As Integer)
 

@@ -80,7 +80,7 @@ Public NotInheritable Class FRM_SplashScreen
             Case 0
                 Try
                     Dim oConfig As New CLS_File
-                    Dim sLogoFile As String = System.IO.Path.ChangeExtension(oConfig.StrValue("system.path.layout", ""), "\CustomerLogo.png")
+                    Dim sLogoFile As String = System.IO.Path.Combine(oConfig.StrValue("system.path.layout", ""), "CustomerLogo.png")
                     If System.IO.File.Exists(sLogoFile) Then
                         Panel1.Visible = False
                         ' Draw the image
@@ -90,7 +90,7 @@ Public NotInheritable Class FRM_SplashScreen
                         img.Dispose()
                         g.Dispose()
                     Else
-                        sLogoFile = System.IO.Path.ChangeExtension(oConfig.StrValue("system.path.layout", ""), "\CustomerLogo.bmp")
+                        sLogoFile = System.IO.Path.Combine(oConfig.StrValue("system.path.layout", ""), "CustomerLogo.bmp")
                         If System.IO.File.Exists(sLogoFile) Then
                             Dim img As Bitmap = Image.FromFile(sLogoFile)
                             ' Magenta matches the form's TransparencyKey, so those pixels show

@@ -126,8 +126,8 @@ Namespace Steema.TeeChart
             Next
             g.SetClip(plot)
             g.SmoothingMode = SmoothingMode.AntiAlias
-            For Each t As Tool In Chart.Tools.Where(Function(x) x.Active).OrderBy(Function(x) Not x.Behind)
-                If t.Behind Then t.Draw(g)
+            For Each t As Tool In Chart.Tools.Where(Function(x) x.Active AndAlso x.Behind)
+                t.Draw(g)
             Next
             For Each s As Series In Series
                 If s.Visible Then s.Draw(g, Font)
@@ -195,20 +195,20 @@ Namespace Steema.TeeChart
 
         Protected Overrides Sub InsertItem(ByVal index As Integer, ByVal item As Series)
             MyBase.InsertItem(index, item)
-            item.Chart = m_chart
+            item.Owner = m_chart
             If item.Color.IsEmpty Then item.Color = Palette(index Mod Palette.Length)
             m_chart.Invalidate()
         End Sub
 
         Protected Overrides Sub RemoveItem(ByVal index As Integer)
-            Me(index).Chart = Nothing
+            Me(index).Owner = Nothing
             MyBase.RemoveItem(index)
             m_chart.Invalidate()
         End Sub
 
         Protected Overrides Sub ClearItems()
             For Each s As Series In Me
-                s.Chart = Nothing
+                s.Owner = Nothing
             Next
             MyBase.ClearItems()
             m_chart.Invalidate()
