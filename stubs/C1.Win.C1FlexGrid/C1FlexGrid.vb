@@ -723,14 +723,14 @@ Namespace C1.Win.C1FlexGrid
 #End Region
 
 #Region "Editing"
-        ''' <summary>Edits the cursor cell: BeforeEdit may refuse or set up the column's editor, then the column's
+        ''' <summary>Edits the cursor cell of an editable grid: BeforeEdit may refuse or set up the column's editor, then the column's
         ''' Editor, a list of its ComboList or a text box takes the input. A Boolean value is set at once.</summary>
         Private Sub StartEditing(value As Object)
             Dim r As Integer = _row, c As Integer = _col
-            If _editor IsNot Nothing OrElse r < Rows.Fixed OrElse c < Cols.Fixed OrElse r >= Rows.Count OrElse c >= Cols.Count Then Return
+            If _editor IsNot Nothing OrElse Not AllowEditing OrElse r < Rows.Fixed OrElse c < Cols.Fixed OrElse r >= Rows.Count OrElse c >= Cols.Count Then Return
             Dim args As New RowColEventArgs(r, c)
             RaiseEvent BeforeEdit(Me, args)
-            If args.Cancel OrElse Not (AllowEditing AndAlso Cols(c).AllowEditing AndAlso Rows(r).AllowEditing) Then Return
+            If args.Cancel OrElse Not (Cols(c).AllowEditing AndAlso Rows(r).AllowEditing) Then Return
             If TypeOf value Is Boolean Then
                 If TrySetData(r, c, value) Then RaiseEvent AfterEdit(Me, New RowColEventArgs(r, c))
                 Return
@@ -748,8 +748,9 @@ Namespace C1.Win.C1FlexGrid
             _editRow = r : _editCol = c
             Dim xs() As Integer = Nothing, ws() As Integer = Nothing, ys() As Integer = Nothing, hs() As Integer = Nothing
             ComputeLayout(xs, ws, ys, hs)
-            _editor.Bounds = New Rectangle(xs(c), ys(r), ws(c), hs(r))
             _editor.Font = Look(r, c).Font
+            _editor.Bounds = New Rectangle(xs(c), ys(r), ws(c), hs(r))
+            _editor.Top = ys(r) + (hs(r) - _editor.Height) \ 2
             Controls.Add(_editor)
             _editor.BringToFront()
             _editor.Show()

@@ -162,13 +162,9 @@ Namespace Steema.TeeChart.Styles
             Return -1
         End Function
 
-        Friend Overridable Sub Draw(ByVal g As Graphics, ByVal font As Font)
+        Friend Sub Draw(ByVal g As Graphics, ByVal font As Font)
             Dim pts As PointF() = Pixels()
-            If pts.Length > 1 Then
-                Using pen As New Pen(Color, LinePen.Width) With {.DashStyle = LinePen.Style}
-                    g.DrawLines(pen, pts)
-                End Using
-            End If
+            DrawShape(g, pts)
             If Not Marks.Visible Then Return
             Using br As New SolidBrush(Color.Black)
                 For i As Integer = 0 To pts.Length - 1
@@ -176,6 +172,13 @@ Namespace Steema.TeeChart.Styles
                     Dim size As SizeF = g.MeasureString(text, font)
                     g.DrawString(text, font, br, pts(i).X - size.Width / 2, pts(i).Y - size.Height - 6)
                 Next
+            End Using
+        End Sub
+
+        Friend Overridable Sub DrawShape(ByVal g As Graphics, ByVal pts As PointF())
+            If pts.Length < 2 Then Return
+            Using pen As New Pen(Color, LinePen.Width) With {.DashStyle = LinePen.Style}
+                g.DrawLines(pen, pts)
             End Using
         End Sub
 
@@ -216,26 +219,22 @@ Namespace Steema.TeeChart.Styles
             Return -1
         End Function
 
-        Friend Overrides Sub Draw(ByVal g As Graphics, ByVal font As Font)
-            If Pointer.Visible Then
-                Dim w As Integer = Pointer.HorizSize, h As Integer = Pointer.VertSize
-                Using pen As New Pen(If(Pointer.Pen.Color.IsEmpty, Color, Pointer.Pen.Color), Pointer.Pen.Width), br As New SolidBrush(Color)
-                    For Each c As PointF In Pixels()
-                        Select Case Pointer.Style
-                            Case PointerStyles.VertLine
-                                g.DrawLine(pen, c.X, c.Y - h, c.X, c.Y + h)
-                            Case PointerStyles.HorizLine
-                                g.DrawLine(pen, c.X - w, c.Y, c.X + w, c.Y)
-                            Case Else
-                                If Pointer.Brush.Visible Then g.FillRectangle(br, c.X - w, c.Y - h, 2 * w, 2 * h)
-                                g.DrawRectangle(pen, c.X - w, c.Y - h, 2 * w, 2 * h)
-                        End Select
-                    Next
-                End Using
-            End If
-            If Marks.Visible Then LinePen.Visible = False
-            Dim marksOnly As New List(Of PointF)
-            If Marks.Visible Then MyBase.DrawMarksOnly(g, font)
+        Friend Overrides Sub DrawShape(ByVal g As Graphics, ByVal pts As PointF())
+            If Not Pointer.Visible Then Return
+            Dim w As Integer = Pointer.HorizSize, h As Integer = Pointer.VertSize
+            Using pen As New Pen(If(Pointer.Pen.Color.IsEmpty, Color, Pointer.Pen.Color), Pointer.Pen.Width), br As New SolidBrush(Color)
+                For Each c As PointF In pts
+                    Select Case Pointer.Style
+                        Case PointerStyles.VertLine
+                            g.DrawLine(pen, c.X, c.Y - h, c.X, c.Y + h)
+                        Case PointerStyles.HorizLine
+                            g.DrawLine(pen, c.X - w, c.Y, c.X + w, c.Y)
+                        Case Else
+                            If Pointer.Brush.Visible Then g.FillRectangle(br, c.X - w, c.Y - h, 2 * w, 2 * h)
+                            g.DrawRectangle(pen, c.X - w, c.Y - h, 2 * w, 2 * h)
+                    End Select
+                Next
+            End Using
         End Sub
     End Class
 
@@ -248,8 +247,7 @@ Namespace Steema.TeeChart.Styles
         Public ReadOnly Property Brush As New ChartBrush
         Public ReadOnly Property Gradient As New Gradient
 
-        Friend Overrides Sub Draw(ByVal g As Graphics, ByVal font As Font)
-            Dim pts As PointF() = Pixels()
+        Friend Overrides Sub DrawShape(ByVal g As Graphics, ByVal pts As PointF())
             If pts.Length > 1 Then
                 Dim bottom As Single = Owner.PlotRect.Bottom
                 Dim poly As New List(Of PointF) From {New PointF(pts(0).X, bottom)}
@@ -259,7 +257,7 @@ Namespace Steema.TeeChart.Styles
                     g.FillPolygon(br, poly.ToArray())
                 End Using
             End If
-            MyBase.Draw(g, font)
+            MyBase.DrawShape(g, pts)
         End Sub
     End Class
 
