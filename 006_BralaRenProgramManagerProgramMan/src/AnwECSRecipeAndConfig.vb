@@ -107,7 +107,7 @@ Public Class AnwECSRecipeAndConfig
 
     Public Class ICDatafield
         Public Enum enType As Byte
-            Ushort = 0
+            [Ushort] = 0
             enNumeric = 0
             enTypeNormal = 0
             enText = 1

@@ -1,4 +1,4 @@
-Imports Se
+Imports Monitor = Se.Monitor
 
 ''' <summary>
 ''' This class holds only shared settings accessors. Almost every member branches on

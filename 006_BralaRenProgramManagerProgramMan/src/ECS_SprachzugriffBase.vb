@@ -1,7 +1,7 @@
 Option Explicit On
 Option Strict On
 
-Imports Se
+Imports Monitor = Se.Monitor
 
 Public Class ECS_SprachzugriffBase
     Protected Sub New()

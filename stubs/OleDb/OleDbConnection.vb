@@ -43,8 +43,23 @@ Namespace Global.System.Data.OleDb
             Return "Data Source=" & sFile & ";FailIfMissing=True;BinaryGUID=False"
         End Function
 
+        ' SQLite opens the file natively, past MONO_IOMAP: Windows separators and the case of a
+        ' file name that Jet would ignore are resolved here.
+        Friend Shared Function LocalFile(ByVal sFile As String) As String
+            Dim sPath As String = sFile.Replace("\"c, IO.Path.DirectorySeparatorChar)
+            Dim sFolder As String = IO.Path.GetDirectoryName(sPath)
+            If sFolder <> "" AndAlso IO.Directory.Exists(sFolder) Then
+                Dim aFiles() As String = IO.Directory.GetFiles(sFolder)
+                If Array.IndexOf(aFiles, sPath) >= 0 Then Return sPath
+                For Each sCandidate As String In aFiles
+                    If String.Equals(IO.Path.GetFileName(sCandidate), IO.Path.GetFileName(sPath), StringComparison.OrdinalIgnoreCase) Then Return sCandidate
+                Next
+            End If
+            Return sPath
+        End Function
+
         Public Sub Open()
-            Inner = New SqliteConnection(SqliteConnectionString(DataSource))
+            Inner = New SqliteConnection(SqliteConnectionString(LocalFile(DataSource)))
             Inner.Open()
         End Sub
 

@@ -22,8 +22,8 @@ Namespace Syncfusion.XlsIO
     End Interface
 
     Public Interface IWorkbook
-        Property StandardFont As String
-        Property StandardFontSize As Double
+        WriteOnly Property StandardFont As String
+        WriteOnly Property StandardFontSize As Double
         ReadOnly Property Worksheets As Worksheets
         Sub SaveAs(ByVal fileName As String, ByVal saveType As ExcelSaveType)
     End Interface
@@ -54,19 +54,13 @@ Namespace Syncfusion.XlsIO
             Book.CreateSheet("Sheet1")
         End Sub
 
-        Public Property StandardFont As String Implements IWorkbook.StandardFont
-            Get
-                Return Book.GetFontAt(0).FontName
-            End Get
+        Public WriteOnly Property StandardFont As String Implements IWorkbook.StandardFont
             Set(ByVal value As String)
                 Book.GetFontAt(0).FontName = value
             End Set
         End Property
 
-        Public Property StandardFontSize As Double Implements IWorkbook.StandardFontSize
-            Get
-                Return Book.GetFontAt(0).FontHeightInPoints
-            End Get
+        Public WriteOnly Property StandardFontSize As Double Implements IWorkbook.StandardFontSize
             Set(ByVal value As Double)
                 Book.GetFontAt(0).FontHeightInPoints = value
             End Set
@@ -138,10 +132,7 @@ Namespace Syncfusion.XlsIO
             Me.Sheet = sheet
         End Sub
 
-        Public Property Name As String
-            Get
-                Return Sheet.SheetName
-            End Get
+        Public WriteOnly Property Name As String
             Set(ByVal value As String)
                 Book.Book.SetSheetName(Book.Book.GetSheetIndex(Sheet), value)
             End Set

@@ -153,13 +153,17 @@ Namespace Steema.TeeChart.Styles
         ''' <summary>Index of the point nearest to where the drawn line passes under p (client pixels), or -1.</summary>
         Public Overridable Function Clicked(ByVal p As Point) As Integer
             If Owner Is Nothing OrElse Not Owner.PlotRect.Contains(p) Then Return -1
-            Dim tol As Double = 3 + LinePen.Width / 2
+            Dim best As Double = 3 + LinePen.Width / 2, found As Integer = -1
             Dim pts As PointF() = Pixels()
             For i As Integer = 0 To pts.Length - 1
                 Dim j As Integer = Math.Min(i + 1, pts.Length - 1)
-                If Distance(p, pts(i), pts(j)) <= tol Then Return If(Distance(p, pts(i), pts(i)) <= Distance(p, pts(j), pts(j)), i, j)
+                Dim d As Double = Distance(p, pts(i), pts(j))
+                If d <= best Then
+                    best = d
+                    found = If(Distance(p, pts(i), pts(i)) <= Distance(p, pts(j), pts(j)), i, j)
+                End If
             Next
-            Return -1
+            Return found
         End Function
 
         Friend Sub Draw(ByVal g As Graphics, ByVal font As Font)
