@@ -918,7 +918,7 @@ Public Class AnwECSRegistry
 
             If AnwECSRegistry.istECS2000VersionFuerWindows7 Then
                 Dim cfile As New ECS2000.Config.CLS_File()
-                cfile.DblValue("rallavo.Allowed_Percent_From_CaseDepth_Difference_between_PC_and_Device_in_Min", 0) = value
+                cfile.IntValue("rallavo.Allowed_Percent_From_CaseDepth_Difference_between_PC_and_Device_in_Min", 0) = value
                 cfile.Clear()
             Else
                 CType(Microsoft.Win32.Registry.LocalMachine.OpenSubKey(cRezeptverwaltungWinXPMainKey, True), Microsoft.Win32.RegistryKey).SetValue("Allowed % From Case Depth-Difference between PC and Device[min]", value, Microsoft.Win32.RegistryValueKind.DWord)
