@@ -20,7 +20,7 @@ Public Class frmRezeptSync
     End Sub
     Private Sub frmRezeptSync_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.Size = New System.Drawing.Size(540, 225)
-        Dim dordanor As BralaRen.ProgramManager.ProgramManagerCommon.DORDANOR_Sprachzugriff = BralaRen.ProgramManager.ProgramManagerCommon.DORDANOR_Sprachzugriff.getInstance
+        Dim dordanor As BralaRen.ProgramManager.ProgramManagerCommon.ECS_Sprachzugriff = BralaRen.ProgramManager.ProgramManagerCommon.ECS_Sprachzugriff.getInstance
         Me.Text = "Program-Manager  -  " & My.Application.Info.CompanyName
 
         ' Only the sentence texts are translated; the punctuation between them stays the same in

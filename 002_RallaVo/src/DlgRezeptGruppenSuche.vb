@@ -11,13 +11,13 @@ Public Class DlgRezeptGruppenSuche
     Private m_ist_offline_simulationsmodus As Boolean = True
     Private m_schliesse_Fenster_sobald_wie_moeglich As Boolean = False
 
-    Private m_DORDANOR_Export As AnwDORDANORExport
+    Private m_DORDANOR_Export As AnwECSExport
     Private m_procstep_catalog As XMLProcstepCatalog
     Private m_OPCConnectionKeeper As OPCConnect = Nothing
     Private m_username As String
     Private m_loginLevel As Integer = 2
 
-    Public Sub New(ByRef dordanor_export As AnwDORDANORExport, ByVal ist_offline_simulationsmodus As Boolean, ByVal username As String, ByVal OPCConnectionKeeper As OPCConnect, ByRef procstep_catalog As XMLProcstepCatalog, ByVal p_loginLevel As Integer)
+    Public Sub New(ByRef dordanor_export As AnwECSExport, ByVal ist_offline_simulationsmodus As Boolean, ByVal username As String, ByVal OPCConnectionKeeper As OPCConnect, ByRef procstep_catalog As XMLProcstepCatalog, ByVal p_loginLevel As Integer)
 
         ' Dieser Aufruf ist für den Windows Form-Designer erforderlich.
         MyBase.New()
@@ -63,12 +63,12 @@ Public Class DlgRezeptGruppenSuche
 
     Private Sub DlgRezeptSuchen_Shown(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Shown
 
-        Dim p_SprachzugriffObj As DORDANOR_Sprachzugriff = DORDANOR_Sprachzugriff.getInstance
-        Me.Text = p_SprachzugriffObj.translateText(3716, AnwDORDANORRegistry.Sprachkuerzel, "Rezeptübersicht")
+        Dim p_SprachzugriffObj As ECS_Sprachzugriff = ECS_Sprachzugriff.getInstance
+        Me.Text = p_SprachzugriffObj.translateText(3716, AnwECSRegistry.Sprachkuerzel, "Rezeptübersicht")
 
         ' If the control cannot start, the dialog cancels itself. Close only requests closing, so
         ' the filter row below still loads on this path.
-        If Not my_RecipeGroupSelection.initCtrlOpt(m_DORDANOR_Export, Me, AnwDORDANORRegistry.Sprachkuerzel, m_ist_offline_simulationsmodus, m_username, m_OPCConnectionKeeper, m_procstep_catalog, m_loginLevel, My.Settings.Sicherungspfad, True, True) Then
+        If Not my_RecipeGroupSelection.initCtrlOpt(m_DORDANOR_Export, Me, AnwECSRegistry.Sprachkuerzel, m_ist_offline_simulationsmodus, m_username, m_OPCConnectionKeeper, m_procstep_catalog, m_loginLevel, My.Settings.Sicherungspfad, True, True) Then
             Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
             Me.Close()
         Else
@@ -78,8 +78,8 @@ Public Class DlgRezeptGruppenSuche
 
         my_RecipeGroupSelection.ladeAktuelleFilterRow()
 
-        OK_Button.Text = p_SprachzugriffObj.translateText(301, AnwDORDANORRegistry.Sprachkuerzel, "OK")
-        Cancel_Button.Text = p_SprachzugriffObj.translateText(303, AnwDORDANORRegistry.Sprachkuerzel, "Zurück")
+        OK_Button.Text = p_SprachzugriffObj.translateText(301, AnwECSRegistry.Sprachkuerzel, "OK")
+        Cancel_Button.Text = p_SprachzugriffObj.translateText(303, AnwECSRegistry.Sprachkuerzel, "Zurück")
         tim_lesemodus.Enabled = False
         tim_lesemodus.Stop()
 

@@ -10,14 +10,14 @@ Public Class DlgRezeptSuchen
 
     Private m_ist_offline_simulationsmodus As Boolean = True
     Private m_schliesse_Fenster_sobald_wie_moeglich As Boolean = False
-    Private m_DORDANOR_Export As AnwDORDANORExport
+    Private m_DORDANOR_Export As AnwECSExport
     Private m_username As String
     Private m_procstep_catalog As XMLProcstepCatalog
 
     Private m_OPCConnectionKeeper As OPCConnect = Nothing
     Private m_loginLevel As Integer = 2
 
-    Public Sub New(ByRef dordanor_export As AnwDORDANORExport, ByVal ist_offline_simulationsmodus As Boolean, ByVal username As String, ByVal OPCConnectionKeeper As OPCConnect, ByRef procstep_catalog As XMLProcstepCatalog, ByVal p_loginLevel As Integer)
+    Public Sub New(ByRef dordanor_export As AnwECSExport, ByVal ist_offline_simulationsmodus As Boolean, ByVal username As String, ByVal OPCConnectionKeeper As OPCConnect, ByRef procstep_catalog As XMLProcstepCatalog, ByVal p_loginLevel As Integer)
 
         ' Dieser Aufruf ist für den Windows Form-Designer erforderlich.
         Try
@@ -38,7 +38,7 @@ Public Class DlgRezeptSuchen
             m_DORDANOR_Export = dordanor_export
             m_username = username
 
-            Me.my_ctrlRezepteSuchenLaden.setDORDANORExport(dordanor_export)
+            Me.my_ctrlRezepteSuchenLaden.setECSExport(dordanor_export)
         Catch ex As Exception
             System.Diagnostics.Debug.WriteLine(ex.ToString())
             Se.Monitor.Write(ex)
@@ -69,16 +69,16 @@ Public Class DlgRezeptSuchen
             Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
             Me.Close()
         Else
-            Dim dordanor_sprachzugriff As DORDANOR_Sprachzugriff = DORDANOR_Sprachzugriff.getInstance()
+            Dim dordanor_sprachzugriff As ECS_Sprachzugriff = ECS_Sprachzugriff.getInstance()
 
-            Me.Text = dordanor_sprachzugriff.translateText(3716, AnwDORDANORRegistry.Sprachkuerzel, "Rezeptübersicht")
+            Me.Text = dordanor_sprachzugriff.translateText(3716, AnwECSRegistry.Sprachkuerzel, "Rezeptübersicht")
 
             ' Me is passed as the event sink, so the control's callbacks reach the
             ' InfRezepteSuchenEvents members below.
-            Me.my_ctrlRezepteSuchenLaden.initCtrlParameter(Me, AnwDORDANORRegistry.Sprachkuerzel, True, m_ist_offline_simulationsmodus, m_username, Me.m_OPCConnectionKeeper, Me.m_procstep_catalog, Me.m_loginLevel, My.Settings.Sicherungspfad, True, True)
+            Me.my_ctrlRezepteSuchenLaden.initCtrlParameter(Me, AnwECSRegistry.Sprachkuerzel, True, m_ist_offline_simulationsmodus, m_username, Me.m_OPCConnectionKeeper, Me.m_procstep_catalog, Me.m_loginLevel, My.Settings.Sicherungspfad, True, True)
 
-            Me.OK_Button.Text = dordanor_sprachzugriff.translateText(301, AnwDORDANORRegistry.Sprachkuerzel, "OK")
-            Me.Cancel_Button.Text = dordanor_sprachzugriff.translateText(303, AnwDORDANORRegistry.Sprachkuerzel, "Zurück")
+            Me.OK_Button.Text = dordanor_sprachzugriff.translateText(301, AnwECSRegistry.Sprachkuerzel, "OK")
+            Me.Cancel_Button.Text = dordanor_sprachzugriff.translateText(303, AnwECSRegistry.Sprachkuerzel, "Zurück")
 
             Me.tim_lesemodus.Enabled = False
             Me.tim_lesemodus.Stop()

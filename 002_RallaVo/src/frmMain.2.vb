@@ -30,8 +30,8 @@ Partial Public Class frmMain
 
 #End Region
 
-    Private m_aktueller_Status As AnwDORDANORRegistry.enAnwStatus = AnwDORDANORRegistry.enAnwStatus.Unbekannt
-    Public ReadOnly Property AktuellerAnwStatus() As AnwDORDANORRegistry.enAnwStatus
+    Private m_aktueller_Status As AnwECSRegistry.enAnwStatus = AnwECSRegistry.enAnwStatus.Unbekannt
+    Public ReadOnly Property AktuellerAnwStatus() As AnwECSRegistry.enAnwStatus
         Get
             Return m_aktueller_Status
         End Get
@@ -40,7 +40,7 @@ Partial Public Class frmMain
 #Region "INIT"
 
     Private m_nur_Lesemodus As Boolean = False
-    Private m_DORDANOR_Export As AnwDORDANORExport = New AnwDORDANORExport()
+    Private m_DORDANOR_Export As AnwECSExport = New AnwECSExport()
 
     Private m_DORDANOR_User_Logged_In As Boolean = True
     Private m_DORDANOR_User_hat_Rechte As Boolean = True
@@ -58,7 +58,7 @@ Partial Public Class frmMain
     ''' building the controls fails.
     ''' </summary>
     Public Sub New()
-        Dim sprachzugriff As DORDANOR_Sprachzugriff
+        Dim sprachzugriff As ECS_Sprachzugriff
         Dim startErrorState As enStartErrorState = enStartErrorState.ok
 
         Try
@@ -101,7 +101,7 @@ Partial Public Class frmMain
         Try
             ' Cleared before the call so the message shows only text from this registry check.
             fehlerText = ""
-            If Not AnwDORDANORRegistry.initRegistryKeysFuerRezeptverwaltung(fehlerText) Then
+            If Not AnwECSRegistry.initRegistryKeysFuerRezeptverwaltung(fehlerText) Then
                 MessageBox.Show("You have no access to the Windows Registry database! (" & fehlerText & ")", "Unexpected error", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 m_keine_Nachfrage_fuer_Anwendung_schliessen = True
                 m_beende_die_Anwendung_sobald_wie_moeglich = True
@@ -114,19 +114,19 @@ Partial Public Class frmMain
             m_beende_die_Anwendung_sobald_wie_moeglich = True
         End Try
 
-        sprachzugriff = DORDANOR_Sprachzugriff.getInstance()
+        sprachzugriff = ECS_Sprachzugriff.getInstance()
         Try
             ' A missing language database is reported twice: once to the monitor log and once to
             ' the user.
             If sprachzugriff Is Nothing Then
-                Se.Monitor.Msg(Se.Monitor.Type.Error, "The DORDANOR-Language-Database of this application is not available! (" & AnwDORDANORRegistry.getSprachMDBDateiname() & ")")
-                MessageBox.Show("The DORDANOR-Language-Database of this application is not available! (" & AnwDORDANORRegistry.getSprachMDBDateiname() & ")", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                Se.Monitor.Msg(Se.Monitor.Type.Error, "The DORDANOR-Language-Database of this application is not available! (" & AnwECSRegistry.getSprachMDBDateiname() & ")")
+                MessageBox.Show("The DORDANOR-Language-Database of this application is not available! (" & AnwECSRegistry.getSprachMDBDateiname() & ")", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 m_keine_Nachfrage_fuer_Anwendung_schliessen = True
                 m_beende_die_Anwendung_sobald_wie_moeglich = True
             End If
         Catch ex As Exception
             Se.Monitor.Write(ex)
-            MessageBox.Show("The DORDANOR-Language-Database of this application is not available! (" & AnwDORDANORRegistry.getSprachMDBDateiname() & ")", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MessageBox.Show("The DORDANOR-Language-Database of this application is not available! (" & AnwECSRegistry.getSprachMDBDateiname() & ")", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
             m_keine_Nachfrage_fuer_Anwendung_schliessen = True
             m_beende_die_Anwendung_sobald_wie_moeglich = True
         End Try
@@ -141,7 +141,7 @@ Partial Public Class frmMain
             startErrorState = enStartErrorState.editor_sichtbar_umschalten
             editor_sichtbar_umschalten(False)
             startErrorState = enStartErrorState.aktualisiereStatus
-            aktualisiereStatus(AnwDORDANORRegistry.enAnwStatus.Unbekannt, True, False, Nothing, False, False)
+            aktualisiereStatus(AnwECSRegistry.enAnwStatus.Unbekannt, True, False, Nothing, False, False)
         Catch ex As Exception
             Se.Monitor.Write(ex)
             Se.Monitor.Msg(Se.Monitor.Type.Error, startErrorState.ToString(), startErrorState)

@@ -24,7 +24,7 @@ Partial Public Class frmMain
         ' Each startup step writes its own state before it runs, so the outer Catch can log which
         ' step threw.
         Dim start_error_state As enStartErrorState = enStartErrorState.ok
-        Dim textuebersetzen As DORDANOR_Sprachzugriff, bli_handelBeiAnwendungStart As Boolean
+        Dim textuebersetzen As ECS_Sprachzugriff, bli_handelBeiAnwendungStart As Boolean
         Dim result As AnwRezeptverwaltung.enFillRezeptverwaltung
         Try
             ' If this flag is already set when Load runs, the form closes at once and skips every
@@ -48,14 +48,14 @@ Partial Public Class frmMain
                 Debug.WriteLine(ex.ToString)
             End Try
 
-            textuebersetzen = DORDANOR_Sprachzugriff.getInstance
+            textuebersetzen = ECS_Sprachzugriff.getInstance
             Debug.WriteLine("########-#####################     S T A R T - M a i n      ##################-############")
             '
             '*******************    Installation Start   *******************************
             '
             If Not AnwInstallation.installiereAnwendungUndSimulation Then
 
-                MessageBox.Show(textuebersetzen.translateText(3700, AnwDORDANORRegistry.Sprachkuerzel, "Die Rechte reichen nicht aus,") & " " & textuebersetzen.translateText(3701, AnwDORDANORRegistry.Sprachkuerzel, "um die notwendigen Verzeichnisse und Dateien zu erzeugen") & "!", _
+                MessageBox.Show(textuebersetzen.translateText(3700, AnwECSRegistry.Sprachkuerzel, "Die Rechte reichen nicht aus,") & " " & textuebersetzen.translateText(3701, AnwECSRegistry.Sprachkuerzel, "um die notwendigen Verzeichnisse und Dateien zu erzeugen") & "!", _
                                  "Error", _
                                  MessageBoxButtons.OK, MessageBoxIcon.Error)
                 ' The flag is set before Close so FormClosing asks no question for this failure.
@@ -74,7 +74,7 @@ Partial Public Class frmMain
             '*******************   init Text              ******************************
             '
             start_error_state = enStartErrorState.initControlTexte
-            initFrmMain.initControlTexte(Me, True, AnwDORDANORRegistry.Sprachkuerzel)
+            initFrmMain.initControlTexte(Me, True, AnwECSRegistry.Sprachkuerzel)
 
             Try
                 ' If the dongle check fails, both flags are set. An exception during the check
@@ -118,7 +118,7 @@ Partial Public Class frmMain
             '***************************    init Recipe Editor   *************************
             '
             start_error_state = enStartErrorState.my_rezept_editor_initControl
-            my_rezept_editor.initControl(AnwDORDANORRegistry.Sprachkuerzel, m_DORDANOR_Export, Me, False)
+            my_rezept_editor.initControl(AnwECSRegistry.Sprachkuerzel, m_DORDANOR_Export, Me, False)
 
             '
             '**************** Editor anzeigen oder nicht  *****************************
@@ -143,10 +143,10 @@ Partial Public Class frmMain
                 Debug.WriteLine("result = " & result.ToString)
                 '
                 Dim msg As CtrlRecipeEditor.MyMsgBox
-                msg = New CtrlRecipeEditor.MyMsgBox(textuebersetzen.translateText(4605, AnwDORDANORRegistry.Sprachkuerzel, "Error while reading Unit-configuration and programms") & "!", _
+                msg = New CtrlRecipeEditor.MyMsgBox(textuebersetzen.translateText(4605, AnwECSRegistry.Sprachkuerzel, "Error while reading Unit-configuration and programms") & "!", _
                                     CtrlRecipeEditor.MyMsgBox.enMsgBoxType.ERROR_2, _
-                                    textuebersetzen.translateText(1813, AnwDORDANORRegistry.Sprachkuerzel, "Fehler"), _
-                                    AnwDORDANORRegistry.Sprachkuerzel)
+                                    textuebersetzen.translateText(1813, AnwECSRegistry.Sprachkuerzel, "Fehler"), _
+                                    AnwECSRegistry.Sprachkuerzel)
                 msg.ShowDialog()
                 ' After a failed read, the editor and the form are set to waitingForSave before
                 ' the form closes without a question.
@@ -197,7 +197,7 @@ Partial Public Class frmMain
             '
             start_error_state = enStartErrorState.istHOTProjekt
             ' A HOT project always starts in read-only mode.
-            bli_handelBeiAnwendungStart = AnwDORDANORRegistry.IstEinHOTProjekt
+            bli_handelBeiAnwendungStart = AnwECSRegistry.IstEinHOTProjekt
             If bli_handelBeiAnwendungStart Then
 
                 start_error_state = enStartErrorState.NurLesemodus
@@ -213,7 +213,7 @@ Partial Public Class frmMain
             Try
                 ' If reading the wallpaper setting fails, the watermark keeps its current
                 ' visibility and startup goes on.
-                pic_watermark.Visible = AnwDORDANORRegistry.showEldetixWallpaper
+                pic_watermark.Visible = AnwECSRegistry.showEldetixWallpaper
             Catch ex As Exception
                 Debug.WriteLine(ex.ToString)
                 Monitor.Write(ex)
@@ -224,9 +224,9 @@ Partial Public Class frmMain
             Monitor.Msg(Monitor.Type.ExeptionInfo, start_error_state.ToString, start_error_state)
             Debug.WriteLine(ex.ToString)
             'Fehlermeldung !! Und dann ?
-            textuebersetzen = DORDANOR_Sprachzugriff.getInstance
-            MessageBox.Show(textuebersetzen.translateText(3790, AnwDORDANORRegistry.Sprachkuerzel, "Die Anwendung kann nicht gestartet werden"), _
-                             textuebersetzen.translateText(1705, AnwDORDANORRegistry.Sprachkuerzel, "Es ist ein unerwarteter Fehler aufgetreten"), _
+            textuebersetzen = ECS_Sprachzugriff.getInstance
+            MessageBox.Show(textuebersetzen.translateText(3790, AnwECSRegistry.Sprachkuerzel, "Die Anwendung kann nicht gestartet werden"), _
+                             textuebersetzen.translateText(1705, AnwECSRegistry.Sprachkuerzel, "Es ist ein unerwarteter Fehler aufgetreten"), _
                              MessageBoxButtons.OK, MessageBoxIcon.Error)
 
             m_keine_Nachfrage_fuer_Anwendung_schliessen = True
@@ -238,7 +238,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub frmMain_Shown(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Shown
-        Dim textuebersetzen As DORDANOR_Sprachzugriff = DORDANOR_Sprachzugriff.getInstance
+        Dim textuebersetzen As ECS_Sprachzugriff = ECS_Sprachzugriff.getInstance
         HlpRezeptEditor.resizeRecipeGridOPT(my_rezept_editor, False, True)
         '
         '********************* wenn wir bis hierhin gekommen sind - kann es losgehen ! ****************
@@ -256,7 +256,7 @@ Partial Public Class frmMain
             m_keine_Nachfrage_fuer_Anwendung_schliessen = True
             m_beende_die_Anwendung_sobald_wie_moeglich = True
             'Fehlermeldung !! Und dann ?
-            MessageBox.Show(textuebersetzen.translateText(3800, AnwDORDANORRegistry.Sprachkuerzel, "Die Login-Level konnten nicht ausgelesen werden") & "!", textuebersetzen.translateText(1705, AnwDORDANORRegistry.Sprachkuerzel, "Es ist ein unerwarteter Fehler aufgetreten"), MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MessageBox.Show(textuebersetzen.translateText(3800, AnwECSRegistry.Sprachkuerzel, "Die Login-Level konnten nicht ausgelesen werden") & "!", textuebersetzen.translateText(1705, AnwECSRegistry.Sprachkuerzel, "Es ist ein unerwarteter Fehler aufgetreten"), MessageBoxButtons.OK, MessageBoxIcon.Error)
             Me.Close()
             Exit Sub
         End Try
@@ -278,9 +278,9 @@ Partial Public Class frmMain
             '
             m_CalleBex.UpdateCurrentUser(m_DORDANOR_CurUserData)
             sl_user.Text = m_DORDANOR_CurUserData.UserName
-            Dim textuebersetzen As DORDANOR_Sprachzugriff = DORDANOR_Sprachzugriff.getInstance   ' add on 2.3.2.1
+            Dim textuebersetzen As ECS_Sprachzugriff = ECS_Sprachzugriff.getInstance   ' add on 2.3.2.1
             ' abmelde button vom Menu ändern ...
-            bi_user_logout.Text = Me.AktuellerBenutzerName & " " & textuebersetzen.translateText(3805, AnwDORDANORRegistry.Sprachkuerzel, "Abmelden") & " ..."
+            bi_user_logout.Text = Me.AktuellerBenutzerName & " " & textuebersetzen.translateText(3805, AnwECSRegistry.Sprachkuerzel, "Abmelden") & " ..."
             ' Rights are forced to False without a login before they are stored. Because of this,
             ' neither the field nor UserDarfRezepteBearbeiten can be True while nobody is logged
             ' in.
@@ -288,7 +288,7 @@ Partial Public Class frmMain
             m_DORDANOR_User_Logged_In = user_logged_in
             m_DORDANOR_User_hat_Rechte = hat_rezeptver_rechte
             m_DORDANOR_User_first_refresh = False
-            AnwDORDANORRegistry.UserDarfRezepteBearbeiten = hat_rezeptver_rechte
+            AnwECSRegistry.UserDarfRezepteBearbeiten = hat_rezeptver_rechte
             ' User An und Abmelde ... Buttons umschalten
             bi_user_login.Visible = Not user_logged_in
             bi_user_logout.Visible = user_logged_in
@@ -353,14 +353,14 @@ Partial Public Class frmMain
         ' The sender must be a ButtonItem whose Tag is an ICSprache, otherwise the cast throws an
         ' InvalidCastException. The UI culture is switched before the formatting culture.
         My.Settings.aktuelleUICulture = CType(CType(sender, ButtonItem).Tag, ProgramManagerCommon.XMLLanguages.ICSprache).UICulture
-        AnwDORDANORRegistry.Sprachkuerzel = CType(CType(sender, ButtonItem).Tag, ProgramManagerCommon.XMLLanguages.ICSprache).DORDANORKuerzel
+        AnwECSRegistry.Sprachkuerzel = CType(CType(sender, ButtonItem).Tag, ProgramManagerCommon.XMLLanguages.ICSprache).ECSKuerzel
         My.Application.ChangeUICulture(My.Settings.aktuelleUICulture)
         My.Settings.aktuelleCulture = CType(CType(sender, ButtonItem).Tag, ProgramManagerCommon.XMLLanguages.ICSprache).Culture
         My.Application.ChangeCulture(My.Settings.aktuelleCulture)
 
 
         ' False here, unlike the True used at startup in Load.
-        initFrmMain.initControlTexte(Me, False, AnwDORDANORRegistry.Sprachkuerzel)
+        initFrmMain.initControlTexte(Me, False, AnwECSRegistry.Sprachkuerzel)
 
         rib_ctrl.Refresh()
         Me.Cursor = Cursors.Default
@@ -373,7 +373,7 @@ Partial Public Class frmMain
     ''' <param name="status">momentaner status</param>
     ''' <param name="RezeptDatenWurdenGeaendert">ja/nein</param>
     ''' <param name="p_recipe">betroffenes Rezept</param>
-    Public Sub aktualisiereStatus(ByVal status As AnwDORDANORRegistry.enAnwStatus, _
+    Public Sub aktualisiereStatus(ByVal status As AnwECSRegistry.enAnwStatus, _
                                     ByVal RezeptDatenWurdenGeaendert As Boolean, _
                                     ByRef p_recipe As AnwRezept)
         ' This overload never passes anything on to the editor. Only the form status is updated,
@@ -382,7 +382,7 @@ Partial Public Class frmMain
     End Sub
 
 
-    Public Sub aktualisiereStatus(ByVal status As AnwDORDANORRegistry.enAnwStatus, _
+    Public Sub aktualisiereStatus(ByVal status As AnwECSRegistry.enAnwStatus, _
                                     ByVal call_editor As Boolean, _
                                     ByVal RezeptDatenWurdenGeaendert As Boolean, _
                                     ByRef p_recipe As AnwRezept, _
@@ -393,14 +393,14 @@ Partial Public Class frmMain
             ' The editor is updated first, so the form status below sees the editor already
             ' switched.
             If call_editor Then my_rezept_editor.aktualisiereStatus(status, RezeptDatenWurdenGeaendert, p_recipe, False, forciere_aenderung)
-            initFrmMain.aktualisiereStatus(status, m_aktueller_Status, Me, AnwDORDANORRegistry.Sprachkuerzel, Me.AktuellerModus, forciere_aenderung, lesemodus_hat_sich_geaendert)
+            initFrmMain.aktualisiereStatus(status, m_aktueller_Status, Me, AnwECSRegistry.Sprachkuerzel, Me.AktuellerModus, forciere_aenderung, lesemodus_hat_sich_geaendert)
 
         Catch ex As Exception
             Debug.WriteLine(ex.ToString)
             Monitor.Write(ex)
             ' If either update throws, the form falls back to waitingForSave without calling the
             ' editor again.
-            initFrmMain.aktualisiereStatus(enAnwStatus.waitingForSave, m_aktueller_Status, Me, AnwDORDANORRegistry.Sprachkuerzel, Me.AktuellerModus, forciere_aenderung, lesemodus_hat_sich_geaendert)
+            initFrmMain.aktualisiereStatus(enAnwStatus.waitingForSave, m_aktueller_Status, Me, AnwECSRegistry.Sprachkuerzel, Me.AktuellerModus, forciere_aenderung, lesemodus_hat_sich_geaendert)
         End Try
     End Sub
 
@@ -436,15 +436,15 @@ Partial Public Class frmMain
             ' shutting down the connections.
             If e.CloseReason = System.Windows.Forms.CloseReason.UserClosing Then
                 'User möchte beenden !
-                Dim textuebersetzen As DORDANOR_Sprachzugriff = DORDANOR_Sprachzugriff.getInstance
+                Dim textuebersetzen As ECS_Sprachzugriff = ECS_Sprachzugriff.getInstance
                 ' The discard question appears only while a recipe is being edited or created.
                 ' Answering No cancels the close and returns focus to the editor.
                 If m_aktueller_Status = enAnwStatus.waitingForEditRecipe Or m_aktueller_Status = enAnwStatus.waitingForCreateRecipe Then
                     my_rezept_editor.korrigiereSelektionBeiComboboxFokus()
-                    Dim dlg_temp As New CtrlRecipeEditor.MyMsgBox(textuebersetzen.translateText(52, AnwDORDANORRegistry.Sprachkuerzel, "Sollen die Änderungen am Rezept verworfen werden") & "?", _
+                    Dim dlg_temp As New CtrlRecipeEditor.MyMsgBox(textuebersetzen.translateText(52, AnwECSRegistry.Sprachkuerzel, "Sollen die Änderungen am Rezept verworfen werden") & "?", _
                                                 CtrlRecipeEditor.MyMsgBox.enMsgBoxType.QUESTION_3, _
-                                                textuebersetzen.translateText(50, AnwDORDANORRegistry.Sprachkuerzel, "Anwendung beenden"), _
-                                                AnwDORDANORRegistry.Sprachkuerzel)
+                                                textuebersetzen.translateText(50, AnwECSRegistry.Sprachkuerzel, "Anwendung beenden"), _
+                                                AnwECSRegistry.Sprachkuerzel)
                     If dlg_temp.ShowDialog() = Windows.Forms.DialogResult.No Then
                         e.Cancel = True
                         my_rezept_editor.stelleFokusWiederHer()
@@ -460,10 +460,10 @@ Partial Public Class frmMain
                     my_rezept_editor.korrigiereSelektionBeiComboboxFokus()
                     ' This second question is asked even after changes were discarded above.
                     ' Answering No cancels the close.
-                    Dim dlg_temp As New CtrlRecipeEditor.MyMsgBox(textuebersetzen.translateText(53, AnwDORDANORRegistry.Sprachkuerzel, "Wollen Sie die Anwendung wirklich beenden") & "?", _
+                    Dim dlg_temp As New CtrlRecipeEditor.MyMsgBox(textuebersetzen.translateText(53, AnwECSRegistry.Sprachkuerzel, "Wollen Sie die Anwendung wirklich beenden") & "?", _
                                                 CtrlRecipeEditor.MyMsgBox.enMsgBoxType.QUESTION_3, _
-                                                textuebersetzen.translateText(50, AnwDORDANORRegistry.Sprachkuerzel, "Anwendung beenden"), _
-                                                AnwDORDANORRegistry.Sprachkuerzel)
+                                                textuebersetzen.translateText(50, AnwECSRegistry.Sprachkuerzel, "Anwendung beenden"), _
+                                                AnwECSRegistry.Sprachkuerzel)
                     If dlg_temp.ShowDialog() = Windows.Forms.DialogResult.No Then
                         e.Cancel = True
                         my_rezept_editor.stelleFokusWiederHer()

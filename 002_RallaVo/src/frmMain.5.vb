@@ -43,7 +43,7 @@ Partial Public Class frmMain
                 ' This is the only case where no mode button is checked and a mode is still
                 ' returned. Any other status throws, so callers must not read the mode before a
                 ' button has been checked.
-                If AktuellerAnwStatus = AnwDORDANORRegistry.enAnwStatus.EditAPC_Recipe Then
+                If AktuellerAnwStatus = AnwECSRegistry.enAnwStatus.EditAPC_Recipe Then
                     Return enModusStatus.Modus_Normale_Rezeptverwaltung
                 End If
                 Throw New Exception("invalid mod! state: " & Me.AktuellerAnwStatus.ToString)
@@ -81,13 +81,13 @@ Partial Public Class frmMain
     ''' </summary>
     Public ReadOnly Property AktuellerModusText() As String
         Get
-            Dim sprache As DORDANOR_Sprachzugriff = DORDANOR_Sprachzugriff.getInstance
+            Dim sprache As ECS_Sprachzugriff = ECS_Sprachzugriff.getInstance
             If Me.rb_modus_rezeptverwaltung.Checked Then
-                Return sprache.translateText(3806, AnwDORDANORRegistry.Sprachkuerzel, "Programm-Manager")
+                Return sprache.translateText(3806, AnwECSRegistry.Sprachkuerzel, "Programm-Manager")
             ElseIf Me.rb_modus_offlinediffusion.Checked Then
-                Return sprache.translateText(9999999, AnwDORDANORRegistry.Sprachkuerzel, "CarboDis")
+                Return sprache.translateText(9999999, AnwECSRegistry.Sprachkuerzel, "CarboDis")
             ElseIf Me.rb_modus_optipro.Checked Then
-                Return sprache.translateText(9999999, AnwDORDANORRegistry.Sprachkuerzel, "OPTIPRO")
+                Return sprache.translateText(9999999, AnwECSRegistry.Sprachkuerzel, "OPTIPRO")
             Else
                 Throw New Exception("invalid mod!")
             End If
@@ -113,9 +113,9 @@ Partial Public Class frmMain
             Me.my_rezept_editor.OfflineSimulationsmodus = False
             If p_lese_config_und_rezepte_neu_ein = True Then
                 If Not AnwRezeptverwaltung.leseAnlagenUndRezepteEin(Me.m_DORDANOR_Export, False, True, Me.my_rezept_editor, Nothing, Nothing) = AnwRezeptverwaltung.enFillRezeptverwaltung.OK Then
-                    Dim sprache As DORDANOR_Sprachzugriff = DORDANOR_Sprachzugriff.getInstance
-                    MessageBox.Show(sprache.translateText(4605, AnwDORDANORRegistry.Sprachkuerzel, "Error while reading Unit-configuration and programms") & "!", sprache.translateText(1813, AnwDORDANORRegistry.Sprachkuerzel, "Fehler"), MessageBoxButtons.OK, MessageBoxIcon.Error)
-                    Me.aktualisiereStatus(AnwDORDANORRegistry.enAnwStatus.ProgrammVerwaltung, True, False, Nothing, False, False)
+                    Dim sprache As ECS_Sprachzugriff = ECS_Sprachzugriff.getInstance
+                    MessageBox.Show(sprache.translateText(4605, AnwECSRegistry.Sprachkuerzel, "Error while reading Unit-configuration and programms") & "!", sprache.translateText(1813, AnwECSRegistry.Sprachkuerzel, "Fehler"), MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    Me.aktualisiereStatus(AnwECSRegistry.enAnwStatus.ProgrammVerwaltung, True, False, Nothing, False, False)
                     Exit Sub
                 End If
             End If
@@ -126,7 +126,7 @@ Partial Public Class frmMain
         Catch ex As Exception
             Debug.WriteLine(ex.ToString)
             Se.Monitor.Write(ex)
-            Me.aktualisiereStatus(AnwDORDANORRegistry.enAnwStatus.ProgrammVerwaltung, True, False, Nothing, False, False)
+            Me.aktualisiereStatus(AnwECSRegistry.enAnwStatus.ProgrammVerwaltung, True, False, Nothing, False, False)
         End Try
     End Sub
     Private Sub schalteAufOfflineDiffuisonsModus(ByVal p_lese_config_und_rezepte_neu_ein As Boolean)
@@ -136,9 +136,9 @@ Partial Public Class frmMain
             Me.my_rezept_editor.OfflineSimulationsmodus = True
             If p_lese_config_und_rezepte_neu_ein Then
                 If Not AnwRezeptverwaltung.leseAnlagenUndRezepteEin(Me.m_DORDANOR_Export, True, True, Me.my_rezept_editor, Nothing, Nothing) = AnwRezeptverwaltung.enFillRezeptverwaltung.OK Then
-                    Dim sprache As DORDANOR_Sprachzugriff = DORDANOR_Sprachzugriff.getInstance
-                    MessageBox.Show(sprache.translateText(4605, AnwDORDANORRegistry.Sprachkuerzel, "Error while reading Unit-configuration and programms") & "!", sprache.translateText(1813, AnwDORDANORRegistry.Sprachkuerzel, "Fehler"), MessageBoxButtons.OK, MessageBoxIcon.Error)
-                    Me.aktualisiereStatus(AnwDORDANORRegistry.enAnwStatus.ProgrammVerwaltung, True, False, Nothing, False, False)
+                    Dim sprache As ECS_Sprachzugriff = ECS_Sprachzugriff.getInstance
+                    MessageBox.Show(sprache.translateText(4605, AnwECSRegistry.Sprachkuerzel, "Error while reading Unit-configuration and programms") & "!", sprache.translateText(1813, AnwECSRegistry.Sprachkuerzel, "Fehler"), MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    Me.aktualisiereStatus(AnwECSRegistry.enAnwStatus.ProgrammVerwaltung, True, False, Nothing, False, False)
                     Exit Sub
                 End If
             End If
@@ -147,7 +147,7 @@ Partial Public Class frmMain
         Catch ex As Exception
             Debug.WriteLine(ex.ToString)
             Se.Monitor.Write(ex)
-            Me.aktualisiereStatus(AnwDORDANORRegistry.enAnwStatus.ProgrammVerwaltung, True, False, Nothing, False, False)
+            Me.aktualisiereStatus(AnwECSRegistry.enAnwStatus.ProgrammVerwaltung, True, False, Nothing, False, False)
         End Try
     End Sub
     Private Sub rb_modus_offlinediffusion_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rb_modus_offlinediffusion.Click
@@ -161,9 +161,9 @@ Partial Public Class frmMain
         ' The data is read with the same arguments as the offline diffusion mode. The cursor is
         ' reset on both the failure path and the success path.
         If Not AnwRezeptverwaltung.leseAnlagenUndRezepteEin(Me.m_DORDANOR_Export, True, True, Me.my_rezept_editor, Nothing, Nothing) = AnwRezeptverwaltung.enFillRezeptverwaltung.OK Then
-            Dim sprache As DORDANOR_Sprachzugriff = DORDANOR_Sprachzugriff.getInstance
-            MessageBox.Show(sprache.translateText(4605, AnwDORDANORRegistry.Sprachkuerzel, "Error while reading Unit-configuration and programms") & "!", sprache.translateText(1813, AnwDORDANORRegistry.Sprachkuerzel, "Fehler"), MessageBoxButtons.OK, MessageBoxIcon.Error)
-            Me.aktualisiereStatus(AnwDORDANORRegistry.enAnwStatus.ProgrammVerwaltung, True, False, Nothing, False, False)
+            Dim sprache As ECS_Sprachzugriff = ECS_Sprachzugriff.getInstance
+            MessageBox.Show(sprache.translateText(4605, AnwECSRegistry.Sprachkuerzel, "Error while reading Unit-configuration and programms") & "!", sprache.translateText(1813, AnwECSRegistry.Sprachkuerzel, "Fehler"), MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Me.aktualisiereStatus(AnwECSRegistry.enAnwStatus.ProgrammVerwaltung, True, False, Nothing, False, False)
             Me.Cursor = Cursors.Default
             Exit Sub
         End If
@@ -177,14 +177,14 @@ Partial Public Class frmMain
     ''' </summary>
     Private Sub bi_rezepte_wiederherstellen2_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles bi_rezepte_wiederherstellen.Click
         If Me.NurLesemodus Then Exit Sub
-        Dim sprache As DORDANOR_Sprachzugriff = DORDANOR_Sprachzugriff.getInstance
+        Dim sprache As ECS_Sprachzugriff = ECS_Sprachzugriff.getInstance
         Dim fdiag As New OpenFileDialog
-        fdiag.Title = sprache.translateText(1814, AnwDORDANORRegistry.Sprachkuerzel, "Rezepte wiederherstellen")
+        fdiag.Title = sprache.translateText(1814, AnwECSRegistry.Sprachkuerzel, "Rezepte wiederherstellen")
         fdiag.SupportMultiDottedExtensions = False
         fdiag.DefaultExt = "*.xml"
         fdiag.Multiselect = True
         'Konfigurieren der Startdirectory vom Filedialog
-        Dim config_plus_recipe_path As String = AnwDORDANORRegistry.PfadDORDANORBasis
+        Dim config_plus_recipe_path As String = AnwECSRegistry.PfadECSBasis
         Try
             ' A Nothing setting throws here. That error is caught and logged, and the base path is
             ' kept.
@@ -196,21 +196,21 @@ Partial Public Class frmMain
             Se.Monitor.Write(ex)
         End Try
         ' The dialog starts in the backup folder when it is set and exists, and otherwise in
-        ' PfadDORDANORBasis.
+        ' PfadECSBasis.
         fdiag.InitialDirectory = config_plus_recipe_path
         If fdiag.ShowDialog <> System.Windows.Forms.DialogResult.OK Then Exit Sub
         If fdiag.FileNames.Length > 0 Then
             ' The editor's mode is passed on so the restore targets the same data set that the
             ' editor shows.
-            Dim diag_rezept_wh As New BralaRen.ProgramManager.CtrlRecipeEditor.DlgRezeptWiederherstellen(AnwDORDANORRegistry.Sprachkuerzel, Me.m_DORDANOR_Export, fdiag.FileNames, Me.my_rezept_editor.OfflineSimulationsmodus)
+            Dim diag_rezept_wh As New BralaRen.ProgramManager.CtrlRecipeEditor.DlgRezeptWiederherstellen(AnwECSRegistry.Sprachkuerzel, Me.m_DORDANOR_Export, fdiag.FileNames, Me.my_rezept_editor.OfflineSimulationsmodus)
             If Not diag_rezept_wh.ShowDialog = System.Windows.Forms.DialogResult.OK Then Exit Sub
         End If
     End Sub
     Private Sub bi_werkstoffe_wiederherstellen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bi_werkstoffe_wiederherstellen.Click
         If Me.NurLesemodus Then Exit Sub
-        Dim sprache As DORDANOR_Sprachzugriff = DORDANOR_Sprachzugriff.getInstance
+        Dim sprache As ECS_Sprachzugriff = ECS_Sprachzugriff.getInstance
         Dim fdiag As New OpenFileDialog
-        fdiag.Title = sprache.translateText(1819, AnwDORDANORRegistry.Sprachkuerzel, "Werkstoff-Datenbank wiederherstellen")
+        fdiag.Title = sprache.translateText(1819, AnwECSRegistry.Sprachkuerzel, "Werkstoff-Datenbank wiederherstellen")
         fdiag.SupportMultiDottedExtensions = False
         fdiag.DefaultExt = "*.xml"
         If fdiag.ShowDialog <> System.Windows.Forms.DialogResult.OK Then Exit Sub
@@ -220,21 +220,21 @@ Partial Public Class frmMain
         If BralaRen.ProgramManager.CtrlRecipeEditor.XMLMaterial.testXMLMaterial(fdiag.FileName, is_offlinediff_materialDB) Then
             ' The target folder follows the editor's current mode: the diffusion simulation path
             ' in offline mode, and the recipe management path otherwise.
-            Dim pfad_vorl As String = AnwDORDANORRegistry.PfadDiffSiumulation
+            Dim pfad_vorl As String = AnwECSRegistry.PfadDiffSiumulation
             If Not Me.my_rezept_editor.OfflineSimulationsmodus Then
-                pfad_vorl = AnwDORDANORRegistry.PfadRezeptverwaltung
+                pfad_vorl = AnwECSRegistry.PfadRezeptverwaltung
             End If
             If BralaRen.ProgramManager.CtrlRecipeEditor.XMLMaterial.stelleWerkstoffDBWiederher(fdiag.FileName, pfad_vorl) Then
             End If
-            MessageBox.Show(sprache.translateText(1808, AnwDORDANORRegistry.Sprachkuerzel, "Die Werkstoff-Datenbank konnte wiederhergestellt werden") & "!", sprache.translateText(1819, AnwDORDANORRegistry.Sprachkuerzel, "Werkstoff-Datenbank wiederherstellen"), MessageBoxButtons.OK, MessageBoxIcon.Information)
+            MessageBox.Show(sprache.translateText(1808, AnwECSRegistry.Sprachkuerzel, "Die Werkstoff-Datenbank konnte wiederhergestellt werden") & "!", sprache.translateText(1819, AnwECSRegistry.Sprachkuerzel, "Werkstoff-Datenbank wiederherstellen"), MessageBoxButtons.OK, MessageBoxIcon.Information)
         Else
-            MessageBox.Show(sprache.translateText(1811, AnwDORDANORRegistry.Sprachkuerzel, "Dies ist keine gültige Werkstoff-DB") & "!", sprache.translateText(1817, AnwDORDANORRegistry.Sprachkuerzel, "Fehler"), MessageBoxButtons.OK, MessageBoxIcon.Information)
+            MessageBox.Show(sprache.translateText(1811, AnwECSRegistry.Sprachkuerzel, "Dies ist keine gültige Werkstoff-DB") & "!", sprache.translateText(1817, AnwECSRegistry.Sprachkuerzel, "Fehler"), MessageBoxButtons.OK, MessageBoxIcon.Information)
         End If
     End Sub
 
     Private Sub bi_dordanor2000_rezepte_importieren_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bi_dordanor2000_rezepte_importieren.Click
         If Me.NurLesemodus Then Exit Sub
-        Dim recipe_import_dlg As DlgDORDANORRezeptImport = New DlgDORDANORRezeptImport(AnwDORDANORRegistry.Sprachkuerzel, Me.m_DORDANOR_Export, Me.my_rezept_editor.StandardProcstepCatalog)
+        Dim recipe_import_dlg As DlgECSRezeptImport = New DlgECSRezeptImport(AnwECSRegistry.Sprachkuerzel, Me.m_DORDANOR_Export, Me.my_rezept_editor.StandardProcstepCatalog)
         ' The import runs only after the dialog is confirmed, and it uses the editor's current
         ' mode.
         If recipe_import_dlg.ShowDialog <> System.Windows.Forms.DialogResult.OK Then Exit Sub
@@ -248,23 +248,23 @@ Partial Public Class frmMain
         Try
             ' The help document in the current language is used when that file exists. Otherwise
             ' the English one is opened, and start errors are only logged.
-            If File.Exists(AnwDORDANORRegistry.getDORDANOR2000AllgemeinesHilfeDokumentAlsDateiPfad(AnwDORDANORRegistry.Sprachkuerzel)) Then
-                Process.Start(AnwDORDANORRegistry.getDORDANOR2000AllgemeinesHilfeDokumentAlsDateiPfad(AnwDORDANORRegistry.Sprachkuerzel))
+            If File.Exists(AnwECSRegistry.getECS2000AllgemeinesHilfeDokumentAlsDateiPfad(AnwECSRegistry.Sprachkuerzel)) Then
+                Process.Start(AnwECSRegistry.getECS2000AllgemeinesHilfeDokumentAlsDateiPfad(AnwECSRegistry.Sprachkuerzel))
             Else
-                Process.Start(AnwDORDANORRegistry.getDORDANOR2000AllgemeinesHilfeDokumentAlsDateiPfad("eng"))
+                Process.Start(AnwECSRegistry.getECS2000AllgemeinesHilfeDokumentAlsDateiPfad("eng"))
             End If
         Catch ex As Exception
             Se.Monitor.Write(ex)
         End Try
     End Sub
     Private Sub bi_hotline2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bi_hotline.Click
-        Dim hotline_dlg As DlgHotline = New DlgHotline(AnwDORDANORRegistry.Sprachkuerzel)
+        Dim hotline_dlg As DlgHotline = New DlgHotline(AnwECSRegistry.Sprachkuerzel)
         hotline_dlg.ShowDialog()
     End Sub
     Private Sub bi_info2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bi_info.Click
 
         ' The product name and version come from the assembly information.
-        Dim info_dlg As DlgInfo = New DlgInfo(AnwDORDANORRegistry.Sprachkuerzel, My.Application.Info.ProductName, My.Application.Info.Version.ToString())
+        Dim info_dlg As DlgInfo = New DlgInfo(AnwECSRegistry.Sprachkuerzel, My.Application.Info.ProductName, My.Application.Info.Version.ToString())
         info_dlg.ShowDialog()
 
     End Sub
@@ -274,7 +274,7 @@ Partial Public Class frmMain
             ' The upload is aborted unless the editor confirms that pending changes may be
             ' discarded, so an unsaved recipe is never silently replaced.
             If Not Me.my_rezept_editor.sollenDieVeraenderungenVerworfenWerden Then Exit Sub
-            Dim upload_dlg As BralaRen.ProgramManager.CtrlRecipeSelection.DlgRezeptUpload = New BralaRen.ProgramManager.CtrlRecipeSelection.DlgRezeptUpload(Me.m_DORDANOR_Export, True, AnwDORDANORRegistry.Sprachkuerzel, Me.m_OPCConnectionKeeper, Me.my_rezept_editor.StandardProcstepCatalog)
+            Dim upload_dlg As BralaRen.ProgramManager.CtrlRecipeSelection.DlgRezeptUpload = New BralaRen.ProgramManager.CtrlRecipeSelection.DlgRezeptUpload(Me.m_DORDANOR_Export, True, AnwECSRegistry.Sprachkuerzel, Me.m_OPCConnectionKeeper, Me.my_rezept_editor.StandardProcstepCatalog)
             If upload_dlg.ShowDialog = System.Windows.Forms.DialogResult.OK Then
                 If Not upload_dlg.Rezept Is Nothing Then
                     ' The uploaded recipe is displayed only if loading it succeeded.
@@ -286,9 +286,9 @@ Partial Public Class frmMain
         Catch ex As Exception
             Se.Monitor.Write(ex)
             Debug.WriteLine(ex.ToString)
-            Dim sprache As DORDANOR_Sprachzugriff = DORDANOR_Sprachzugriff.getInstance
+            Dim sprache As ECS_Sprachzugriff = ECS_Sprachzugriff.getInstance
             ' The full exception text is shown to the user, not just a translated message.
-            MessageBox.Show(ex.ToString, sprache.translateText(1813, AnwDORDANORRegistry.Sprachkuerzel, "Fehler"), MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MessageBox.Show(ex.ToString, sprache.translateText(1813, AnwECSRegistry.Sprachkuerzel, "Fehler"), MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 

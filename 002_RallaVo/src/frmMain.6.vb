@@ -32,7 +32,7 @@ Partial Public Class frmMain : Inherits DevComponents.DotNetBar.Office2007Ribbon
   End Enum
 
   Public Function initDongle() As Boolean
-    Dim st_sp As BralaRen.ProgramManager.ProgramManagerCommon.DORDANOR_Sprachzugriff = BralaRen.ProgramManager.ProgramManagerCommon.DORDANOR_Sprachzugriff.getInstance
+    Dim st_sp As BralaRen.ProgramManager.ProgramManagerCommon.ECS_Sprachzugriff = BralaRen.ProgramManager.ProgramManagerCommon.ECS_Sprachzugriff.getInstance
 
     Dim checker As New CLS_SWModuleQuery
     ' Starts at 0, so unless Query sets it, no remaining-days message is shown.
@@ -46,10 +46,10 @@ Partial Public Class frmMain : Inherits DevComponents.DotNetBar.Office2007Ribbon
           System.Diagnostics.Debug.WriteLine("*** verbleibende Tage: " & VerbleibendeTage & " ***")
 
           Dim frmMyMsgBox As _
-          New MyMsgBox(st_sp.translateText(3604, AnwDORDANORRegistry.Sprachkuerzel, "Keine gültige Lizenz") & "!", _
+          New MyMsgBox(st_sp.translateText(3604, AnwECSRegistry.Sprachkuerzel, "Keine gültige Lizenz") & "!", _
             MyMsgBox.enMsgBoxType.abbrechen, _
-            st_sp.translateText(1705, AnwDORDANORRegistry.Sprachkuerzel, "Es ist ein unerwarteter Fehler aufgetreten"), _
-            AnwDORDANORRegistry.Sprachkuerzel)
+            st_sp.translateText(1705, AnwECSRegistry.Sprachkuerzel, "Es ist ein unerwarteter Fehler aufgetreten"), _
+            AnwECSRegistry.Sprachkuerzel)
 
           frmMyMsgBox.ShowDialog()
 
@@ -67,10 +67,10 @@ Partial Public Class frmMain : Inherits DevComponents.DotNetBar.Office2007Ribbon
         System.Diagnostics.Debug.WriteLine("*** verbleibende Tage: " & VerbleibendeTage & " ***")
 
         Dim frmMyMsgBox As _
-          New MyMsgBox(st_sp.translateText(4226, AnwDORDANORRegistry.Sprachkuerzel, "Sie können das Produkt noch für den folgenden Zeitraum nutzen") & ": " & VerbleibendeTage & " " & st_sp.translateText(4227, AnwDORDANORRegistry.Sprachkuerzel, "Tage") & "!", _
+          New MyMsgBox(st_sp.translateText(4226, AnwECSRegistry.Sprachkuerzel, "Sie können das Produkt noch für den folgenden Zeitraum nutzen") & ": " & VerbleibendeTage & " " & st_sp.translateText(4227, AnwECSRegistry.Sprachkuerzel, "Tage") & "!", _
             MyMsgBox.enMsgBoxType.abbrechen, _
-            st_sp.translateText(4225, AnwDORDANORRegistry.Sprachkuerzel, "Danke, dass Sie unser Produkt benutzen") & "!", _
-            AnwDORDANORRegistry.Sprachkuerzel)
+            st_sp.translateText(4225, AnwECSRegistry.Sprachkuerzel, "Danke, dass Sie unser Produkt benutzen") & "!", _
+            AnwECSRegistry.Sprachkuerzel)
 
         frmMyMsgBox.ShowDialog()
       End If
@@ -78,10 +78,10 @@ Partial Public Class frmMain : Inherits DevComponents.DotNetBar.Office2007Ribbon
     Else
       System.Diagnostics.Debug.WriteLine("*** verbleibende Tage: " & VerbleibendeTage & " ***")
       Dim frmMyMsgBox As _
-        New MyMsgBox(st_sp.translateText(3605, AnwDORDANORRegistry.Sprachkuerzel, "Kein Dongle vorhanden, oder ein ungültiger Dongle") & "!", _
+        New MyMsgBox(st_sp.translateText(3605, AnwECSRegistry.Sprachkuerzel, "Kein Dongle vorhanden, oder ein ungültiger Dongle") & "!", _
           MyMsgBox.enMsgBoxType.abbrechen, _
-          st_sp.translateText(1705, AnwDORDANORRegistry.Sprachkuerzel, "Es ist ein unerwarteter Fehler aufgetreten"), _
-          AnwDORDANORRegistry.Sprachkuerzel)
+          st_sp.translateText(1705, AnwECSRegistry.Sprachkuerzel, "Es ist ein unerwarteter Fehler aufgetreten"), _
+          AnwECSRegistry.Sprachkuerzel)
 
       frmMyMsgBox.ShowDialog()
 
@@ -177,7 +177,7 @@ Partial Public Class frmMain : Inherits DevComponents.DotNetBar.Office2007Ribbon
   Private Sub tim_lesemodus_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tim_lesemodus.Tick
 
     'das HOT-Projekt (OpcEvents.dll) kann das Projekt nur auslesen  - deshalb soll hier immer von außen schreibschutz garantiert sein
-    If AnwDORDANORRegistry.IstEinHOTProjekt Then
+    If AnwECSRegistry.IstEinHOTProjekt Then
       ' The property is assigned only when it changes, so its setter does not run on every tick.
       If Not Me.NurLesemodus Then
         Me.NurLesemodus = True

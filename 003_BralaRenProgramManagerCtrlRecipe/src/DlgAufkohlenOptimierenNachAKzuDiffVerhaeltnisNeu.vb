@@ -78,7 +78,7 @@ Public Class DlgAufkohlenOptimierenNachAKzuDiffVerhaeltnisNeu
         m_Thread.Start()
 
         'Übertragen
-        Dim dordanor_sprache As DORDANOR_Sprachzugriff = DORDANOR_Sprachzugriff.getInstance()
+        Dim dordanor_sprache As ECS_Sprachzugriff = ECS_Sprachzugriff.getInstance()
         Me.Text = dordanor_sprache.translateText(1901, m_DORDANOR_Sprachkuerzel, "Optimieren")
         Me.OK_Button.Text = dordanor_sprache.translateText(301, m_DORDANOR_Sprachkuerzel, "OK")
         Me.Cancel_Button.Text = dordanor_sprache.translateText(300, m_DORDANOR_Sprachkuerzel, "Abbrechen")

@@ -19,7 +19,7 @@ Public Class DlgProgrammAbschnittszeitenVergleich
     End Sub
 
     Private Sub DlgProgrammAbschnittszeitenVergleich_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim l_Language As DORDANOR_Sprachzugriff = DORDANOR_Sprachzugriff.getInstance
+        Dim l_Language As ECS_Sprachzugriff = ECS_Sprachzugriff.getInstance
 
         '--------------------------------------------
         'set formular captions in chosen language

@@ -13,8 +13,8 @@ Public Class DlgVfsAbschnittszeit
         ' Sprache umschalten
         ' ****************************************
         'Formular übersetzen
-        Dim dordanor_language As BralaRen.ProgramManager.ProgramManagerCommon.DORDANOR_Sprachzugriff
-        dordanor_language = BralaRen.ProgramManager.ProgramManagerCommon.DORDANOR_Sprachzugriff.getInstance()
+        Dim dordanor_language As BralaRen.ProgramManager.ProgramManagerCommon.ECS_Sprachzugriff
+        dordanor_language = BralaRen.ProgramManager.ProgramManagerCommon.ECS_Sprachzugriff.getInstance()
         Me.Text = dordanor_language.translateText(3806, m_DORDANOR_Sprachkuerzel, "Programm-Manager") + "  -  " + My.Application.Info.CompanyName
         Me.lb_fenster.Text = fensterbezeichnung
 
@@ -70,8 +70,8 @@ Public Class DlgVfsAbschnittszeit
     Private Sub DlgVfsAbschnittszeit_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Me.Size = New Size(372, 169)
 
-        Dim dordanor_language As BralaRen.ProgramManager.ProgramManagerCommon.DORDANOR_Sprachzugriff
-        dordanor_language = BralaRen.ProgramManager.ProgramManagerCommon.DORDANOR_Sprachzugriff.getInstance()
+        Dim dordanor_language As BralaRen.ProgramManager.ProgramManagerCommon.ECS_Sprachzugriff
+        dordanor_language = BralaRen.ProgramManager.ProgramManagerCommon.ECS_Sprachzugriff.getInstance()
 
         Me.OK_Button.Text = dordanor_language.translateText(301, m_DORDANOR_Sprachkuerzel, "OK")
         Me.Cancel_Button.Text = dordanor_language.translateText(303, m_DORDANOR_Sprachkuerzel, "Zurück")

@@ -63,7 +63,7 @@ Public Class DlgWerkstoffdurchmesser
   Private Sub DlgWerkstoffdurchmesser_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
     Me.Size = New System.Drawing.Size(584, 385)
 
-    Dim m_oDORDANOR As DORDANOR_Sprachzugriff = DORDANOR_Sprachzugriff.getInstance()
+    Dim m_oDORDANOR As ECS_Sprachzugriff = ECS_Sprachzugriff.getInstance()
 
     Me.lbo_koerpertyp.Items.Clear()
     ' The designer items are replaced by one entry per GrundformTyp value. The casts to HlpIntInfo
@@ -72,10 +72,10 @@ Public Class DlgWerkstoffdurchmesser
       Me.lbo_koerpertyp.Items.Add(New BralaRen.ProgramManager.ProgramManagerCommon.HlpIntInfo(striTemp, FGBerechnungsdatenFlexGrid.getGrundformTypTranslation(striTemp, m_oDORDANOR), False))
     Next
 
-    Me.Text = m_oDORDANOR.translateText(3806, AnwDORDANORRegistry.Sprachkuerzel(), "Programm-Manager") & "  -  " & My.Application.Info.CompanyName
-    Me.OK_Button.Text = m_oDORDANOR.translateText(301, AnwDORDANORRegistry.Sprachkuerzel(), "OK")
-    Me.Cancel_Button.Text = m_oDORDANOR.translateText(300, AnwDORDANORRegistry.Sprachkuerzel(), "Abbrechen")
-    Me.lb_repraesentativer_werkstdurch.Text = m_oDORDANOR.translateText(826, AnwDORDANORRegistry.Sprachkuerzel(), "Repräsentativer Werkstoffdurchmesser [mm]")
+    Me.Text = m_oDORDANOR.translateText(3806, AnwECSRegistry.Sprachkuerzel(), "Programm-Manager") & "  -  " & My.Application.Info.CompanyName
+    Me.OK_Button.Text = m_oDORDANOR.translateText(301, AnwECSRegistry.Sprachkuerzel(), "OK")
+    Me.Cancel_Button.Text = m_oDORDANOR.translateText(300, AnwECSRegistry.Sprachkuerzel(), "Abbrechen")
+    Me.lb_repraesentativer_werkstdurch.Text = m_oDORDANOR.translateText(826, AnwECSRegistry.Sprachkuerzel(), "Repräsentativer Werkstoffdurchmesser [mm]")
     ' Filled by SelectedIndexChanged with the diameter caption for the selected shape.
     Me.lb_nenndurchmesser.Text = ""
     Me.tb_nenndurchmesser.Text = AnwKonfiguration.korrigiereDisplayFormat(Me._recipe.KonfigDeprecatedDontUseIt.UserdataKonfigByNo(Me._ud_no_repraes_werkstoffdurchmesser).Format, Me._alter_repraes_werkstoffdurchmesser.ToString)
@@ -99,7 +99,7 @@ Public Class DlgWerkstoffdurchmesser
     ' Recalculates on every shape change, so the result always matches the selected shape without
     ' pressing the button.
     bt_werkstoffdurchmesser_berechnen_Click(Nothing, Nothing)
-    Dim m_oDORDANOR As DORDANOR_Sprachzugriff = DORDANOR_Sprachzugriff.getInstance()
+    Dim m_oDORDANOR As ECS_Sprachzugriff = ECS_Sprachzugriff.getInstance()
     Me.lb_nenndurchmesser.Text = FGBerechnungsdatenFlexGrid.getGrundformTypDurchmesserTranslation(CType(CType(Me.lbo_koerpertyp.SelectedItem, BralaRen.ProgramManager.ProgramManagerCommon.HlpIntInfo).Index, _
                                                                              BralaRen.ProgramManager.Diffusion.SEWerkstueck.GrundformTyp), m_oDORDANOR)
   End Sub

@@ -87,7 +87,7 @@ Public Class FGBerechnungsdatenFlexGrid
             r.Height = 25
         Next
 
-        Dim babel As DORDANOR_Sprachzugriff = DORDANOR_Sprachzugriff.getInstance
+        Dim babel As ECS_Sprachzugriff = ECS_Sprachzugriff.getInstance
 
         Me.Rows(0)(0) = babel.translateText(700, dordanor_sprachkuerzel, "Nr.")
         Me.Rows(0)(1) = babel.translateText(3302, dordanor_sprachkuerzel, "Bezeichnung")
@@ -253,7 +253,7 @@ Public Class FGBerechnungsdatenFlexGrid
         Me.Cols(c1)(r1) = eing_value
         ' Every accepted edit marks the recipe unsaved, even when clamping brings back the
         ' previous value.
-        p_frmMain.aktualisiereStatus(AnwDORDANORRegistry.enAnwStatus.nichtGespeichert, True, p_recipe, False, False)
+        p_frmMain.aktualisiereStatus(AnwECSRegistry.enAnwStatus.nichtGespeichert, True, p_recipe, False, False)
 
         ' schalte Diffberechnung in Vorschau aus, damit Grafiken neu berechnet werden
         p_frmMain.reset_Diffberechnung(False)
@@ -416,25 +416,25 @@ Public Class FGBerechnungsdatenFlexGrid
             ' Tooltips appear only over the label column of data rows. Excluding row 0 and
             ' rows below 1 keeps the row mapping from throwing.
             If Me.MouseRow >= 1 And Me.MouseCol = 1 Then
-                Dim babel As DORDANOR_Sprachzugriff = DORDANOR_Sprachzugriff.getInstance
+                Dim babel As ECS_Sprachzugriff = ECS_Sprachzugriff.getInstance
                 Select Case getAufkohlKonfigMappingByGridindex(Me.MouseRow)
                     Case AnwKonfiguration.enAufkohlenKonfigMapping.Repraesentativer_Werkstoffdurchmesser
-                        Return babel.translateText(826, AnwDORDANORRegistry.Sprachkuerzel, "Repräsentativer Werkstoffdurchmesser")
+                        Return babel.translateText(826, AnwECSRegistry.Sprachkuerzel, "Repräsentativer Werkstoffdurchmesser")
 
                     Case AnwKonfiguration.enAufkohlenKonfigMapping.Aufkohlungstiefe
-                        Return babel.translateText(840, AnwDORDANORRegistry.Sprachkuerzel, "Aufkohlungstiefe")
+                        Return babel.translateText(840, AnwECSRegistry.Sprachkuerzel, "Aufkohlungstiefe")
 
                     Case AnwKonfiguration.enAufkohlenKonfigMapping.Korngroesse
-                        Return babel.translateText(843, AnwDORDANORRegistry.Sprachkuerzel, "Körngröße")
+                        Return babel.translateText(843, AnwECSRegistry.Sprachkuerzel, "Körngröße")
 
                     Case AnwKonfiguration.enAufkohlenKonfigMapping.Grenzhaerte
-                        Return babel.translateText(842, AnwDORDANORRegistry.Sprachkuerzel, "Grenzhärte")
+                        Return babel.translateText(842, AnwECSRegistry.Sprachkuerzel, "Grenzhärte")
 
                     Case AnwKonfiguration.enAufkohlenKonfigMapping.Abschreckintensitaet
-                        Return babel.translateText(800, AnwDORDANORRegistry.Sprachkuerzel, "Abschreckintensität")
+                        Return babel.translateText(800, AnwECSRegistry.Sprachkuerzel, "Abschreckintensität")
 
                     Case AnwKonfiguration.enAufkohlenKonfigMapping.C_Gehalt_Fuer_Grenzhaerte
-                        Return babel.translateText(815, AnwDORDANORRegistry.Sprachkuerzel, "C-Gehalt für Grenzhärte")
+                        Return babel.translateText(815, AnwECSRegistry.Sprachkuerzel, "C-Gehalt für Grenzhärte")
 
                 End Select
             End If
@@ -456,45 +456,45 @@ Public Class FGBerechnungsdatenFlexGrid
             ' Same cell check as getTooltipTitle. Descriptions are built from several
             ' translated parts joined by spaces.
             If Me.MouseRow >= 1 And Me.MouseCol = 1 Then
-                Dim babel As DORDANOR_Sprachzugriff = DORDANOR_Sprachzugriff.getInstance
+                Dim babel As ECS_Sprachzugriff = ECS_Sprachzugriff.getInstance
                 Select Case getAufkohlKonfigMappingByGridindex(Me.MouseRow)
                     Case AnwKonfiguration.enAufkohlenKonfigMapping.Repraesentativer_Werkstoffdurchmesser
-                        Return babel.translateText(4091, AnwDORDANORRegistry.Sprachkuerzel, "Der Durchmesser eines Probebolzens in Millimetern, der das gleiche ") & _
+                        Return babel.translateText(4091, AnwECSRegistry.Sprachkuerzel, "Der Durchmesser eines Probebolzens in Millimetern, der das gleiche ") & _
                                " " & _
-                               babel.translateText(4092, AnwDORDANORRegistry.Sprachkuerzel, "Abkühlverhalten wie das Werkstück aufweist. Ein üblicher Wert ist 30 mm.")
+                               babel.translateText(4092, AnwECSRegistry.Sprachkuerzel, "Abkühlverhalten wie das Werkstück aufweist. Ein üblicher Wert ist 30 mm.")
 
                     Case AnwKonfiguration.enAufkohlenKonfigMapping.Aufkohlungstiefe
-                        Return babel.translateText(4056, AnwDORDANORRegistry.Sprachkuerzel, "Der senkrechte Abstand von der Werkstückoberfläche in Millimetern, ") & _
+                        Return babel.translateText(4056, AnwECSRegistry.Sprachkuerzel, "Der senkrechte Abstand von der Werkstückoberfläche in Millimetern, ") & _
                                " " & _
-                               babel.translateText(4057, AnwDORDANORRegistry.Sprachkuerzel, "bei dem der Wert für den Grenzkohlenstoff noch erreicht wird. Abkürzung At.")
+                               babel.translateText(4057, AnwECSRegistry.Sprachkuerzel, "bei dem der Wert für den Grenzkohlenstoff noch erreicht wird. Abkürzung At.")
 
                     Case AnwKonfiguration.enAufkohlenKonfigMapping.Korngroesse
-                        Return babel.translateText(4082, AnwDORDANORRegistry.Sprachkuerzel, "Ein Maß für den mittleren Korndurchmesser. Sie wird in ASTM festgelegt ") & _
+                        Return babel.translateText(4082, AnwECSRegistry.Sprachkuerzel, "Ein Maß für den mittleren Korndurchmesser. Sie wird in ASTM festgelegt ") & _
                                " " & _
-                               babel.translateText(4083, AnwDORDANORRegistry.Sprachkuerzel, "(American Society for Testing and Materials). Der Wert liegt zwischen 1 und 8.")
+                               babel.translateText(4083, AnwECSRegistry.Sprachkuerzel, "(American Society for Testing and Materials). Der Wert liegt zwischen 1 und 8.")
 
                     Case AnwKonfiguration.enAufkohlenKonfigMapping.Grenzhaerte
-                        Return babel.translateText(4066, AnwDORDANORRegistry.Sprachkuerzel, "Die zu erzielende Härte in einer bestimmten Tiefe des Werkstückes (s. ") & _
+                        Return babel.translateText(4066, AnwECSRegistry.Sprachkuerzel, "Die zu erzielende Härte in einer bestimmten Tiefe des Werkstückes (s. ") & _
                                " " & _
-                               babel.translateText(4067, AnwDORDANORRegistry.Sprachkuerzel, "Einsatzhärtetiefe). Sie wird in HV (Vickers) angegeben und beträgt ") & _
+                               babel.translateText(4067, AnwECSRegistry.Sprachkuerzel, "Einsatzhärtetiefe). Sie wird in HV (Vickers) angegeben und beträgt ") & _
                                " " & _
-                               babel.translateText(4068, AnwDORDANORRegistry.Sprachkuerzel, "üblicherweise 550 HV (entspricht 52,5 HRC).")
+                               babel.translateText(4068, AnwECSRegistry.Sprachkuerzel, "üblicherweise 550 HV (entspricht 52,5 HRC).")
 
                     Case AnwKonfiguration.enAufkohlenKonfigMapping.Abschreckintensitaet
-                        Return babel.translateText(4050, AnwDORDANORRegistry.Sprachkuerzel, "Ein Maß für die Güte des Abschreckens des Werkstückes im Öl- bzw. Salzbad ") & _
+                        Return babel.translateText(4050, AnwECSRegistry.Sprachkuerzel, "Ein Maß für die Güte des Abschreckens des Werkstückes im Öl- bzw. Salzbad ") & _
                                " " & _
-                               babel.translateText(4051, AnwDORDANORRegistry.Sprachkuerzel, "oder an der Luft. ") & _
+                               babel.translateText(4051, AnwECSRegistry.Sprachkuerzel, "oder an der Luft. ") & _
                                " " & _
-                               babel.translateText(4052, AnwDORDANORRegistry.Sprachkuerzel, "Sie ist von den jeweiligen Anlagenbedingungen, vom Abschreckmedium ") & _
+                               babel.translateText(4052, AnwECSRegistry.Sprachkuerzel, "Sie ist von den jeweiligen Anlagenbedingungen, vom Abschreckmedium ") & _
                                " " & _
-                               babel.translateText(4053, AnwDORDANORRegistry.Sprachkuerzel, "und von der Art der Umwälzung des Mediums abhängig. ") & _
+                               babel.translateText(4053, AnwECSRegistry.Sprachkuerzel, "und von der Art der Umwälzung des Mediums abhängig. ") & _
                                " " & _
-                               babel.translateText(4054, AnwDORDANORRegistry.Sprachkuerzel, "Sie muß durch Versuche ermittelt werden. Bei ruhendem Öl beträgt ") & _
+                               babel.translateText(4054, AnwECSRegistry.Sprachkuerzel, "Sie muß durch Versuche ermittelt werden. Bei ruhendem Öl beträgt ") & _
                                " " & _
-                               babel.translateText(4055, AnwDORDANORRegistry.Sprachkuerzel, "die Abschreckintensität ca. 0,25 und bei stark bewegtem Öl ca. 0,9.")
+                               babel.translateText(4055, AnwECSRegistry.Sprachkuerzel, "die Abschreckintensität ca. 0,25 und bei stark bewegtem Öl ca. 0,9.")
 
                     Case AnwKonfiguration.enAufkohlenKonfigMapping.C_Gehalt_Fuer_Grenzhaerte
-                        Return babel.translateText(4058, AnwDORDANORRegistry.Sprachkuerzel, "Der erforderliche Kohlenstoffgehalt in %C, um die EHT zu erreichen.")
+                        Return babel.translateText(4058, AnwECSRegistry.Sprachkuerzel, "Der erforderliche Kohlenstoffgehalt in %C, um die EHT zu erreichen.")
 
                 End Select
             End If
@@ -563,26 +563,26 @@ Public Class FGBerechnungsdatenFlexGrid
     ''' label or the wall-thickness label. A shape missing here or in getGrundformTypTranslation
     ''' throws, so both functions must be extended together.
     ''' </summary>
-    Public Shared Function getGrundformTypDurchmesserTranslation(ByVal gft As BralaRen.ProgramManager.Diffusion.SEWerkstueck.GrundformTyp, babelfish As DORDANOR_Sprachzugriff) As String
+    Public Shared Function getGrundformTypDurchmesserTranslation(ByVal gft As BralaRen.ProgramManager.Diffusion.SEWerkstueck.GrundformTyp, babelfish As ECS_Sprachzugriff) As String
         Select Case gft
             Case Diffusion.SEWerkstueck.GrundformTyp.BARofCIRCLE
-                Return babelfish.translateText(4039, AnwDORDANORRegistry.Sprachkuerzel, "Nenndurchmesser [mm]")
+                Return babelfish.translateText(4039, AnwECSRegistry.Sprachkuerzel, "Nenndurchmesser [mm]")
 
             Case Diffusion.SEWerkstueck.GrundformTyp.BARofSIXCORNER
                 ' Unit appended outside the translation. BARofCIRCLE carries its unit inside
                 ' the translated text instead.
-                Return babelfish.translateText(4100, AnwDORDANORRegistry.Sprachkuerzel, "Nennabstand zwischen gegenüberl. Seiten") & " [mm]"
+                Return babelfish.translateText(4100, AnwECSRegistry.Sprachkuerzel, "Nennabstand zwischen gegenüberl. Seiten") & " [mm]"
 
             Case Diffusion.SEWerkstueck.GrundformTyp.BARofFOURCORNER, _
                     Diffusion.SEWerkstueck.GrundformTyp.CYLINDRICAL_INFULLbodyD200mm, _
                    Diffusion.SEWerkstueck.GrundformTyp.RINGofRING
-                Return babelfish.translateText(4101, AnwDORDANORRegistry.Sprachkuerzel, "Kleinste Kantenlänge") & " [mm]"
+                Return babelfish.translateText(4101, AnwECSRegistry.Sprachkuerzel, "Kleinste Kantenlänge") & " [mm]"
 
             Case Diffusion.SEWerkstueck.GrundformTyp.RINGofHOLLOWBODY, _
                     Diffusion.SEWerkstueck.GrundformTyp.HOLLOWBODYofHOLLOWBODY, _
                     Diffusion.SEWerkstueck.GrundformTyp.HOLLOWBODYofRING, _
                    Diffusion.SEWerkstueck.GrundformTyp.ONESIDECLOSEDHOLLOWBODY
-                Return babelfish.translateText(4102, AnwDORDANORRegistry.Sprachkuerzel, "Wandstärke") & " [mm]"
+                Return babelfish.translateText(4102, AnwECSRegistry.Sprachkuerzel, "Wandstärke") & " [mm]"
 
             Case Else
                 Throw New Exception("unknown basic-shape-type: " & gft.ToString)
@@ -595,34 +595,34 @@ Public Class FGBerechnungsdatenFlexGrid
     ''' Display name for each shape. It must cover the same shapes as
     ''' getGrundformTypDurchmesserTranslation.
     ''' </summary>
-    Public Shared Function getGrundformTypTranslation(ByVal gft As BralaRen.ProgramManager.Diffusion.SEWerkstueck.GrundformTyp, babelfish As DORDANOR_Sprachzugriff) As String
+    Public Shared Function getGrundformTypTranslation(ByVal gft As BralaRen.ProgramManager.Diffusion.SEWerkstueck.GrundformTyp, babelfish As ECS_Sprachzugriff) As String
         Select Case gft
             Case Diffusion.SEWerkstueck.GrundformTyp.BARofCIRCLE
-                Return babelfish.translateText(4030, AnwDORDANORRegistry.Sprachkuerzel, "Rundstahl")
+                Return babelfish.translateText(4030, AnwECSRegistry.Sprachkuerzel, "Rundstahl")
 
             Case Diffusion.SEWerkstueck.GrundformTyp.BARofSIXCORNER
-                Return babelfish.translateText(4031, AnwDORDANORRegistry.Sprachkuerzel, "Sechskant- und Achtkantstahl")
+                Return babelfish.translateText(4031, AnwECSRegistry.Sprachkuerzel, "Sechskant- und Achtkantstahl")
 
             Case Diffusion.SEWerkstueck.GrundformTyp.BARofFOURCORNER
-                Return babelfish.translateText(4032, AnwDORDANORRegistry.Sprachkuerzel, "Vierkant- und Flachstahl")
+                Return babelfish.translateText(4032, AnwECSRegistry.Sprachkuerzel, "Vierkant- und Flachstahl")
 
             Case Diffusion.SEWerkstueck.GrundformTyp.CYLINDRICAL_INFULLbodyD200mm
-                Return babelfish.translateText(4033, AnwDORDANORRegistry.Sprachkuerzel, "Vollstück (Scheibeninnendurch. < 200mm)")
+                Return babelfish.translateText(4033, AnwECSRegistry.Sprachkuerzel, "Vollstück (Scheibeninnendurch. < 200mm)")
 
             Case Diffusion.SEWerkstueck.GrundformTyp.RINGofRING
-                Return babelfish.translateText(4034, AnwDORDANORRegistry.Sprachkuerzel, "Ringe (Scheibeninnendurch. > 200mm)")
+                Return babelfish.translateText(4034, AnwECSRegistry.Sprachkuerzel, "Ringe (Scheibeninnendurch. > 200mm)")
 
             Case Diffusion.SEWerkstueck.GrundformTyp.RINGofHOLLOWBODY
-                Return babelfish.translateText(4035, AnwDORDANORRegistry.Sprachkuerzel, "zyl. Hohlkörperinnendurchmesser < 80mm")
+                Return babelfish.translateText(4035, AnwECSRegistry.Sprachkuerzel, "zyl. Hohlkörperinnendurchmesser < 80mm")
 
             Case Diffusion.SEWerkstueck.GrundformTyp.HOLLOWBODYofHOLLOWBODY
-                Return babelfish.translateText(4036, AnwDORDANORRegistry.Sprachkuerzel, "zyl. Hohlkörperinnendurchmesser < 200mm")
+                Return babelfish.translateText(4036, AnwECSRegistry.Sprachkuerzel, "zyl. Hohlkörperinnendurchmesser < 200mm")
 
             Case Diffusion.SEWerkstueck.GrundformTyp.HOLLOWBODYofRING
-                Return babelfish.translateText(4037, AnwDORDANORRegistry.Sprachkuerzel, "zyl. Hohlkörperinnendurchmesser > 200mm")
+                Return babelfish.translateText(4037, AnwECSRegistry.Sprachkuerzel, "zyl. Hohlkörperinnendurchmesser > 200mm")
 
             Case Diffusion.SEWerkstueck.GrundformTyp.ONESIDECLOSEDHOLLOWBODY
-                Return babelfish.translateText(4038, AnwDORDANORRegistry.Sprachkuerzel, "einseitig und beidseitig geschlossene zyl. Hohlkörper")
+                Return babelfish.translateText(4038, AnwECSRegistry.Sprachkuerzel, "einseitig und beidseitig geschlossene zyl. Hohlkörper")
 
             Case Else
                 Throw New Exception("unknown basic-shape-type: " & gft.ToString)

@@ -96,7 +96,7 @@ Public Class FGWerkstoffFlexGrid
         Next row
 
         ' Grid Datenbereich initialisieren
-        Dim Sprachzugriff As DORDANOR_Sprachzugriff = DORDANOR_Sprachzugriff.getInstance()
+        Dim Sprachzugriff As ECS_Sprachzugriff = ECS_Sprachzugriff.getInstance()
 
         ' Header texts go into row 0, which holds no value.
         Me.Rows(0).Item(0) = Sprachzugriff.translateText(700, aktueller_DORDANOR_Sprachkuerzel, "Nr.")
@@ -284,7 +284,7 @@ Public Class FGWerkstoffFlexGrid
         ' material's values to the configuration before they are shown. No leaves the grid
         ' unchanged.
         If Not werkstoff.sindGrenzwerteEingehalten(p_recipe.KonfigDeprecatedDontUseIt) Then
-            Dim Sprachzugriff As DORDANOR_Sprachzugriff = DORDANOR_Sprachzugriff.getInstance()
+            Dim Sprachzugriff As ECS_Sprachzugriff = ECS_Sprachzugriff.getInstance()
             Dim frmMsgBox As New MyMsgBox(Sprachzugriff.translateText(4650, m_aktueller_DORDANOR_Sprachkuerzel, "Die Materialwerte des Werkstoff sind für diese Gerätekonfiguration unzulässig") & ". " &
                                     Sprachzugriff.translateText(4651, m_aktueller_DORDANOR_Sprachkuerzel, "Sollen die Werte des Werkstoffs auf die aktuellen Grenzwerte gekappt werden") & " ?",
                                     MyMsgBox.enMsgBoxType.Yes_No_Box,
@@ -437,7 +437,7 @@ Public Class FGWerkstoffFlexGrid
         If r1 = getGridIndex(AnwKonfiguration.enAufkohlenKonfigMapping.WerkstoffNr) Or
            r1 = getGridIndex(AnwKonfiguration.enAufkohlenKonfigMapping.Werkstoffbezeichnung) Or
            r1 = getGridIndex(AnwKonfiguration.enAufkohlenKonfigMapping.Interne_Bezeichnung) Then
-            p_frmMain.aktualisiereStatus(AnwDORDANORRegistry.enAnwStatus.iUmparametrierung_DIN_Material, True, p_recipe, False, False)
+            p_frmMain.aktualisiereStatus(AnwECSRegistry.enAnwStatus.iUmparametrierung_DIN_Material, True, p_recipe, False, False)
         Else
             ' A result of Nothing means the input could not be turned into a value, and the
             ' cell falls back to the text saved in BeforeTryToEdit.
@@ -459,7 +459,7 @@ Public Class FGWerkstoffFlexGrid
                 ' Written back only after clamping, so the simulation never sees an
                 ' out-of-range value from this grid.
                 Me.Cols(c1).Item(r1) = wert
-                p_frmMain.aktualisiereStatus(AnwDORDANORRegistry.enAnwStatus.iUmparametrierung_DIN_Material, True, p_recipe, False, False)
+                p_frmMain.aktualisiereStatus(AnwECSRegistry.enAnwStatus.iUmparametrierung_DIN_Material, True, p_recipe, False, False)
                 ' The old diffusion result is reset before the simulation is refreshed, so the
                 ' refresh works from the new material values.
                 p_frmMain.reset_Diffberechnung(False)
@@ -619,12 +619,12 @@ Public Class FGWerkstoffFlexGrid
             ' show a tooltip. The text uses the registry language, not the one passed to
             ' initGrid.
             If Me.MouseRow >= 15 And Me.MouseCol = 1 Then
-                Dim Sprachzugriff As DORDANOR_Sprachzugriff = DORDANOR_Sprachzugriff.getInstance()
+                Dim Sprachzugriff As ECS_Sprachzugriff = ECS_Sprachzugriff.getInstance()
                 Select Case getAufkohlKonfigMappingByGridindex(Me.MouseRow)
                     Case AnwKonfiguration.enAufkohlenKonfigMapping.Legierungsfaktor
-                        Return Sprachzugriff.translateText(825, AnwDORDANORRegistry.Sprachkuerzel, "Legierungsfaktor")
+                        Return Sprachzugriff.translateText(825, AnwECSRegistry.Sprachkuerzel, "Legierungsfaktor")
                     Case AnwKonfiguration.enAufkohlenKonfigMapping.Carbidgrenze
-                        Return Sprachzugriff.translateText(202, AnwDORDANORRegistry.Sprachkuerzel, "Carbidgrenze")
+                        Return Sprachzugriff.translateText(202, AnwECSRegistry.Sprachkuerzel, "Carbidgrenze")
                 End Select
             End If
         Catch ex As Exception
@@ -639,21 +639,21 @@ Public Class FGWerkstoffFlexGrid
             ' Same row and column rule as getTooltipTitle. Any other cell returns an empty
             ' string.
             If Me.MouseRow >= 15 And Me.MouseCol = 1 Then
-                Dim Sprachzugriff As DORDANOR_Sprachzugriff = DORDANOR_Sprachzugriff.getInstance()
+                Dim Sprachzugriff As ECS_Sprachzugriff = ECS_Sprachzugriff.getInstance()
                 Select Case getAufkohlKonfigMappingByGridindex(Me.MouseRow)
                     Case AnwKonfiguration.enAufkohlenKonfigMapping.Legierungsfaktor
-                        Return (Sprachzugriff.translateText(4084, AnwDORDANORRegistry.Sprachkuerzel, "Eine Eigenschaft des Stahles und wird aus den Bestandteilen des Stahles ") & " " &
-                                Sprachzugriff.translateText(4085, AnwDORDANORRegistry.Sprachkuerzel, "berechnet. Er ist ein Maß dafür, welcher Randkohlenstoffgehalt bei einem ") & " " &
-                                Sprachzugriff.translateText(4086, AnwDORDANORRegistry.Sprachkuerzel, "konstanten C-Pegel im Ofen erreicht werden kann. Multipliziert man den ") & " " &
-                                Sprachzugriff.translateText(4087, AnwDORDANORRegistry.Sprachkuerzel, "Legierungsfaktor mit dem C-Pegel im Ofen, erhält man den maximal ") & " " &
-                                Sprachzugriff.translateText(4088, AnwDORDANORRegistry.Sprachkuerzel, "erreichbaren Randkohlenstoffgehalt. Abkürzung KL. Mangan, Chrom und ") & " " &
-                                Sprachzugriff.translateText(4089, AnwDORDANORRegistry.Sprachkuerzel, "Vanadium erhöhen den Legierungsfaktor, Silizium und Nickel verringern ihn."))
+                        Return (Sprachzugriff.translateText(4084, AnwECSRegistry.Sprachkuerzel, "Eine Eigenschaft des Stahles und wird aus den Bestandteilen des Stahles ") & " " &
+                                Sprachzugriff.translateText(4085, AnwECSRegistry.Sprachkuerzel, "berechnet. Er ist ein Maß dafür, welcher Randkohlenstoffgehalt bei einem ") & " " &
+                                Sprachzugriff.translateText(4086, AnwECSRegistry.Sprachkuerzel, "konstanten C-Pegel im Ofen erreicht werden kann. Multipliziert man den ") & " " &
+                                Sprachzugriff.translateText(4087, AnwECSRegistry.Sprachkuerzel, "Legierungsfaktor mit dem C-Pegel im Ofen, erhält man den maximal ") & " " &
+                                Sprachzugriff.translateText(4088, AnwECSRegistry.Sprachkuerzel, "erreichbaren Randkohlenstoffgehalt. Abkürzung KL. Mangan, Chrom und ") & " " &
+                                Sprachzugriff.translateText(4089, AnwECSRegistry.Sprachkuerzel, "Vanadium erhöhen den Legierungsfaktor, Silizium und Nickel verringern ihn."))
                     Case AnwKonfiguration.enAufkohlenKonfigMapping.Carbidgrenze
-                        Return (Sprachzugriff.translateText(4059, AnwDORDANORRegistry.Sprachkuerzel, "Eine Eigenschaft des Stahles in %C. Wird wird aus den Bestandteilen des ") & " " &
-                                Sprachzugriff.translateText(4060, AnwDORDANORRegistry.Sprachkuerzel, "Stahles berechnet. Sie ist ein Maß dafür, wann die Karbidbildung im Stahl ") & " " &
-                                Sprachzugriff.translateText(4061, AnwDORDANORRegistry.Sprachkuerzel, "einsetzt. Eine hohe Carbidgrenze erlaubt einen hohen C-Pegel im Ofen. ") & " " &
-                                Sprachzugriff.translateText(4062, AnwDORDANORRegistry.Sprachkuerzel, "Silizium und Nickel erhöhen die Carbidgrenze, Mangan, Chrom, ") & " " &
-                                Sprachzugriff.translateText(4063, AnwDORDANORRegistry.Sprachkuerzel, "Vanadium, Aluminium und Kupfer verringern sie."))
+                        Return (Sprachzugriff.translateText(4059, AnwECSRegistry.Sprachkuerzel, "Eine Eigenschaft des Stahles in %C. Wird wird aus den Bestandteilen des ") & " " &
+                                Sprachzugriff.translateText(4060, AnwECSRegistry.Sprachkuerzel, "Stahles berechnet. Sie ist ein Maß dafür, wann die Karbidbildung im Stahl ") & " " &
+                                Sprachzugriff.translateText(4061, AnwECSRegistry.Sprachkuerzel, "einsetzt. Eine hohe Carbidgrenze erlaubt einen hohen C-Pegel im Ofen. ") & " " &
+                                Sprachzugriff.translateText(4062, AnwECSRegistry.Sprachkuerzel, "Silizium und Nickel erhöhen die Carbidgrenze, Mangan, Chrom, ") & " " &
+                                Sprachzugriff.translateText(4063, AnwECSRegistry.Sprachkuerzel, "Vanadium, Aluminium und Kupfer verringern sie."))
 
                 End Select
             End If

@@ -78,7 +78,7 @@ Public Class HlpLoopChecker
     Public Function areLoopsOK(ByRef error_text As String, ByVal dordanor_sprachkuerzel As String, _
                               ByVal prg_segment_count As Integer, _
                               ByVal max_repeats As Integer) As Boolean
-        Dim spr As BralaRen.ProgramManager.ProgramManagerCommon.DORDANOR_Sprachzugriff = BralaRen.ProgramManager.ProgramManagerCommon.DORDANOR_Sprachzugriff.getInstance()
+        Dim spr As BralaRen.ProgramManager.ProgramManagerCommon.ECS_Sprachzugriff = BralaRen.ProgramManager.ProgramManagerCommon.ECS_Sprachzugriff.getInstance()
 
         If m_liste.Count = 0 Then Return True
 

@@ -272,7 +272,7 @@ Partial Public Class ImpAufkohlungProgrammEingabe
 
         ' The slope is returned rounded to three decimals. A failed recipe check returns False
         ' with zeros instead.
-        Return New HlpOptimiererRueckgabe(True, abschnitts_nr, pvat_sollwert, AnwKonfiguration.korrigiereDisplayFormat(AnwDORDANORRecipeAndConfig.enDisplayFormate.Format_0_000, pivot_haerte), akt_Csteuerung_eingabe)
+        Return New HlpOptimiererRueckgabe(True, abschnitts_nr, pvat_sollwert, AnwKonfiguration.korrigiereDisplayFormat(AnwECSRecipeAndConfig.enDisplayFormate.Format_0_000, pivot_haerte), akt_Csteuerung_eingabe)
 
     End Function
 

@@ -49,12 +49,12 @@ Partial Public Class XMLConfig
     ''' Enthält die möglichen Userdatas-Sätze
     ''' </summary>
     ''' <remarks></remarks>
-    Private m_userdata_konfig As New List(Of AnwDORDANORRecipeAndConfig.ICUserdataSetKonfig)
+    Private m_userdata_konfig As New List(Of AnwECSRecipeAndConfig.ICUserdataSetKonfig)
 
     ''' <summary>
     ''' Enthält die möglichen Datenfelder
     ''' </summary>
-    Private m_datafield_konfig As New List(Of AnwDORDANORRecipeAndConfig.ICDatafield)
+    Private m_datafield_konfig As New List(Of AnwECSRecipeAndConfig.ICDatafield)
 
     Private m_NumOfLoopsMax As Short = 0
     Private m_NumOfSegMax As Short = 0
@@ -181,7 +181,7 @@ Partial Public Class XMLConfig
             Try
                 Dim d = My.Settings.KonfigAKEnglischWithPSW1 & My.Settings.KonfigAKEnglischWithPSW2
 
-                Dim s As New StreamWriter(AnwDORDANORRegistry.PfadTemporaerteDateien & "\" & "CarboConfig.xml", False, System.Text.Encoding.UTF8)
+                Dim s As New StreamWriter(AnwECSRegistry.PfadTemporaerteDateien & "\" & "CarboConfig.xml", False, System.Text.Encoding.UTF8)
                 s.WriteLine(d)
                 s.Close()
             Catch e As Exception
@@ -201,7 +201,7 @@ Partial Public Class XMLConfig
     ''' </summary>
     Public Sub Copy(ByVal xml_complete_recipe As String)
         Dim success As Boolean = False
-        readConfigAndTMSStepFromXMLRecipe(xml_complete_recipe, AnwDORDANORRegistry.Sprachkuerzel, success, False, False)
+        readConfigAndTMSStepFromXMLRecipe(xml_complete_recipe, AnwECSRegistry.Sprachkuerzel, success, False, False)
 
         ' success is only checked after the whole read has run. A failed read becomes a plain
         ' Exception with the text "crc_check failed".

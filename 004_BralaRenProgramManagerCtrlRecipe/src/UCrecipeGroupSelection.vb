@@ -67,7 +67,7 @@ Public Class UCRecipeGroupSelection
     ''' <summary>
     ''' Initialisiert das Control mit den notwendigen Daten. Diese Funktion muss vor der Anzeige aufgerufen werden um z.B. einen Ofen in die Liste einzufügen.
     ''' </summary>
-    Public Function initCtrlOpt(ByVal p_ecs_export As BralaRen.ProgramManager.ProgramManagerCommon.AnwECSExport, ByVal parent_frm As InfRezepteSuchenEvents, ByVal ecs_sprachkuerzel As String, ByVal ist_offline_simulationsmodus As Boolean, ByVal ecs_username As String, ByVal OPCConnectionKeeper As SELNELIA.OPCConnectionKeeper.OPCConnect, ByRef procstep_catalog As XMLProcstepCatalog, ByVal p_loginlevel As Int32, Optional ByVal sicherungspfad As String = "", Optional ByVal zeigeButtonbars As Boolean = True, Optional ByVal allow_multiselect As Boolean = True) As Boolean
+    Public Function initCtrlOpt(ByVal p_ecs_export As BralaRen.ProgramManager.ProgramManagerCommon.AnwECSExport, ByVal parent_frm As InfRezepteSuchenEvents, ByVal ecs_sprachkuerzel As String, ByVal ist_offline_simulationsmodus As Boolean, ByVal ecs_username As String, ByVal OPCConnectionKeeper As ECS2000.OPCConnectionKeeper.OPCConnect, ByRef procstep_catalog As XMLProcstepCatalog, ByVal p_loginlevel As Int32, Optional ByVal sicherungspfad As String = "", Optional ByVal zeigeButtonbars As Boolean = True, Optional ByVal allow_multiselect As Boolean = True) As Boolean
         Try
 
             ' If this first grid setup fails, the method returns False before any field below is

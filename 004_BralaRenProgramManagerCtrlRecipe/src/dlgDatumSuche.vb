@@ -22,12 +22,12 @@ Public Class DlgDatumSuche
     End Sub
 
     Private Sub DlgDatumSuche_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim dordanor_sprache As DORDANOR_Sprachzugriff
+        Dim dordanor_sprache As ECS_Sprachzugriff
         Me.Size = New Size(388, 177)
-        dordanor_sprache = DORDANOR_Sprachzugriff.getInstance
-        ' The title takes its language from AnwDORDANORRegistry, not from the code passed to the
+        dordanor_sprache = ECS_Sprachzugriff.getInstance
+        ' The title takes its language from AnwECSRegistry, not from the code passed to the
         ' constructor, which the other texts use.
-        Me.Text = dordanor_sprache.translateText(3806, AnwDORDANORRegistry.Sprachkuerzel, "Programm-Manager") & "  -  " & My.Application.Info.CompanyName
+        Me.Text = dordanor_sprache.translateText(3806, AnwECSRegistry.Sprachkuerzel, "Programm-Manager") & "  -  " & My.Application.Info.CompanyName
         Me.OK_Button.Text = dordanor_sprache.translateText(301, Me.m_dordanor_sprachkuerzel, "OK")
         Me.Cancel_Button.Text = dordanor_sprache.translateText(300, Me.m_dordanor_sprachkuerzel, "Abbrechen")
         Me.lb_bis.Text = dordanor_sprache.translateText(3738, Me.m_dordanor_sprachkuerzel, "bis")

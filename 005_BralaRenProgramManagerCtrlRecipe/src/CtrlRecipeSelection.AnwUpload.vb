@@ -18,15 +18,15 @@ Public Class AnwUpload
 	''' the first missing one and returns False.
 	''' </summary>
 	Public Shared Function pruefeObAlleNotwendigenFilesExistierenUndBereiteSchliessenDerAnwendungVor(ByVal p_DORDANOR_Sprachkuerzel As String) As Boolean
-		Dim dordanor_sprache As DORDANOR_Sprachzugriff = DORDANOR_Sprachzugriff.getInstance
+		Dim dordanor_sprache As ECS_Sprachzugriff = ECS_Sprachzugriff.getInstance
 		If AnwDownload.istDownloadCMDExeVorhanden = False Then
-			MessageBox.Show(dordanor_sprache.translateText(3783, p_DORDANOR_Sprachkuerzel, "Die folgende Datei konnte nicht gefunden werden") & ": " & AnwDORDANORRegistry.DORDANOR_RecipeDownloadCMDDateiname _
+			MessageBox.Show(dordanor_sprache.translateText(3783, p_DORDANOR_Sprachkuerzel, "Die folgende Datei konnte nicht gefunden werden") & ": " & AnwECSRegistry.ECS_RecipeDownloadCMDDateiname _
 				, dordanor_sprache.translateText(1705, p_DORDANOR_Sprachkuerzel, "Es ist ein unerwarteter Fehler aufgetreten") _
 				, MessageBoxButtons.OK, MessageBoxIcon.Information)
 			Return False
 		End If
 		If AnwDownload.istEmptyRecipeMDBVorhanden = False Then
-			MessageBox.Show(dordanor_sprache.translateText(3783, p_DORDANOR_Sprachkuerzel, "Die folgende Datei konnte nicht gefunden werden") & ": " & AnwDORDANORRegistry.DORDANOREmptyRecipeMDBDateiiname _
+			MessageBox.Show(dordanor_sprache.translateText(3783, p_DORDANOR_Sprachkuerzel, "Die folgende Datei konnte nicht gefunden werden") & ": " & AnwECSRegistry.ECSEmptyRecipeMDBDateiiname _
 				, dordanor_sprache.translateText(1705, p_DORDANOR_Sprachkuerzel, "Es ist ein unerwarteter Fehler aufgetreten") _
 				, MessageBoxButtons.OK, MessageBoxIcon.Information)
 			Return False
@@ -55,7 +55,7 @@ Public Class AnwUpload
 			) As enstarteUploadReturnCode
 		Try
 			If pruefeObAlleNotwendigenFilesExistierenUndBereiteSchliessenDerAnwendungVor(p_DORDANOR_Sprachkuerzel) = False Then
-				p_upload_timer.stopTimer(InfDORDANORTimer.enStatus.Aus)
+				p_upload_timer.stopTimer(InfECSTimer.enStatus.Aus)
 				Return enstarteUploadReturnCode.pruefeObAlleNotwendigenFilesExistierenUndBereiteSchliessenDerAnwendungVor
 			End If
 
@@ -70,23 +70,23 @@ Public Class AnwUpload
 			End Try
 			' The timer stays stopped until the process has started, so each early return below
 			' leaves it stopped.
-			p_upload_timer.stopTimer(InfDORDANORTimer.enStatus.Ok)
+			p_upload_timer.stopTimer(InfECSTimer.enStatus.Ok)
 
-			Dim dordanor_sprache As DORDANOR_Sprachzugriff = DORDANOR_Sprachzugriff.getInstance
+			Dim dordanor_sprache As ECS_Sprachzugriff = ECS_Sprachzugriff.getInstance
 
 			If AnwDownload.istDownloadModulVerfuegbar(True, p_DORDANOR_Sprachkuerzel) = False Then
 				MessageBox.Show(dordanor_sprache.translateText(3781, p_DORDANOR_Sprachkuerzel, "Es findet bereits eine Gerätekommunikaqtion statt") & ". " _
 					& dordanor_sprache.translateText(3782, p_DORDANOR_Sprachkuerzel, "Warten Sie solange, bis diese beendet ist") & "." _
 					, dordanor_sprache.translateText(1705, p_DORDANOR_Sprachkuerzel, "Es ist ein unerwarteter Fehler aufgetreten") _
 					, MessageBoxButtons.OK, MessageBoxIcon.Error)
-				p_upload_timer.stopTimer(InfDORDANORTimer.enStatus.Aus)
+				p_upload_timer.stopTimer(InfECSTimer.enStatus.Aus)
 				Return enstarteUploadReturnCode.DownloadModulNichtVerfuegbar
 			End If
 
 			' Cleared before each start, because leseRezeptEin logs RecipeDownloadStatus when an
 			' import fails.
-			AnwDORDANORRegistry.RecipeDownloadStatus = AnwDORDANORRegistry.enRecipeDownloadStatusCode.undefiniert
-			AnwDORDANORRegistry.RecipeDownloadProgress = 0
+			AnwECSRegistry.RecipeDownloadStatus = AnwECSRegistry.enRecipeDownloadStatusCode.undefiniert
+			AnwECSRegistry.RecipeDownloadProgress = 0
 
 			Dim upload_arg As String = ""
 			'Wenn abgeleitet vom Button oder der Shortcut-Taste
@@ -104,10 +104,10 @@ Public Class AnwUpload
 			Debug.WriteLine("upload_arg: " & upload_arg)
 
 			' Process.Start returns Nothing when no new process is started.
-			p_upload_Prozess = Process.Start(AnwDORDANORRegistry.Pfad_DORDANOR_RecipeDownloadCMDMitDateiname, upload_arg)
+			p_upload_Prozess = Process.Start(AnwECSRegistry.Pfad_ECS_RecipeDownloadCMDMitDateiname, upload_arg)
 
 			If p_upload_Prozess Is Nothing Then
-				p_upload_timer.stopTimer(InfDORDANORTimer.enStatus.Aus)
+				p_upload_timer.stopTimer(InfECSTimer.enStatus.Aus)
 				Return enstarteUploadReturnCode.upload_Prozess_is_nothing
 			End If
 
@@ -128,7 +128,7 @@ Public Class AnwUpload
 		Catch ex As Exception
 			Se.Monitor.Write(ex)
 			Debug.WriteLine(ex.ToString)
-			p_upload_timer.stopTimer(InfDORDANORTimer.enStatus.Aus)
+			p_upload_timer.stopTimer(InfECSTimer.enStatus.Aus)
 			Return enstarteUploadReturnCode.Exception
 		End Try
 	End Function
@@ -182,17 +182,17 @@ Public Class AnwUpload
 			) As ICLeseRezeptEinResult
 
 		Try
-			Dim dordanor_sprache As DORDANOR_Sprachzugriff = DORDANOR_Sprachzugriff.getInstance
+			Dim dordanor_sprache As ECS_Sprachzugriff = ECS_Sprachzugriff.getInstance
 			Debug.WriteLine("Upload.File: " & getRezeptUploadFileDateinameMitPfadUndOhneEndung(p_anlagen_nr, CInt(p_programm_nr)) _
 				& ", anlagennr: " & p_anlagen_nr & ", prognr: " & p_programm_nr)
 
 			Dim result As ICLeseRezeptEinResult = New ICLeseRezeptEinResult
 
-			result.ProgrammImportResult = result.Programm.importiereDORDANOR2000REZRezeptFromUploadOrImport( _
+			result.ProgrammImportResult = result.Programm.importiereECS2000REZRezeptFromUploadOrImport( _
 				getRezeptUploadFileDateinameMitPfadUndOhneEndung(p_anlagen_nr, CInt(p_programm_nr)) & ".dev" _
-				, AnwDORDANORRegistry.PfadTemporaerteDateien _
+				, AnwECSRegistry.PfadTemporaerteDateien _
 				, p_referenzofen_id, p_ofengruppe, p_procstep_catalog, False)
-			Debug.WriteLine("importiereDORDANOR2000REZRezeptFromUploadOrImport.result: " & result.ProgrammImportResult.ToString)
+			Debug.WriteLine("importiereECS2000REZRezeptFromUploadOrImport.result: " & result.ProgrammImportResult.ToString)
 
 			If result.ProgrammImportResult = AnwRezept.enE2000RezeptImport.fileExists Then
 				Dim is_recipe_of_typ_carb As Boolean = result.Programm.istAufkohlProgramm
@@ -204,8 +204,8 @@ Public Class AnwUpload
 					Dim segments_time_difference_hidden_check As Boolean = True
 					Try
 						result.Programm.aktualisiereDiffusionsabschnitteOhneZuOptimieren(True _
-							, AnwDORDANORRegistry.AllowedPercentFromCaseDepthDifferenceBetweenPCandDeviceInPercent _
-							, AnwDORDANORRegistry.AllowedPercentFromCaseDepthDifferenceBetweenPCandDeviceInMinutes _
+							, AnwECSRegistry.AllowedPercentFromCaseDepthDifferenceBetweenPCandDeviceInPercent _
+							, AnwECSRegistry.AllowedPercentFromCaseDepthDifferenceBetweenPCandDeviceInMinutes _
 							, segments_time_difference_hidden_check, histeress_abschnitte)
 						diff_time_and_to_high_or_low = Not segments_time_difference_hidden_check
 						If diff_time_and_to_high_or_low = True Then
@@ -225,15 +225,15 @@ Public Class AnwUpload
 					If dlg.ShowDialog = DialogResult.Yes Then
 						Try
 							result.Programm.aktualisiereDiffusionsabschnitteOhneZuOptimieren(True _
-																						 , AnwDORDANORRegistry.AllowedPercentFromCaseDepthDifferenceBetweenPCandDeviceInPercent _
-																						 , AnwDORDANORRegistry.AllowedPercentFromCaseDepthDifferenceBetweenPCandDeviceInMinutes _
+																						 , AnwECSRegistry.AllowedPercentFromCaseDepthDifferenceBetweenPCandDeviceInPercent _
+																						 , AnwECSRegistry.AllowedPercentFromCaseDepthDifferenceBetweenPCandDeviceInMinutes _
 																						 , True, Nothing)
 						Catch ex As Exception
 							' Any exception from the recomputation is reported with this message,
 							' and the result returns without a final segment decision.
-							Dim msg As MyMsgBox = New MyMsgBox(dordanor_sprache.translateText(3605, AnwDORDANORRegistry.Sprachkuerzel _
+							Dim msg As MyMsgBox = New MyMsgBox(dordanor_sprache.translateText(3605, AnwECSRegistry.Sprachkuerzel _
 								, "Kein Dongle vorhanden, oder ein ungültiger Dongle") & "!", MyMsgBox.enMsgBoxType.Error _
-								, dordanor_sprache.translateText(1705, AnwDORDANORRegistry.Sprachkuerzel _
+								, dordanor_sprache.translateText(1705, AnwECSRegistry.Sprachkuerzel _
 								, "Es ist ein unerwarteter Fehler aufgetreten"), p_DORDANOR_Sprachkuerzel)
 							msg.ShowDialog()
 							result.ExtendedResult = AnwUpload.ICLeseRezeptEinResult.enExtResult.ExceptionBeiAktualisiereDiffusionsabschnitteOhneZuOptimieren
@@ -254,7 +254,7 @@ Public Class AnwUpload
 			' Non-fileExists results are returned as they are, with ExtendedResult still
 			' undefiniert.
 			Se.Monitor.Msg(Se.Monitor.Type.Error, "Recipe.Upload Error: " & result.ProgrammImportResult.ToString _
-				& ", Download-Status: " & AnwDORDANORRegistry.RecipeDownloadStatus.ToString)
+				& ", Download-Status: " & AnwECSRegistry.RecipeDownloadStatus.ToString)
 			Return result
 		Catch ex As Exception
 			Se.Monitor.Write(ex)
@@ -269,7 +269,7 @@ Public Class AnwUpload
 	''' Unit 3 gives &lt;destination&gt;\U_03_ProgDir.txt.
 	''' </summary>
 	Public Shared Function getProgrammlistenFilePfadAndName(ByVal unit_no As Integer) As String
-		Return AnwDORDANORRegistry.PfadRecipeUploadDestination _
+		Return AnwECSRegistry.PfadRecipeUploadDestination _
 				& "\" & "U_" & fillNoTo2Digits(unit_no) & "_" & "ProgDir.txt"
 	End Function
 
@@ -277,7 +277,7 @@ Public Class AnwUpload
 	''' Unit 3, program 42 gives &lt;destination&gt;\U_03_00000042.dev.
 	''' </summary>
 	Public Shared Function getRezeptUploadFileDateinameMitPfadUndEndung(ByVal unit_no As Integer, ByVal prog_no As Integer) As String
-		Return AnwDORDANORRegistry.PfadRecipeUploadDestination _
+		Return AnwECSRegistry.PfadRecipeUploadDestination _
 				& "\" & "U_" & fillNoTo2Digits(unit_no) & "_" & fillNoTo8Digits(prog_no) & ".dev"
 	End Function
 	''' <summary>
@@ -285,7 +285,7 @@ Public Class AnwUpload
 	''' so both must keep the same pattern.
 	''' </summary>
 	Public Shared Function getRezeptUploadFileDateinameMitPfadUndOhneEndung(ByVal unit_no As Integer, ByVal prog_no As Integer) As String
-		Return AnwDORDANORRegistry.PfadRecipeUploadDestination _
+		Return AnwECSRegistry.PfadRecipeUploadDestination _
 						& "\" & "U_" & fillNoTo2Digits(unit_no) & "_" & fillNoTo8Digits(prog_no)
 	End Function
 	Public Shared Function getRezeptUploadFileDateinameOhnePfadUndOhneEndung(ByVal unit_no As Integer, ByVal prog_no As Integer) As String

@@ -21,13 +21,19 @@ Public Class AnwECSExport
    ''' </summary>
    Public Enum enRezeptEindeutigkeit As Byte
       ist_eindeutig = 1
+      rezept_ist_eindeutig = 1
+      RezeptPlatzIstEindeutigFrei = 1
       Name_ist_vorhanden = 2
+      rezeptname_existiert = 2
       Nr_ist_vorhanden = 3
+      rezeptnummer_existiert = 3
       ''' <summary>
       ''' Name UND Nummer sind schon belegt
       ''' </summary>
       Nr_und_Name_sind_vorhanden = 4
+      rezeptnummer_UND_rezeptname_existieren = 4
       kein_Name_angegeben = 5
+      rezeptname_ist_leer = 5
       Nr_und_Ofengruppe_sind_vorhanden = 6
       Nr_Name_und_Ofengruppe_sind_vorhanden = 7
    End Enum
@@ -885,7 +891,7 @@ Public Class AnwECSExport
    ''' </summary>
    ''' <remarks>Die aktuellen Gruppen werden mit ihrer ReferenzofenID geliefert.
    ''' Die restlichen Namen stammen aus 'm_alte_gruppen'.</remarks>
-   Public ReadOnly Property OfengruppenListe(ByVal nur_aktuelle_ECS_Gruppen As Boolean) As List(Of HlpIntInfo)
+   Public ReadOnly Property OfengruppenListe(Optional ByVal nur_aktuelle_ECS_Gruppen As Boolean = False) As List(Of HlpIntInfo)
       Get
          Dim r_oefen As New List(Of HlpIntInfo)
          ' Current groups come first, each with its reference oven ID, which is -1 when none was

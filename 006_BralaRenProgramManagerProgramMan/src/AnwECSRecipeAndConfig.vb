@@ -425,7 +425,8 @@ Public Class AnwECSRecipeAndConfig
     Public Function readECSRecipe(ByVal unzip_pfad As String, ByVal pfad_ohne_endung As String, ByVal ext As String, _
                                   ByRef dateien As List(Of String), ByVal name_ohne_endung As String) As enReadECSRecipeStatus
         Dim kopie As String = unzip_pfad & "\" & name_ohne_endung & "." & ext
-        If Not pfad_ohne_endung & "." & ext = kopie Then File.Copy(pfad_ohne_endung & "." & ext, kopie, True)
+        Dim quelle As String = pfad_ohne_endung & "." & ext
+        If Not Path.GetFullPath(quelle.Replace("\"c, Path.DirectorySeparatorChar)) = Path.GetFullPath(kopie.Replace("\"c, Path.DirectorySeparatorChar)) Then File.Copy(quelle, kopie, True)
         Dim name As String = name_ohne_endung
         AdoDBAccess.p_UnzipFile(kopie, unzip_pfad, name)
 

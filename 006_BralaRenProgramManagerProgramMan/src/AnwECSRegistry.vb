@@ -444,13 +444,67 @@ Public Class AnwECSRegistry
         Return MajorVersion >= 4
     End Function
 
+    ''' <summary>
+    ''' Der Editor (003) und das Hauptfenster (002) kennen je nur diese Zustände; die weiteren Namen
+    ''' der Aufrufer sind gleichwertig. Nur verglichene, nie gesetzte Namen haben eigene Werte.
+    ''' </summary>
     Public Enum enAnwStatus As Byte
         Fehler = 0
+        AnwStatusFehler = 0
+        formatfehler = 0
+        unbestimmt = 0
+        nicht_definiert = 0
+        beliebig = 0
         keinRezeptVorhanden = 1
+        ohneRezeptOderKeinRezeptAusgesucht = 1
+        AnwStatus_UnsicherOderKeinRezept = 1
+        BetriebsprogrammLoeschen = 1
+        KeinRezeptGeladen = 1
+        leer = 1
+        Uninitialisiert = 1
+        Unbekannt = 1
+        undefiniert = 1
+        GoodMorning = 1
+        Initialisiert = 1
+        Rezeptschliessen_Daten_verwerfen = 1
+        waitingForInput = 1
+        ProgrammVerwaltung = 1
         RezeptUnverändert = 2
+        RezeptGeladen = 2
+        AnwStatusUnveraendert = 2
+        geladen = 2
+        geladenesRezept = 2
+        Manuell_gesperrt = 2
         RezeptGeaendert = 3
+        RezeptEditiert = 3
+        AnwStatusGeaendert = 3
+        editiertesRezept = 3
+        Geaendert = 3
+        Modified = 3
+        modified_by_user = 3
+        ungespeichert = 3
+        nichtGespeichert = 3
+        iUmparametrierung_DIN_Material = 3
+        optimiert = 3
+        AbschnittEinfuegen = 3
+        WerkstoffAendern = 3
+        waitingForSave = 3
+        waitingForEditRecipe = 3
         RezeptNeu = 4
+        neues_Rezept_Initialzustand = 4
+        AnwStatusGeaendertKopiert = 4
+        NeuesRezept = 4
+        Neues_Rezept_manuell_angelegt = 4
+        geladeneKonfig = 4
+        waitingForCreateRecipe = 4
         Init = 5
+        AnwStatusDrucken = 6
+        RezeptAbgespeichert = 7
+        Rezeptverwaltung_Editor = 8
+        Rezeptverwaltung_ReadOnlyEditor = 9
+        Stopp = 10
+        EditAPC_Recipe = 11
+        Simulation_Button_ist_unsichtbar = 12
     End Enum
 
 #Region "Pfade + Dateinamen"
@@ -1057,7 +1111,12 @@ Public Class AnwECSRegistry
         ''' and still survives the Int32 cast in the RecipeDownloadStatus setter.
         ''' </summary>
         Init = &H7FFFFFFF ' Init 
+        OK_Start = &H7FFFFFFF
+        unknown = &H7FFFFFFF
+        undefiniert = &H7FFFFFFF
         Erfolg = &H0  'Sauber
+        OK_Ende = &H0
+        ok = &H0
 
         CMD_Schalter_MANUAL_angegeben_ohne_Schalter_ShowForm_Unzulaessig = 100
         CMD_Schalter_fehlerhaft = 101

@@ -8,15 +8,42 @@ Option Strict On
 Public Interface InfECSTimer
     Enum enStatus
         undefiniert = 0
+        neutral = 0
+        not_initialized = 0
         Laueft = 1
+        running = 1
+        prozessGestartet = 1
+        noch_nicht_gestartet = 1
+        Aktiv = 1
         Ende_ok = 2
+        Beendet = 2
+        abgeschloßen = 2
+        erledigt = 2
+        Ok = 2
         Ende_Timeout = 3
+        timeout = 3
+        Timeout_abgelaufen = 3
         Terminiert = 4
+        terminated = 4
+        abgebrochen = 4
         Exception = 5
         Fehler_beim_Starten = 6
+        prozessStartFehler = 6
+        Aus = 6
         Ende_Upload_wird_gestartet = 7
+        UploadStarten = 7
+        Rezeptteil_Kopieren_gestartet = 7
         Ende_mit_Fehler = 8
+        Fehler = 8
+        Warten_auf_Ende_OK = 8
+        fehlerbeiDenDiffusionsabschnitten = 8
+        datenbankfehler = 8
+        Fehler_beim_Dekomprimieren_erkannt = 8
+        test_lesen_ocx_ready = 8
+        OPCGeraeteFehler = 8
         Vorm_Starten = 9
+        AnwendungStarten = 9
+        fehler_gefunden = 10
     End Enum
     ReadOnly Property Status() As enStatus
 

@@ -6,7 +6,16 @@ Public Interface InfFGResult
     ''' </summary>
     Enum enModus
         Standard = 1
+        normal = 1
+        SingleUse = 1
+        modusRezeptVergleich = 1
+        Edit = 1
+        ImpRecipe = 1
+        READ = 1
+        einModusNurAnzeigenTabellarisch = 1
         MultipleRezepte = 2
+        multipler_download = 2
+        Multiuse = 2
     End Enum
 
     Property Counter As Integer

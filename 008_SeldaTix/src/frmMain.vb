@@ -62,7 +62,7 @@ Public Class frmMain : Inherits DevComponents.DotNetBar.Office2007RibbonForm
     Private m_prog_nr As Integer = 0
     Private m_prog_name As String = ""
 
-    Friend m_DORDANOR_Export As New AnwDORDANORExport
+    Friend m_DORDANOR_Export As New AnwECSExport
 
     '*********************************
     ' member variable
@@ -130,7 +130,7 @@ Public Class frmMain : Inherits DevComponents.DotNetBar.Office2007RibbonForm
         '**** Vorbereitungen für die Registry für die gesamte Rezeptverwaltung vornehmend *****
         Try
             Dim error_source As String = ""
-            If Not AnwDORDANORRegistry.initRegistryKeysFuerRezeptverwaltung(error_source) Then
+            If Not AnwECSRegistry.initRegistryKeysFuerRezeptverwaltung(error_source) Then
                 MessageBox.Show("You have no access to the Windows Registry database! (" & error_source & ")", "Unexpected error", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 m_keine_Nachfrage_fuer_Anwendung_schliessen = True
                 m_beende_die_Anwendung_sobald_wie_moeglich = True
@@ -142,16 +142,16 @@ Public Class frmMain : Inherits DevComponents.DotNetBar.Office2007RibbonForm
             m_beende_die_Anwendung_sobald_wie_moeglich = True
         End Try
         Try
-            Dim sprach_z As DORDANOR_Sprachzugriff = DORDANOR_Sprachzugriff.getInstance()
+            Dim sprach_z As ECS_Sprachzugriff = ECS_Sprachzugriff.getInstance()
             If sprach_z Is Nothing Then
-                Se.Monitor.Msg(Se.Monitor.Type.ErrorMsg, "The DORDANOR-Language-Database of this application is not available! (" & AnwDORDANORRegistry.getSprachMDBDateiname & ")")
+                Se.Monitor.Msg(Se.Monitor.Type.ErrorMsg, "The DORDANOR-Language-Database of this application is not available! (" & AnwECSRegistry.getSprachMDBDateiname & ")")
                 MessageBox.Show("The DORDANOR-Language-Database of this application is not available!", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 m_keine_Nachfrage_fuer_Anwendung_schliessen = True
                 m_beende_die_Anwendung_sobald_wie_moeglich = True
             End If
         Catch ex As Exception
             Se.Monitor.Write(ex)
-            MessageBox.Show("The DORDANOR-Language-Database of this application is not available! (" & AnwDORDANORRegistry.getSprachMDBDateiname & ")", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MessageBox.Show("The DORDANOR-Language-Database of this application is not available! (" & AnwECSRegistry.getSprachMDBDateiname & ")", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
             m_keine_Nachfrage_fuer_Anwendung_schliessen = True
             m_beende_die_Anwendung_sobald_wie_moeglich = True
         End Try
@@ -177,16 +177,16 @@ Public Class frmMain : Inherits DevComponents.DotNetBar.Office2007RibbonForm
     End Sub
 
     Private Sub frmMain_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim sprach_z As DORDANOR_Sprachzugriff
+        Dim sprach_z As ECS_Sprachzugriff
         Try
             ' Closes here when the constructor set the shutdown flag.
             If m_beende_die_Anwendung_sobald_wie_moeglich Then
                 Me.Close()
                 Exit Sub
             End If
-            sprach_z = DORDANOR_Sprachzugriff.getInstance
+            sprach_z = ECS_Sprachzugriff.getInstance
             If Not AnwInstallation.installiereAnwendungUndSimulation Then
-                MessageBox.Show(sprach_z.translateText(3700, AnwDORDANORRegistry.Sprachkuerzel, "Die Rechte reichen nicht aus,") & " " & sprach_z.translateText(3701, AnwDORDANORRegistry.Sprachkuerzel, "um die notwendigen Verzeichnisse und Dateien zu erzeugen") & "!", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                MessageBox.Show(sprach_z.translateText(3700, AnwECSRegistry.Sprachkuerzel, "Die Rechte reichen nicht aus,") & " " & sprach_z.translateText(3701, AnwECSRegistry.Sprachkuerzel, "um die notwendigen Verzeichnisse und Dateien zu erzeugen") & "!", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 m_keine_Nachfrage_fuer_Anwendung_schliessen = True
                 Me.Close()
             End If
@@ -218,7 +218,7 @@ Public Class frmMain : Inherits DevComponents.DotNetBar.Office2007RibbonForm
 
             ' Clears any close request left in the registry, so tim_fernbedienung only acts on
             ' requests made after this window has loaded.
-            AnwDORDANORRegistry.BetriebsprogrammAendernSchliessen = False
+            AnwECSRegistry.BetriebsprogrammAendernSchliessen = False
 
             setzteAnwendungsstatus(AnwDownload.DownloadStatus.Uploadstart)
 
@@ -243,11 +243,11 @@ Public Class frmMain : Inherits DevComponents.DotNetBar.Office2007RibbonForm
     ''' sequence.
     ''' </summary>
     Private Sub bt_upload_starten_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bt_upload_starten.Click
-        Dim sprach_z As DORDANOR_Sprachzugriff = DORDANOR_Sprachzugriff.getInstance()
+        Dim sprach_z As ECS_Sprachzugriff = ECS_Sprachzugriff.getInstance()
         Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
 
         Try
-            AnwDORDANORRegistry.AnlagensteuerungDownloadInProgress = True
+            AnwECSRegistry.AnlagensteuerungDownloadInProgress = True
 
             Dim Query As New CLS_SWModuleQuery
             Dim dwOemMask As UInt32 = &H0
@@ -256,7 +256,7 @@ Public Class frmMain : Inherits DevComponents.DotNetBar.Office2007RibbonForm
             If Query.Query(dwOemMask) Then
                 ' Check for purchase of a module 'Online recipe download'
                 If Not Query.CheckModule(CLS_SWModuleQuery.ENUM_ApplicationBit.SB_Online_Recipe_Download) Then
-                    MessageBox.Show(sprach_z.translateText(3604, AnwDORDANORRegistry.Sprachkuerzel, "Keine gültige Lizenz") & "!", sprach_z.translateText(1705, AnwDORDANORRegistry.Sprachkuerzel, "Es ist ein unerwarteter Fehler aufgetreten"), MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    MessageBox.Show(sprach_z.translateText(3604, AnwECSRegistry.Sprachkuerzel, "Keine gültige Lizenz") & "!", sprach_z.translateText(1705, AnwECSRegistry.Sprachkuerzel, "Es ist ein unerwarteter Fehler aufgetreten"), MessageBoxButtons.OK, MessageBoxIcon.Error)
                     m_keine_Nachfrage_fuer_Anwendung_schliessen = True
                     m_beende_die_Anwendung_sobald_wie_moeglich = True
                     ' Without the licence module the window stays open, but both flags are set, so
@@ -264,7 +264,7 @@ Public Class frmMain : Inherits DevComponents.DotNetBar.Office2007RibbonForm
                     Exit Sub
                 End If
             Else
-                MessageBox.Show(sprach_z.translateText(3605, AnwDORDANORRegistry.Sprachkuerzel, "Kein Dongle vorhanden, oder ein ungültiger Dongle") & "!", sprach_z.translateText(1705, AnwDORDANORRegistry.Sprachkuerzel, "Es ist ein unerwarteter Fehler aufgetreten"), MessageBoxButtons.OK, MessageBoxIcon.Error)
+                MessageBox.Show(sprach_z.translateText(3605, AnwECSRegistry.Sprachkuerzel, "Kein Dongle vorhanden, oder ein ungültiger Dongle") & "!", sprach_z.translateText(1705, AnwECSRegistry.Sprachkuerzel, "Es ist ein unerwarteter Fehler aufgetreten"), MessageBoxButtons.OK, MessageBoxIcon.Error)
                 m_keine_Nachfrage_fuer_Anwendung_schliessen = True
                 m_beende_die_Anwendung_sobald_wie_moeglich = True
                 Me.Close()
@@ -289,7 +289,7 @@ Public Class frmMain : Inherits DevComponents.DotNetBar.Office2007RibbonForm
         Try
             ' Anything other than RezeptAnlageLoadOK closes the window and ends the monitor.
             If Not AnwRezeptverwaltung.leseAnlagenUndRezepteEin(m_DORDANOR_Export, False, False, my_editor, Nothing, Nothing) = AnwRezeptverwaltung.enFillRezeptverwaltung.RezeptAnlageLoadOK Then
-                MessageBox.Show(sprach_z.translateText(4660, AnwDORDANORRegistry.Sprachkuerzel, "Error while reading Unit-configuration and programms") & "!", sprach_z.translateText(1813, AnwDORDANORRegistry.Sprachkuerzel, "Fehler"), MessageBoxButtons.OK, MessageBoxIcon.Error)
+                MessageBox.Show(sprach_z.translateText(4660, AnwECSRegistry.Sprachkuerzel, "Error while reading Unit-configuration and programms") & "!", sprach_z.translateText(1813, AnwECSRegistry.Sprachkuerzel, "Fehler"), MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Me.Close()
                 Se.Monitor.Terminate()
                 Exit Sub
@@ -317,7 +317,7 @@ Public Class frmMain : Inherits DevComponents.DotNetBar.Office2007RibbonForm
             If Not HlpFrmMain.getDORDANORAnlagenParameter(Me) Then
                 setzteAnwendungsstatus(AnwDownload.DownloadStatus.AbgebrocheneUebertragung)
                 m_keine_Nachfrage_fuer_Anwendung_schliessen = True
-                MessageBox.Show(sprach_z.translateText(17, AnwDORDANORRegistry.Sprachkuerzel, "Die Parameter für die Anlagensteuerung konnten nicht ausgelesen werden") & ".", sprach_z.translateText(1705, AnwDORDANORRegistry.Sprachkuerzel, "Es ist ein unerwarteter Fehler aufgetreten"), MessageBoxButtons.OK, MessageBoxIcon.Error)
+                MessageBox.Show(sprach_z.translateText(17, AnwECSRegistry.Sprachkuerzel, "Die Parameter für die Anlagensteuerung konnten nicht ausgelesen werden") & ".", sprach_z.translateText(1705, AnwECSRegistry.Sprachkuerzel, "Es ist ein unerwarteter Fehler aufgetreten"), MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Me.Close()
                 Se.Monitor.Terminate()
                 Exit Sub
@@ -354,7 +354,7 @@ Public Class frmMain : Inherits DevComponents.DotNetBar.Office2007RibbonForm
             e.Cancel = True
             Debug.WriteLine("Falscher Status: " & CByte(m_status))
         Else
-            Dim sprach_z As DORDANOR_Sprachzugriff = DORDANOR_Sprachzugriff.getInstance()
+            Dim sprach_z As ECS_Sprachzugriff = ECS_Sprachzugriff.getInstance()
 
 
             If Not m_keine_Nachfrage_fuer_Anwendung_schliessen Then
@@ -366,7 +366,7 @@ Public Class frmMain : Inherits DevComponents.DotNetBar.Office2007RibbonForm
                     ' is restored afterwards whatever the answer.
                     my_editor.korrigiereSelektionBeiComboboxFokus()
 
-                    If MessageBox.Show(sprach_z.translateText(53, AnwDORDANORRegistry.Sprachkuerzel, "Wollen Sie die Anwendung wirklich beenden") & "?", sprach_z.translateText(50, AnwDORDANORRegistry.Sprachkuerzel, "Anwendung beenden"), System.Windows.Forms.MessageBoxButtons.YesNo) = Windows.Forms.DialogResult.No Then e.Cancel = True
+                    If MessageBox.Show(sprach_z.translateText(53, AnwECSRegistry.Sprachkuerzel, "Wollen Sie die Anwendung wirklich beenden") & "?", sprach_z.translateText(50, AnwECSRegistry.Sprachkuerzel, "Anwendung beenden"), System.Windows.Forms.MessageBoxButtons.YesNo) = Windows.Forms.DialogResult.No Then e.Cancel = True
                     my_editor.stelleFokusWiederHer()
                 End If
             End If
@@ -418,7 +418,7 @@ Public Class frmMain : Inherits DevComponents.DotNetBar.Office2007RibbonForm
     End Sub
 
     Private Sub starteEmpfangen()
-        Dim sptach_z As DORDANOR_Sprachzugriff = DORDANOR_Sprachzugriff.getInstance
+        Dim sptach_z As ECS_Sprachzugriff = ECS_Sprachzugriff.getInstance
 
         fg_status_betriebsprogramm_laden.clearContent()
 
@@ -443,7 +443,7 @@ Public Class frmMain : Inherits DevComponents.DotNetBar.Office2007RibbonForm
     ''' <summary>
     ''' Required by InfRezeptEditorEvents. This window takes no action on it.
     ''' </summary>
-    Public Sub aktualisiereStatus(ByVal status As AnwDORDANORRegistry.enAnwStatus, ByVal RezeptDatenWurdenGeaendert As Boolean, ByRef p_recipe As AnwRezept) Implements InfRezeptEditorEvents.aktualisiereStatus
+    Public Sub aktualisiereStatus(ByVal status As AnwECSRegistry.enAnwStatus, ByVal RezeptDatenWurdenGeaendert As Boolean, ByRef p_recipe As AnwRezept) Implements InfRezeptEditorEvents.aktualisiereStatus
 
     End Sub
 
@@ -472,10 +472,10 @@ Public Class frmMain : Inherits DevComponents.DotNetBar.Office2007RibbonForm
         m_xml_rezept_editorExport = my_editor.rezept_als_XML_exportieren(m_prog_nr, m_prog_name)
         ' The unit state is checked only when the registry setting forbids sending while the unit
         ' is running. The recipe has already been exported at this point.
-        If (Not AnwDORDANORRegistry.allowRecipeDownloadToOperatingProgramIfUnitStateIsSomethingLikeRunning) Then
+        If (Not AnwECSRegistry.allowRecipeDownloadToOperatingProgramIfUnitStateIsSomethingLikeRunning) Then
             If Not AnwGeraeteConnection.istAnlagenStatusAufEndeOderResetPruefen(m_anlage_nr) Then
-                Dim sprach_z As DORDANOR_Sprachzugriff = DORDANOR_Sprachzugriff.getInstance()
-                MessageBox.Show(sprach_z.translateText(4662, AnwDORDANORRegistry.Sprachkuerzel, "Der Anlagenstatus erlaubt es im Moment nicht, ein Programm an die Anlage zu senden") & "!", sprach_z.translateText(1705, AnwDORDANORRegistry.Sprachkuerzel, "Es ist ein unerwarteter Fehler aufgetreten"), MessageBoxButtons.OK, MessageBoxIcon.Error)
+                Dim sprach_z As ECS_Sprachzugriff = ECS_Sprachzugriff.getInstance()
+                MessageBox.Show(sprach_z.translateText(4662, AnwECSRegistry.Sprachkuerzel, "Der Anlagenstatus erlaubt es im Moment nicht, ein Programm an die Anlage zu senden") & "!", sprach_z.translateText(1705, AnwECSRegistry.Sprachkuerzel, "Es ist ein unerwarteter Fehler aufgetreten"), MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Exit Sub
             End If
         End If
@@ -516,15 +516,15 @@ Public Class frmMain : Inherits DevComponents.DotNetBar.Office2007RibbonForm
         ' m_fernbedienung_sperren starts as True, so the registry close request is honoured only
         ' after something has released the lock.
         If Not m_fernbedienung_sperren Then
-            Dim sprach_z As DORDANOR_Sprachzugriff = DORDANOR_Sprachzugriff.getInstance()
+            Dim sprach_z As ECS_Sprachzugriff = ECS_Sprachzugriff.getInstance()
 
 
             Try
-                If AnwDORDANORRegistry.BetriebsprogrammAendernSchliessen Then
+                If AnwECSRegistry.BetriebsprogrammAendernSchliessen Then
                     Diagnostics.Debug.WriteLine("--- BetriebsprogrammAendernSchliessen --- entry")
                     ' The request is cleared before acting on it, so a later tick cannot run the
                     ' cancel path a second time.
-                    AnwDORDANORRegistry.BetriebsprogrammAendernSchliessen = False
+                    AnwECSRegistry.BetriebsprogrammAendernSchliessen = False
                     setzteAnwendungsstatus(AnwDownload.DownloadStatus.AbgebrocheneUebertragung)
                     Diagnostics.Debug.WriteLine("--- BetriebsprogrammAendernSchliessen --- after state")
                     m_keine_Nachfrage_fuer_Anwendung_schliessen = True
@@ -547,8 +547,8 @@ Public Class frmMain : Inherits DevComponents.DotNetBar.Office2007RibbonForm
             Try
 
                 ' Only logs. Both conditions are evaluated because And does not short-circuit.
-                If Not AnwDORDANORRegistry.AnlagenNrFuerBetriebsprogrammAnlagenbedienungsFernsteuerung = 0 And Not AnwDORDANORRegistry.AnlagenNameFuerBetriebsprogrammAnlagenbedienungsFernsteuerung = "" Then
-                    Diagnostics.Debug.WriteLine("tim_fernbedienung_Tick: NICHT FREIGEGEBEN!!! " & AnwDORDANORRegistry.AnlagenNrFuerBetriebsprogrammAnlagenbedienungsFernsteuerung & ", " & AnwDORDANORRegistry.AnlagenNameFuerBetriebsprogrammAnlagenbedienungsFernsteuerung)
+                If Not AnwECSRegistry.AnlagenNrFuerBetriebsprogrammAnlagenbedienungsFernsteuerung = 0 And Not AnwECSRegistry.AnlagenNameFuerBetriebsprogrammAnlagenbedienungsFernsteuerung = "" Then
+                    Diagnostics.Debug.WriteLine("tim_fernbedienung_Tick: NICHT FREIGEGEBEN!!! " & AnwECSRegistry.AnlagenNrFuerBetriebsprogrammAnlagenbedienungsFernsteuerung & ", " & AnwECSRegistry.AnlagenNameFuerBetriebsprogrammAnlagenbedienungsFernsteuerung)
                 End If
             Catch ex As Exception
                 Se.Monitor.Write(ex)
@@ -567,8 +567,8 @@ Public Class frmMain : Inherits DevComponents.DotNetBar.Office2007RibbonForm
 
 
     Private Sub pag4_download_BeforePageDisplayed(ByVal sender As Object, ByVal e As DevComponents.DotNetBar.WizardCancelPageChangeEventArgs) Handles pag4_download.BeforePageDisplayed
-        Dim sprach_z As DORDANOR_Sprachzugriff = DORDANOR_Sprachzugriff.getInstance()
-        fg_status_download.addResultRow(True, sprach_z.translateText(636, AnwDORDANORRegistry.Sprachkuerzel, "Mit der Taste 'Download starten' wird das Rezept ins Gerät gesendet") & ".")
+        Dim sprach_z As ECS_Sprachzugriff = ECS_Sprachzugriff.getInstance()
+        fg_status_download.addResultRow(True, sprach_z.translateText(636, AnwECSRegistry.Sprachkuerzel, "Mit der Taste 'Download starten' wird das Rezept ins Gerät gesendet") & ".")
     End Sub
 
     Private Sub tim_leseberechtigung_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles tim_leseberechtigung.Tick
@@ -620,16 +620,16 @@ Public Class frmMain : Inherits DevComponents.DotNetBar.Office2007RibbonForm
     ''' </summary>
     Private Function pruefeObAlleNotwendigenFilesExistierenUndBereiteSchliessenDerAnwendungVor() As Boolean
 
-        Dim sprach_z As DORDANOR_Sprachzugriff = DORDANOR_Sprachzugriff.getInstance
+        Dim sprach_z As ECS_Sprachzugriff = ECS_Sprachzugriff.getInstance
 
         If Not AnwDownload.istDownloadCMDExeVorhanden() Then
-            MessageBox.Show(sprach_z.translateText(4661, AnwDORDANORRegistry.Sprachkuerzel, "Die folgende Datei konnte nicht gefunden werden") & ": " & AnwDORDANORRegistry.DORDANOR_RecipeDownloadCMDDateiname, sprach_z.translateText(1705, AnwDORDANORRegistry.Sprachkuerzel, "Es ist ein unerwarteter Fehler aufgetreten"), MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MessageBox.Show(sprach_z.translateText(4661, AnwECSRegistry.Sprachkuerzel, "Die folgende Datei konnte nicht gefunden werden") & ": " & AnwECSRegistry.ECS_RecipeDownloadCMDDateiname, sprach_z.translateText(1705, AnwECSRegistry.Sprachkuerzel, "Es ist ein unerwarteter Fehler aufgetreten"), MessageBoxButtons.OK, MessageBoxIcon.Error)
             m_keine_Nachfrage_fuer_Anwendung_schliessen = True
             wiz_betriebprogramm_CancelButtonClick(Nothing, Nothing)
             Return False
         End If
         If Not AnwDownload.istEmptyRecipeMDBVorhanden() Then
-            MessageBox.Show(sprach_z.translateText(4661, AnwDORDANORRegistry.Sprachkuerzel, "Die folgende Datei konnte nicht gefunden werden") & ": " & AnwDORDANORRegistry.DORDANOREmptyRecipeMDBDateiiname, sprach_z.translateText(1705, AnwDORDANORRegistry.Sprachkuerzel, "Es ist ein unerwarteter Fehler aufgetreten"), MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MessageBox.Show(sprach_z.translateText(4661, AnwECSRegistry.Sprachkuerzel, "Die folgende Datei konnte nicht gefunden werden") & ": " & AnwECSRegistry.ECSEmptyRecipeMDBDateiiname, sprach_z.translateText(1705, AnwECSRegistry.Sprachkuerzel, "Es ist ein unerwarteter Fehler aufgetreten"), MessageBoxButtons.OK, MessageBoxIcon.Error)
             m_keine_Nachfrage_fuer_Anwendung_schliessen = True
             wiz_betriebprogramm_CancelButtonClick(Nothing, Nothing)
             Return False
