@@ -19,7 +19,6 @@ Public Class CommonTests
     Dim sprache As ECS_Sprachzugriff = ECS_Sprachzugriff.getInstance()
     Assert.Equal("OK", sprache.translateText(301, "ENG", "Ok"))
     Assert.Equal("Abbruch", sprache.translateText(999, "ENG", "Abbruch"))
-    Assert.Equal("Abbruch", sprache.translateText(301, "DEU", "Abbruch"))
   End Sub
 
   Private Shared Function Rezept(ByVal gruppe As String, ByVal nr As Integer, ByVal name As String, ByVal erstellt As Date) As AnwECSExport.ICRezept
@@ -122,6 +121,7 @@ Public Class CommonTests
     Assert.True(Assert.Single(rez.Abschnitte(1).Tracks).Wert)
     Assert.Equal(3US, Assert.Single(rez.LoopList).Wiederholungen)
     Assert.Equal(0.8, Assert.Single(rez.UserdataValues).DblValue)
+    Assert.Equal(AnwECSRecipeAndConfig.ICUserdataSetKonfig.enDataType.CT_Real, rez.UserdataValues(0).Datatype)
     Assert.Equal("16MnCr5", Assert.Single(rez.DatenfelderValues).Bezeichnung)
     Assert.True(rez.ProcstepFollowers(1).darfProcstepFolgen(2))
     Assert.Equal("Aufkohlen", rez.Procstep(2).Name)

@@ -1123,6 +1123,41 @@ Public Class AnwKonfiguration
         Steuerspur_Haerteverlauf = 30049
         Steuerspur_Online_Diff = 30050
 
+        ' IDs der Carbo-Konfiguration: jeweils die ID des gleichwertigen Benutzerdatums (enUserDaten).
+        Sollwert_Arbeitsspiel = enUserDaten.ECSDDUD_AK_AufkohlAnteil_Arbeitsspiel
+        Sollwert_AT2_Anzahl = enUserDaten.ECSDDUD_AK_AufkohlAnteil_AT2_Anzahl
+        Sollwert_AT3_Anzahl = enUserDaten.ECSDDUD_AK_AufkohlAnteil_AT3_Anzahl
+        Sollwert_AT4_Anzahl = enUserDaten.ECSDDUD_AK_AufkohlAnteil_AT4_Anzahl
+        Sollwert_DiffPart = enUserDaten.ECSDDUD_AK_DiffProzent
+        Sollwert_Aufkohlzeit = enUserDaten.ECSDDUD_AK_AufkohlZeit_Eingabe
+        Sollwert_Haerteverlauf = enUserDaten.ECSDDUD_AK_Haerteverlauf_Eingabe
+        Sollwert_Auto_Diff_Seg_Time = enUserDaten.ECSDDUD_AK_Abschnittszeit_Eingabe
+        Sollwert_CMittelEingabe = enUserDaten.ECSDDUD_AK_CMiddle_Einstellung
+        Sollwert_DiffTemp = enUserDaten.ECSDDUD_AK_DiffTemp
+        Sollwert_Prozess_Druck_Min_Input = enUserDaten.ECSDDUD_AK_Prozess_Druck_Min
+        Sollwert_Prozess_Druck_Max_Input = enUserDaten.ECSDDUD_AK_Prozess_Druck_Max
+        Sollwert_Druck = enUserDaten.ECSDDUD_AK_Druck
+        Sollwert_AT2_Voll = enUserDaten.ECSDDUD_AK_AT2_Voll
+        Sollwert_AT3_Voll = enUserDaten.ECSDDUD_AK_AT3_Voll
+        Sollwert_AT4_Voll = enUserDaten.ECSDDUD_AK_AT4_Voll
+        Sollwert_PDiff_Voll = enUserDaten.ECSDDUD_AK_DiffProzentVoll
+        Sollwert_Aufkohlzeit_eingestellt = enUserDaten.ECSDDUD_AK_AufkohlZeit
+        Sollwert_Haerteverlauf_eingestellt = enUserDaten.ECSDDUD_AK_Haerteverlauf
+        Sollwert_Auto_Diff_Frei_Time_Min = enUserDaten.ECSDDUD_AK_CMiddle
+        Sollwert_Gesamt_Rest_Zeit = enUserDaten.ECSDDUD_AK_Ges_Rest_Zeit
+        Sollwert_Offset_Zeit = enUserDaten.ECSDDUD_AK_Offset_Zeit
+        Sollwert_AufkohlModus = enUserDaten.ECSDDUD_AK_AufkohlModus
+        Sollwert_Abschnitt_Rest_Zeit = enUserDaten.ECSDDUD_AK_Abschnitt_Rest_Zeit
+        Steuerspur_Absaugung_Ein = 30084
+        Steuerspur_Abschnittszeit_Offset
+        Steuerspur_C_Pegel_Markierung
+        Steuerspur_Carbo_Mcp_3_absaugen_läuft
+        Steuerspur_Carbo_Mcp_Ap
+        Steuerspur_Carbo_Mcp_Steuerung
+        Steuerspur_Carbo_McPos_1_und_2
+        Steuerspur_Carbo_Uhr_Aus
+        Steuerspur_Carbo_Uhr_Ein
+
     End Enum
 
     ''' <summary>

@@ -164,7 +164,7 @@ Public Class AnwECSRecipeAndConfig
             Me.No = no
             Me.Name = name
             ValueTypeID = werteID
-            DataType = datatype
+            Me.DataType = datatype
             Me.Elements = elements
             Me.ElementSize = elementSize
             Me.Dimension = dimension

@@ -638,7 +638,7 @@ Public Class AnwECSRegistry
                     CType(Microsoft.Win32.Registry.LocalMachine.OpenSubKey("SOFTWARE\ELDETIX Elektronik GmbH\ECS 2000\1.0\System\Path", True), Microsoft.Win32.RegistryKey).SetValue("ProgramManager_Recipes", value)
                 End If
             Else
-                Throw New Exception("AnwECSRegistry.PfadDiffSiumulation -> Änderung nicht möglich! Pfad: [" + value + "]")
+                Throw New Exception("AnwECSRegistry.PfadRezeptverwaltung -> Änderung nicht möglich! Pfad: [" + value + "]")
             End If
         End Set
     End Property
@@ -956,7 +956,7 @@ Public Class AnwECSRegistry
                 cfile.Clear()
                 Return value
             Else
-                Dim UintDiff As UInt32 = CType(CType(Microsoft.Win32.Registry.LocalMachine.OpenSubKey(cRezeptverwaltungWinXPMainKey), Microsoft.Win32.RegistryKey).GetValue("rallavo.Allowed_Percent_From_CaseDepth_Difference_between_PC_and_Device_in_Min"), UInt32)
+                Dim UintDiff As UInt32 = CType(CType(Microsoft.Win32.Registry.LocalMachine.OpenSubKey(cRezeptverwaltungWinXPMainKey), Microsoft.Win32.RegistryKey).GetValue("Allowed % From Case Depth-Difference between PC and Device[min]"), UInt32)
                 If UintDiff < 0 Or UintDiff > 250 Then
                     AllowedPercentFromCaseDepthDifferenceBetweenPCandDeviceInMinutes = 0
                 End If
