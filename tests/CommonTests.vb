@@ -6,13 +6,9 @@ Imports Xunit
 ' 006 ProgramManagerCommon: texts, recipe store, settings, ranges, encryption, unit configuration
 ' and ECS 2000 recipes, on the sample plant of the ECS 2000 host set-up.
 Public Class CommonTests
-  Private Shared s_bInstalled As Boolean
 
   Public Sub New()
-    SyncLock GetType(CommonTests)
-      If Not s_bInstalled Then EcsHost.HostSetup.Install(EcsHost.HostSetup.DefaultBaseFolder)
-      s_bInstalled = True
-    End SyncLock
+    SampleHost.Install()
   End Sub
 
   <Fact> Public Sub TextIsLookedUpInTheLanguageDatabaseOrFallsBack()

@@ -5,14 +5,10 @@ Imports Xunit
 ' The Jet databases through the OleDb stand-in, the ECS 2000 host set-up (sample plant), 015
 ' MdbAccess and 010 OPCConnectionKeeper.
 Public Class DatabaseTests
-  Private Shared s_bInstalled As Boolean
   Private ReadOnly m_sSystem As String
 
   Public Sub New()
-    SyncLock GetType(DatabaseTests)
-      If Not s_bInstalled Then EcsHost.HostSetup.Install(EcsHost.HostSetup.DefaultBaseFolder)
-      s_bInstalled = True
-    End SyncLock
+    SampleHost.Install()
     m_sSystem = Path.Combine(EcsHost.HostSetup.DefaultBaseFolder, "System")
   End Sub
 
