@@ -34,7 +34,8 @@ Partial Public Class AnwFertigungsschritt
     ''' Erzeugt ein neues Objekt
     ''' </summary>
     Public Sub New()
-        resetToInit()
+        _standorte.Clear()
+        _teilrezepte.Clear()
     End Sub
 
     ''' <summary>
@@ -52,7 +53,8 @@ Partial Public Class AnwFertigungsschritt
     Public Sub Clone(ByVal fs As AnwFertigungsschritt)
         ' resetToInit gives a fresh random ID, which the next line replaces with the source
         ' ID. It also clears both user names, which are not copied afterwards.
-        resetToInit()
+        _standorte.Clear()
+        _teilrezepte.Clear()
 
         _id = fs.ID
         _no = fs.Nr
@@ -181,6 +183,33 @@ Partial Public Class AnwFertigungsschritt
         _xml_doc.Load(p_dateiname_inkl_pfad)
 
         loadFromXML(_xml_doc, p_dateiname_inkl_pfad)
+    End Sub
+
+    ''' <summary>
+    ''' Reads the production step that saveToXML wrote. A wrong checksum or a missing element throws.
+    ''' </summary>
+    Private Sub loadFromXML(ByVal p_xml_doc As System.Xml.XmlDocument, ByVal p_dateiname_inkl_pfad As String)
+        If Not ProgramManagerCommon.XMLCrc.Crc(p_xml_doc.DocumentElement) Then Throw New System.Exception("Crc error: " & p_dateiname_inkl_pfad)
+        Dim ar As System.Xml.XmlElement = CType(p_xml_doc.DocumentElement.SelectSingleNode("AssembledRecipe"), System.Xml.XmlElement)
+        _standorte.Clear()
+        _teilrezepte.Clear()
+        _id = New Guid(ar.GetAttribute("ID"))
+        _no = CType(ar.GetAttribute("No"), UInt32)
+        _bezeichnung = ar.GetAttribute("Name")
+        _windows_user = ar.GetAttribute("WinUser")
+        _ecs_user = ar.GetAttribute("ECSUser")
+        _erstellt = Date.Parse(ar.GetAttribute("Created"))
+        _geaendert = Date.Parse(ar.GetAttribute("Modified"))
+        _anlagengruppe = ar.GetAttribute("RecipeGroup")
+        _versuchsrezept = CBool(ar.GetAttribute("Experimental"))
+        For Each loc As System.Xml.XmlElement In ar.SelectNodes("Locations/Location")
+            _standorte.Add(New Guid(loc.GetAttribute("ID")))
+        Next
+        For Each part As System.Xml.XmlElement In ar.SelectNodes("Parts/Part")
+            _teilrezepte.Add(New ICTeilrezept(New Guid(part.GetAttribute("ID")), part.GetAttribute("Filename")))
+            If part.GetAttribute("Init") = "True" Then _rezept_fuer_initabschnitt = New Guid(part.GetAttribute("ID"))
+            If part.GetAttribute("Userdata") = "True" Then _rezept_fuer_userdaten = New Guid(part.GetAttribute("ID"))
+        Next
     End Sub
 
     Public ReadOnly Property XMLDoc() As System.Xml.XmlDocument

@@ -1,6 +1,6 @@
 Imports BralaRen.ProgramManager.ProgramManagerCommon
 Imports BralaRen.ProgramManager.ProgramManagerCommon.AnwECSRecipeAndConfig
-Imports Se
+Imports Monitor = Se.Monitor
 
 Public Class AnwKonfiguration
 

@@ -16,8 +16,6 @@ Imports Se.Monitor
 
 Partial Public Class AnwRezept
 
-    Private _konfig As XMLConfig
-    Private _rezept As ICRezept
 
      ''' <summary>
      ''' Returns Nothing on every failure, with fehler set to the reason. fehler is only OK when a

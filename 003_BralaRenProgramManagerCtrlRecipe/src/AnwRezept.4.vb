@@ -81,7 +81,7 @@ Partial Public Class AnwRezept
 
                 'wenn man eine ZoneTempererung besitzt, so ist das Zeitglied entbehrlich und es wird als Abschnittszeit das voreingestellte Sollwertintervall verwendet.
                 'analog hierzu: wenn segcalczeitact auf False steht, so ist damit noch lange nicht gesagt, dass die Zeit bereits als Ziel erreicht gilt.
-                If (segcalczeitact = False And autodiffact = False And _konfig.Proctep(_rezept.Segmente.Item(segno).VerfahrensschrittNo).WerteID = BralaRen.ProgramManager.ProgramManagerCommon.AnwKonfiguration.enProcessStepWerteID.None) Then
+                If (segcalczeitact = False And autodiffact = False And _konfig.Proctep(_rezept.Segmente.Item(segno).VerfahrensschrittNo).WerteID = AnwKonfiguration.enProcessStepWerteID.None) Then
                     segcalczeitact = True
                 End If
 
@@ -99,7 +99,7 @@ Partial Public Class AnwRezept
                                                                                                           _rezept.Segmente.Item(segno).Steuerspur(_konfig.SteuerspurNoByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Steuerspur_Rand_C)), _
                                                                                                           _rezept.Segmente.Item(segno).Steuerspur(_konfig.SteuerspurNoByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Steuerspur_Russgrenze)), _
                                                                                                           autodiffact, segcalczeitact, parameter_alt_berechnet, _
-                                                                                                          _konfig.Proctep(_rezept.Segmente.Item(segno).VerfahrensschrittNo).WerteID = BralaRen.ProgramManager.ProgramManagerCommon.AnwKonfiguration.enProcessStepWerteID.None)
+                                                                                                          _konfig.Proctep(_rezept.Segmente.Item(segno).VerfahrensschrittNo).WerteID = AnwKonfiguration.enProcessStepWerteID.None)
 
                 ' Any result other than Ok aborts the whole update. No segment time has been
                 ' written yet at this point, so the recipe stays unchanged.

@@ -290,7 +290,7 @@ Partial Public Class AnwRezept
     End Function
 
     'Erstellt den zentral festgelegten XMLString aus diesem ECSRezept
-    Public Function createXMLRecipe(p_type As ValueAdaptation.AnwKonfiguration.enRezeptTyp, p_konfig As XMLConfig) As XmlDocument
+    Public Function createXMLRecipe(p_type As AnwKonfiguration.enRezeptTyp, p_konfig As XMLConfig) As XmlDocument
 
       Dim xml_segments As List(Of ICDepreciatedSegment) = SegmenteDepriciated
 
@@ -368,7 +368,7 @@ Partial Public Class AnwRezept
         ' The value is formatted with the configured display format, then parsed back with the
         ' current culture and written with the invariant culture. If the parse fails, d_val stays
         ' 0 and "0" is written.
-        Dim d_val_txt As String = AnwKonfiguration.korrigiereDisplayFormat(p_konfig.item(sollw.No).Format, sollw.Value)
+        Dim d_val_txt As String = AnwKonfiguration.korrigiereDisplayFormat(p_konfig(sollw.No).Format, sollw.Value)
         If d_val_txt Is Nothing Then
           Throw New Exception("Illegal value conversion!")
         End If
@@ -385,7 +385,7 @@ Partial Public Class AnwRezept
             xml_segment.AppendChild(xml_sollwert)
           End If
         Else  'erstes Segment => Nur wenn sich der Wert von der Default Konfiguration unterscheidet
-          If sollw.Value <> p_konfig.item(sollw.No).DefaultValue Then
+          If sollw.Value <> p_konfig(sollw.No).DefaultValue Then
             xml_segment.AppendChild(xml_sollwert)
           End If
         End If

@@ -2,7 +2,7 @@ Imports System.Xml
 Imports System.IO
 Imports System.Collections.Generic
 Imports BralaRen.ProgramManager.ProgramManagerCommon
-Imports Se
+Imports Monitor = Se.Monitor
 Imports BralaRen.ProgramManager.ProgramManagerCommon.AnwECSRecipeAndConfig
 
 
@@ -484,6 +484,31 @@ Partial Public Class AnwRezept
         End Try
     End Function
 
+    ''' <summary>
+    ''' Sets each locked set value of the assembled recipe as the configuration wants it: the default in the
+    ''' first segment, the previous segment's value after it (the rules of istRezeptGueltigBezueglichDerKonfig).
+    ''' </summary>
+    Private Function korriegiereSollwertuebernahme() As Boolean
+        Try
+            For seg_no As Integer = 0 To _rezept.Segmente.Count - 1
+                Dim abschnitt As ICRezept.ICSegment = _rezept.Segment(seg_no)
+                For Each sollwert As HlpDoubleInfo In abschnitt.Sollwerte
+                    If sollwert.Index >= 1 AndAlso Not _konfig.Proctep(abschnitt.VerfahrensschrittNo).SollwertFree(CShort(sollwert.Index)) Then
+                        If seg_no = 0 Then
+                            Me(seg_no, sollwert.Index) = _konfig.Sollwerte(sollwert.Index).DefaultValue
+                        Else
+                            Me(seg_no, sollwert.Index) = Me(seg_no - 1, sollwert.Index)
+                        End If
+                    End If
+                Next
+            Next
+            Return True
+        Catch ex As Exception
+            Monitor.Write(ex)
+            Return False
+        End Try
+    End Function
+
 #End Region
 
 
@@ -613,12 +638,12 @@ Partial Public Class AnwRezept
         For Each si_sw In krp_seg.Sollwerte
             ' Setpoint and control track indices in the recipe are 1-based, while the setters take
             ' 0-based slots: Index 1 goes to slot 0.
-            abs_kopf.set_Sollwert(si_sw.Index - 1, si_sw.Wert)
+            abs_kopf.Sollwert(si_sw.Index - 1) = si_sw.Wert
         Next
 
         Dim si_st As HlpIntBooleanInfo
         For Each si_st In krp_seg.Steuerpuren
-            abs_kopf.set_Steuerspur(si_st.Index - 1, si_st.Wert)
+            abs_kopf.Steuerspur(si_st.Index - 1) = si_st.Wert
         Next
 
         ' Extra setpoint input numbers are added only for carburizing programs or configs with TMS

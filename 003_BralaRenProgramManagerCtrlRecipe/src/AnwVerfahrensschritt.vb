@@ -1,4 +1,4 @@
-Imports Se
+Imports Monitor = Se.Monitor
 Imports BralaRen.ProgramManager.ProgramManagerCommon
 Imports System.Windows.Forms
 Imports System.Drawing
@@ -31,6 +31,7 @@ Public Class AnwVerfahrensschritt
         ''' </summary>
         undefiniert = 0
         Abschnittszeit = 1
+        Abschnittszeit_Aufkohlen = Abschnittszeit
         Abschnittszeit_mit_Sekunden = 2
         Gradient = 5
         Gradient_oder_Abschnittszeit = 6

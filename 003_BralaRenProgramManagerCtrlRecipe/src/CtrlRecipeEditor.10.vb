@@ -1,6 +1,6 @@
 Imports System.ComponentModel
 Imports C1.Win.C1FlexGrid
-Imports Se
+Imports Monitor = Se.Monitor
 
 Imports BralaRen.ProgramManager.ProgramManagerCommon
 Imports BralaRen.ProgramManager.Diffusion

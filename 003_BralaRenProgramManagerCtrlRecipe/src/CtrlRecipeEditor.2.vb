@@ -3,7 +3,7 @@ Imports Steema.TeeChart.Styles
 Imports BralaRen.ProgramManager.ProgramManagerCommon
 Imports BralaRen.ProgramManager.Diffusion
 Imports System.Data.OleDb
-Imports Se
+Imports Monitor = Se.Monitor
 Imports C1.Win.C1Input
 Imports ECS2000.Config
 
@@ -12,6 +12,10 @@ Partial Public Class CtrlRecipeEditor
 
 #Region "Members"
 
+    ''' <summary>
+    ''' The status decides what the actions do. Deleting needs RezeptEditiert or RezeptGeladen,
+    ''' copying refuses RezeptEditiert, and saving treats NeuesRezept separately.
+    ''' </summary>
     Private m_aktueller_Status As AnwECSRegistry.enAnwStatus
 
     Public ReadOnly Property AktuellerAnwStatus() As AnwECSRegistry.enAnwStatus
@@ -371,6 +375,9 @@ Partial Public Class CtrlRecipeEditor
 #Region "Diffusions-Simulation Live(!)-Vorlage zum Kopieren 1"
 
 
+    ''' <summary>
+    ''' This is filled when saving and passed on unchanged when copying.
+    ''' </summary>
     Private m_datafield_values As New List(Of HlpIntInfo)
 
     ''' <summary>

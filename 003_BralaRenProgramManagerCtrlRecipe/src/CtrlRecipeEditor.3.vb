@@ -233,7 +233,7 @@ Partial Public Class CtrlRecipeEditor
             ' Returns False when the optimisation check fails and reports why in enFehler;
             ' iAktTimer is filled for the error text. enFehler starts as Fehler_unbekannt, so
             ' a failure that leaves it unset shows the unknown-error text.
-            If (Diffusion.HlpRezeptEditor.checkeNachDiffOptimierungSowieAbschnittszeitenGleichNullUndRufeDieseAufWennNoetig(Me.fg_programm, Me.m_Prozess, Me.m_recipe, Me.fg_kopfdaten, Me.fg_werkstoff, _
+            If (HlpRezeptEditor.checkeNachDiffOptimierungSowieAbschnittszeitenGleichNullUndRufeDieseAufWennNoetig(Me.fg_programm, Me.m_Prozess, Me.m_recipe, Me.fg_kopfdaten, Me.fg_werkstoff, _
                                                                                                Me.m_Werkstoff, Me.m_Werkstueck, Me.m_Diff, enFehler, Me, False, Me.cb_legierungsfaktor_auto.Checked, Me.cb_carbidgrenze_auto.Checked, Me.m_ECS_Sprachkuerzel, Nothing, iAktTimer)) Then
 
                 ' Read before reset_Diffberechnung, which stops the timer and rebuilds the
@@ -289,7 +289,7 @@ Partial Public Class CtrlRecipeEditor
             Dim enFehler As HlpRezeptEditor.enOptimierungsCheckFehlermeldung = HlpRezeptEditor.enOptimierungsCheckFehlermeldung.Fehler_unbekannt
             Dim iAktTimer As UInteger = 0
 
-            If (Diffusion.HlpRezeptEditor.checkeNachDiffOptimierungSowieAbschnittszeitenGleichNullUndRufeDieseAufWennNoetig(Me.fg_programm, Me.m_Prozess, Me.m_recipe, Me.fg_kopfdaten, Me.fg_werkstoff, _
+            If (HlpRezeptEditor.checkeNachDiffOptimierungSowieAbschnittszeitenGleichNullUndRufeDieseAufWennNoetig(Me.fg_programm, Me.m_Prozess, Me.m_recipe, Me.fg_kopfdaten, Me.fg_werkstoff, _
                                                                                                Me.m_Werkstoff, Me.m_Werkstueck, Me.m_Diff, enFehler, Me, False, Me.cb_legierungsfaktor_auto.Checked, Me.cb_carbidgrenze_auto.Checked, Me.m_ECS_Sprachkuerzel, Nothing, iAktTimer)) Then
 
                 ' Read before reset_Diffberechnung, so the step forward counts from the

@@ -4,7 +4,7 @@ Option Explicit On
 Imports BralaRen.ProgramManager.ProgramManagerCommon
 Imports BralaRen.ProgramManager.Diffusion
 Imports ECS2000.Config
-Imports Se
+Imports Monitor = Se.Monitor
 
 Partial Public Class CtrlRecipeEditor
     Inherits System.Windows.Forms.UserControl

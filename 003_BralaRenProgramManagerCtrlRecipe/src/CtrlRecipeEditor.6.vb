@@ -1,6 +1,6 @@
 Option Strict On
 
-Imports Se
+Imports Monitor = Se.Monitor
 Imports System.Xml
 Imports System.Xml.Serialization
 Imports System.IO
@@ -152,7 +152,7 @@ Partial Public Class CtrlRecipeEditor
                 m_recipe.CPA_ID = Guid.Empty
 
                 gp_datenfelder.init(m_recipe.KonfigDeprecatedDontUseIt.DatafieldKonfigs)
-                v_loaded = gp_datenfelder.initDatafieldValuesWithDefault(m_datafield_values)
+                gp_datenfelder.initDatafieldValuesWithDefault(m_datafield_values)
                 gp_datenfelder.setDatafieldValues(m_datafield_values)
 
                 'User-Data-Grid

@@ -2,51 +2,11 @@
 
 Imports BralaRen.ProgramManager.ProgramManagerCommon
 Imports BralaRen.ProgramManager.Diffusion
-Imports Se
+Imports Monitor = Se.Monitor
 
 Partial Public Class CtrlRecipeEditor
     Inherits System.Windows.Forms.UserControl
 
-    Friend WithEvents tb_ofengruppe As TextBox
-
-#Region "Member und Properties"
-
-    Friend WithEvents tb_rezept_bemerkung As System.Windows.Forms.TextBox
-    Friend WithEvents tb_rezept_veraendert As System.Windows.Forms.TextBox
-    Friend WithEvents tb_rezept_erzeugt As System.Windows.Forms.TextBox
-    Friend WithEvents tb_rezept_dateiname As System.Windows.Forms.TextBox
-    Friend WithEvents tb_rezept_no As System.Windows.Forms.TextBox
-    Friend WithEvents tb_rezeptbezeichnung As System.Windows.Forms.TextBox
-    Friend WithEvents fg_kopfdaten As FGBerechnungsdatenFlexGrid
-    Friend WithEvents fg_werkstoff As FGWerkstoffFlexGrid
-    Friend WithEvents fg_programm As ProgrammFlexGrid
-    Friend WithEvents cb_legierungsfaktor_auto As System.Windows.Forms.CheckBox
-    Friend WithEvents cb_carbidgrenze_auto As System.Windows.Forms.CheckBox
-    Friend WithEvents gp_datenfelder As myGrpDatenfelder
-    Friend WithEvents fg_Userdaten As FGUserdaten
-#End Region
-
-#Region "Member"
-
-    Dim m_offline_simulationsmodus As Boolean
-    ''' <summary>
-    ''' The status decides what the actions do. Deleting needs RezeptEditiert or RezeptGeladen,
-    ''' copying refuses RezeptEditiert, and saving treats NeuesRezept separately.
-    ''' </summary>
-    Friend m_aktueller_Status As AnwECSRegistry.enAnwStatus
-    Dim m_ECS_Sprachkuerzel As String 'Sprache EN, DE, FR ...
-    Friend m_ECS_Export As AnwECSExport
-    Private m_Diff As SEDiffusion
-    Private m_Werkstueck As SEWerkstueck
-    Private m_Werkstoff As SEWerkstoff
-    Private m_Prozess As SEProzess
-    Private m_recipe As AnwRezept
-    ''' <summary>
-    ''' This is filled when saving and passed on unchanged when copying.
-    ''' </summary>
-    Private m_datafield_values As List(Of HlpIntInfo)
-
-#End Region
 
 #Region "Rezeptverwaltung"
 

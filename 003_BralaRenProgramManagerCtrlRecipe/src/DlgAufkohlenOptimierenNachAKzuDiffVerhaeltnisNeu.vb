@@ -141,8 +141,8 @@ Public Class DlgAufkohlenOptimierenNachAKzuDiffVerhaeltnisNeu
             ' The target share is shown as it is, but the optimised value is multiplied by 100,
             ' e.g. 0.352 becomes 35.2 at one decimal place. Both use the decimal places set for
             ' the carburising-share setpoint.
-            Me.fg_result.Rows(1)(1) = Math.Round(CDbl(Me.m_ziel_sollwert), CInt(m_recipe.Konfiguration.getSollwertByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Sollwert_Aufkohlanteil).Nachkommastellen))
-            Me.fg_result.Rows(1)(2) = Math.Round(CDbl(100 * Me.m_ziel_istwert), CInt(m_recipe.Konfiguration.getSollwertByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Sollwert_Aufkohlanteil).Nachkommastellen))
+            Me.fg_result.Rows(1)(1) = Math.Round(CDbl(Me.m_ziel_sollwert), CInt(m_recipe.KonfigDeprecatedDontUseIt.SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Sollwert_Aufkohlanteil).Nachkommastellen))
+            Me.fg_result.Rows(1)(2) = Math.Round(CDbl(100 * Me.m_ziel_istwert), CInt(m_recipe.KonfigDeprecatedDontUseIt.SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Sollwert_Aufkohlanteil).Nachkommastellen))
         End If
 
     End Sub

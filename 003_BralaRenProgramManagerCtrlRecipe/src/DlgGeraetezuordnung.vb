@@ -39,7 +39,7 @@ Public Class DlgGeraetezuordnung
             lv_gruppen.Items.Add(gruppe.Bezeichnung)
         Next
 
-        Dim ecs_sprachzugriff = ECS_Sprachzugriff.getInstance()
+        Dim ecs_sprachzugriff = ProgramManagerCommon.ECS_Sprachzugriff.getInstance()
         If lv_gruppen.Items.Count <= 0 Then
             MessageBox.Show(ecs_sprachzugriff.translateText(3729, m_ecs_sprachkuerzel, "Gerätezuordnung ändern"), ecs_sprachzugriff.translateText(1705, m_ecs_sprachkuerzel, "Es ist ein unerwarteter Fehler aufgetreten"), MessageBoxButtons.OK, MessageBoxIcon.Error)
             Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
@@ -51,7 +51,7 @@ Public Class DlgGeraetezuordnung
     End Sub
 
     Private Sub DlgGeraetezuordnung_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim ecs_sprachzugriff = ECS_Sprachzugriff.getInstance()
+        Dim ecs_sprachzugriff = ProgramManagerCommon.ECS_Sprachzugriff.getInstance()
 
         Me.Text = ecs_sprachzugriff.translateText(3729, m_ecs_sprachkuerzel, "Gerätezuordnung ändern")
         lb_geraetezuordnung.Text = ecs_sprachzugriff.translateText(3730, m_ecs_sprachkuerzel, "Neue Gerätezuordnung")
@@ -77,7 +77,7 @@ Public Class DlgGeraetezuordnung
     End Property
 
     Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.Click
-        Dim ecs_sprachzugriff = ECS_Sprachzugriff.getInstance()
+        Dim ecs_sprachzugriff = ProgramManagerCommon.ECS_Sprachzugriff.getInstance()
 
         ' The "?" is appended outside the translation, so the translated texts carry no end mark.
         If MessageBox.Show(ecs_sprachzugriff.translateText(3731, m_ecs_sprachkuerzel, "Sind Sie sicher, dass Sie die Gerätezuordnung ändern wollen") & "?", ecs_sprachzugriff.translateText(3715, m_ecs_sprachkuerzel, "Gerätezuordnung"), MessageBoxButtons.YesNo, MessageBoxIcon.Question) = System.Windows.Forms.DialogResult.Yes Then

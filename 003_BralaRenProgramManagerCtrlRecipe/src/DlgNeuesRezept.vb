@@ -22,7 +22,7 @@ Public Class DlgNeuesRezept
         cob_gruppen.Items.Clear()
         Dim bOK As Boolean = True
 
-        For Each hlp In ecs_export.get_OfengruppenListe(True)
+        For Each hlp In ecs_export.OfengruppenListe(True)
             ' Entries without a reference furnace are never offered.
             If hlp.Index <> AnwECSExport.ohneReferenzofenID Then
                 ' When carburizing is locked for this release and simulation is off, every group

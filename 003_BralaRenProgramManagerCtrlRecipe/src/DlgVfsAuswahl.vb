@@ -1,6 +1,6 @@
 Imports BralaRen.ProgramManager.ProgramManagerCommon
 Imports BralaRen.ProgramManager.ProgramManagerCommon.AnwECSRecipeAndConfig
-Imports BralaRen.ProgramManager.ProgramManagerCommon.AnwKonfiguration
+Imports BralaRen.ProgramManager.CtrlRecipeEditor.AnwKonfiguration
 
 Public Class DlgVfsAuswahl
     Private m_recipe As AnwRezept

@@ -42,7 +42,7 @@ Public Class DlgVfsGradient
                               ProgramManagerCommon.AnwECSRecipeAndConfig.getNachkommastellen(p_recipe.KonfigDeprecatedDontUseIt(m_temp_No).Format), _
                               HorizontalAlignment.Right)
 
-        Me.ii_temperatur.Increment = CInt(AnwKonfiguration.get_SollwertInkrementBySollwert(p_recipe.KonfigDeprecatedDontUseIt(m_temp_No)))
+        Me.ii_temperatur.Increment = CInt(AnwKonfiguration.SollwertInkrementBySollwert(p_recipe.KonfigDeprecatedDontUseIt(m_temp_No)))
         Me.m_before_temperatur = before_temperatur
         Me.m_last_temperatur = m_before_temperatur
         ' The field shows the start temperature rounded to a whole number. The duration is still
@@ -69,7 +69,7 @@ Public Class DlgVfsGradient
 
     Private Sub OK_Button_Click(ByVal sender As System.Object, _
                                 ByVal e As System.EventArgs) Handles OK_Button.Click
-        m_programmabschnitt.set_Sollwert(m_temp_No - 1, ii_temperatur.Value)
+        m_programmabschnitt.Sollwert(m_temp_No - 1) = ii_temperatur.Value
         ' Whole minutes times 60, made positive. Example: from 20 °C to 100 °C at 3 °C/min, 80 / 3
         ' = 26.67, rounded to 27, giving 1620 s. Math.Round rounds halves to even, so 2.5 min
         ' gives 120 s.

@@ -99,9 +99,9 @@ Public Class DlgVfsGradientenOderTemperatur
         ' Both temperature editors get the same range and decimal places from the setpoint
         ' configuration.
         ii_temperatur.init(p_recipe.KonfigDeprecatedDontUseIt(m_temp_No).LowRange, p_recipe.KonfigDeprecatedDontUseIt(m_temp_No).HighRange, AnwECSRecipeAndConfig.getNachkommastellen(p_recipe.KonfigDeprecatedDontUseIt(m_temp_No).Format), HorizontalAlignment.Right)
-        ii_temperatur.Increment = AnwKonfiguration.get_SollwertInkrementBySollwert(p_recipe.KonfigDeprecatedDontUseIt(m_temp_No))
+        ii_temperatur.Increment = AnwKonfiguration.SollwertInkrementBySollwert(p_recipe.KonfigDeprecatedDontUseIt(m_temp_No))
 
-        ii_temperatur_abschnittszeit.init(p_recipe.KonfigDeprecatedDontUseIt(m_temp_No).LowRange, p_recipe.KonfigDeprecatedDontUseIt(m_temp_No).HighRange, AnwKonfiguration.get_SollwertInkrementBySollwert(p_recipe.KonfigDeprecatedDontUseIt(m_temp_No)), AnwECSRecipeAndConfig.getNachkommastellen(p_recipe.KonfigDeprecatedDontUseIt(m_temp_No).Format))
+        ii_temperatur_abschnittszeit.init(p_recipe.KonfigDeprecatedDontUseIt(m_temp_No).LowRange, p_recipe.KonfigDeprecatedDontUseIt(m_temp_No).HighRange, AnwKonfiguration.SollwertInkrementBySollwert(p_recipe.KonfigDeprecatedDontUseIt(m_temp_No)), AnwECSRecipeAndConfig.getNachkommastellen(p_recipe.KonfigDeprecatedDontUseIt(m_temp_No).Format))
 
 
         m_before_temperatur = before_temperatur

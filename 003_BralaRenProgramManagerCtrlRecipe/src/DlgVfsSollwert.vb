@@ -29,7 +29,7 @@ Public Class DlgVfsSollwert
         ' Limits, increment and decimal places come from the step configuration for this setpoint
         ' number.
         Me.tb_sollwert.init(p_recipe.KonfigDeprecatedDontUseIt(p_sollwert_no).LowRange, p_recipe.KonfigDeprecatedDontUseIt(p_sollwert_no).HighRange, _
-                  AnwKonfiguration.get_SollwertInkrementBySollwert(p_recipe.KonfigDeprecatedDontUseIt(p_sollwert_no)), ProgramManagerCommon.AnwECSRecipeAndConfig.getNachkommastellen(displayformat))
+                  AnwKonfiguration.SollwertInkrementBySollwert(p_recipe.KonfigDeprecatedDontUseIt(p_sollwert_no)), ProgramManagerCommon.AnwECSRecipeAndConfig.getNachkommastellen(displayformat))
         Me.lb_maximum.Text = " <= " & p_recipe.KonfigDeprecatedDontUseIt(p_sollwert_no).HighRange
         Me.lb_minimum.Text = p_recipe.KonfigDeprecatedDontUseIt(p_sollwert_no).LowRange & " <= "
 
@@ -91,7 +91,7 @@ Public Class DlgVfsSollwert
     Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.Click
         If m_ist_Exponentendarstellung = False Then
             ' set_Sollwert gets a number one lower than the one used for the configuration lookup.
-            m_programmabschnitt.set_Sollwert(m_sollwert_no - 1, tb_sollwert.ValueDbl)
+            m_programmabschnitt.Sollwert(m_sollwert_no - 1) = tb_sollwert.ValueDbl
         Else
             ' Leave has already put the old value back in red. The first OK after that only clears
             ' the flag and keeps the dialog open, so a second OK stores the restored value.
@@ -102,7 +102,7 @@ Public Class DlgVfsSollwert
             Else
                 ' The text here is whatever Leave left: the normalized entry or the restored old
                 ' value.
-                m_programmabschnitt.set_Sollwert(m_sollwert_no - 1, CDbl(Me.tb_sollwert_exponent.Text))
+                m_programmabschnitt.Sollwert(m_sollwert_no - 1) = CDbl(Me.tb_sollwert_exponent.Text)
             End If
         End If
 

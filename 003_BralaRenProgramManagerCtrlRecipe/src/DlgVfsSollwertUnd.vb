@@ -104,7 +104,7 @@ Public Class DlgVfsSollwertUnd
                 ' Row 0 is the header. Column 0 holds the setpoint configuration object, and its
                 ' No is passed to set_Sollwert reduced by one, so setpoint No 3 is written at 2.
                 ' The column 2 text is converted to Double here.
-                Me.m_programmabschnitt.set_Sollwert(CType(fg_sollwerte.Cols(0).Item(Row.Index), AnwKonfiguration.ICSollwertKonfig).No - 1, CType(fg_sollwerte.Cols(2).Item(Row.Index), Double))
+                Me.m_programmabschnitt.Sollwert(CType(fg_sollwerte.Cols(0).Item(Row.Index), AnwKonfiguration.ICSollwertKonfig).No - 1) = CType(fg_sollwerte.Cols(2).Item(Row.Index), Double)
             End If
         Next
 

@@ -107,11 +107,10 @@ Public Class DlgVfsSpurOder
                 '   vorher aufgrund der Steuerspurnummer existierende ungültige Steuerspuren zurücksetzen, um hernach die aktuelle zu setzen
                 For Each item As HlpIntInfo In lbo_spuren.Items
                     ' Track numbers are passed less one, e.g. track 3 goes to position 2.
-                    m_programmabschnitt.set_Steuerspur(item.Index - 1, False)
+                    m_programmabschnitt.Steuerspur(item.Index - 1) = False
                 Next
                 '   die momentan selektierte Spur als gültig markieren
-                m_programmabschnitt.set_Steuerspur(CType(lbo_spuren.SelectedItem, HlpIntInfo).Index - 1, True)
-
+                m_programmabschnitt.Steuerspur(CType(lbo_spuren.SelectedItem, HlpIntInfo).Index - 1) = True
                 '   den "folge"-Button und das dazugehörige Element freischalten
                 Me.Tag = Me.m_next_element_zeiger(lbo_spuren.SelectedIndex).Ziel_No
             End If

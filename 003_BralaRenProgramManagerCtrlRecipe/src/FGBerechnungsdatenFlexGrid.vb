@@ -360,9 +360,9 @@ Public Class FGBerechnungsdatenFlexGrid
         Dim aw_kmap As AnwKonfiguration.enAufkohlenKonfigMapping = getAufkohlKonfigMappingByGridindex(row_index)
 
         If p_recipe.KonfigDeprecatedDontUseIt.istValueTypeIDAufkohlungsUserdate(aw_kmap) = True Then
-            Return p_recipe.KonfigDeprecatedDontUseIt.get_UserdataKonfigByWerteID(aw_kmap).HighRange
+            Return p_recipe.KonfigDeprecatedDontUseIt.UserdataKonfigByWerteID(aw_kmap).HighRange
         Else
-            Return p_recipe.KonfigDeprecatedDontUseIt.get_SollwertKonfigByWerteID(aw_kmap).HighRange
+            Return p_recipe.KonfigDeprecatedDontUseIt.SollwertKonfigByWerteID(aw_kmap).HighRange
         End If
 
     End Function
@@ -379,9 +379,9 @@ Public Class FGBerechnungsdatenFlexGrid
         Dim aw_kmap As AnwKonfiguration.enAufkohlenKonfigMapping = getAufkohlKonfigMappingByGridindex(row_index)
 
         If p_recipe.KonfigDeprecatedDontUseIt.istValueTypeIDAufkohlungsUserdate(aw_kmap) = True Then
-            Return p_recipe.KonfigDeprecatedDontUseIt.get_UserdataKonfigByWerteID(aw_kmap).LowRange
+            Return p_recipe.KonfigDeprecatedDontUseIt.UserdataKonfigByWerteID(aw_kmap).LowRange
         Else
-            Return p_recipe.KonfigDeprecatedDontUseIt.get_SollwertKonfigByWerteID(aw_kmap).LowRange
+            Return p_recipe.KonfigDeprecatedDontUseIt.SollwertKonfigByWerteID(aw_kmap).LowRange
         End If
 
     End Function

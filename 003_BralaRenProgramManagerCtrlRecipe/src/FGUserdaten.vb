@@ -139,7 +139,7 @@ Public Class FGUserdaten
             ' same way; otherwise a value lands in the row of another number.
             r_i = 1
             For Each l_value As AnwECSRecipeAndConfig.ICUserdataSetValues In p_recipe.UserdataValues
-                Dim l_konfig As AnwECSRecipeAndConfig.ICUserdataSetKonfig = p_recipe.KonfigDeprecatedDontUseIt.get_UserdataKonfigByNo(l_value.No)
+                Dim l_konfig As AnwECSRecipeAndConfig.ICUserdataSetKonfig = p_recipe.KonfigDeprecatedDontUseIt.UserdataKonfigByNo(l_value.No)
 
                 If p_ist_AK_Rezept Then
                     'Die Aufkohlenspezifischen Userdaten sollen nicht im grid aufscheinen
@@ -249,7 +249,7 @@ Public Class FGUserdaten
             If c1 = enColContent.Wert Then
                 If r1 > 0 Then
                     Dim l_konfig_No As UInt32 = Me.Cols(enColContent.Ud_No).Item(r1)
-                    Dim l_konfiguration As ICUserdataSetKonfig = p_recipe.KonfigDeprecatedDontUseIt.get_UserdataKonfigByNo(l_konfig_No)
+                    Dim l_konfiguration As ICUserdataSetKonfig = p_recipe.KonfigDeprecatedDontUseIt.UserdataKonfigByNo(l_konfig_No)
 
                     ' Read-only entries can be edited only at admin login level. For other users
                     ' the whole Wert column is locked until OnSelChange enables it again.
@@ -350,7 +350,7 @@ Public Class FGUserdaten
                 Dim l_sprachzugriff As ECS_Sprachzugriff = ECS_Sprachzugriff.getInstance
 
                 Dim l_konfig_No As UInt32 = Me.Cols(enColContent.Ud_No).Item(r1)
-                Dim l_konfiguration As ICUserdataSetKonfig = p_recipe.KonfigDeprecatedDontUseIt.get_UserdataKonfigByNo(l_konfig_No)
+                Dim l_konfiguration As ICUserdataSetKonfig = p_recipe.KonfigDeprecatedDontUseIt.UserdataKonfigByNo(l_konfig_No)
 
                 ' This is the same read-only rule as in BeforeTryToEdit, and nothing is written
                 ' back.
@@ -499,7 +499,7 @@ Public Class FGUserdaten
     Public Sub doValueTranslationIfCultureChanges(ByVal p_recipe As AnwRezept)
         For l_row As Integer = 1 To Me.Rows.Count - 1
             Dim l_konfig_No As UInt32 = Me.Rows(l_row).Item(0)
-            Dim l_konfiguration As ICUserdataSetKonfig = p_recipe.KonfigDeprecatedDontUseIt.get_UserdataKonfigByNo(l_konfig_No)
+            Dim l_konfiguration As ICUserdataSetKonfig = p_recipe.KonfigDeprecatedDontUseIt.UserdataKonfigByNo(l_konfig_No)
 
             If l_konfiguration.DataType = ICUserdataSetKonfig.enDataType.CT_Real Or _
                l_konfiguration.DataType = ICUserdataSetKonfig.enDataType.CT_Time Then
@@ -530,7 +530,7 @@ Public Class FGUserdaten
             'Sichern der editierten Userdaten in die Original-Userdaten
             For l_row As Integer = 1 To Me.Rows.Count - 1
                 Dim l_konfig_No As UInt32 = Me.Rows(l_row).Item(enColContent.Ud_No)
-                Dim l_konfiguration As ICUserdataSetKonfig = p_recipe.KonfigDeprecatedDontUseIt.get_UserdataKonfigByNo(l_konfig_No)
+                Dim l_konfiguration As ICUserdataSetKonfig = p_recipe.KonfigDeprecatedDontUseIt.UserdataKonfigByNo(l_konfig_No)
 
                 ' The text is set to the culture's separator before the CDbl below, which parses
                 ' with the current culture.

@@ -73,12 +73,12 @@ Public Class HlpProgrammabschnitt
         init()
 
         If Not p_recipe Is Nothing Then
-            p_recipe.KonfigDeprecatedDontUseIt.initProgrammabschnittFuerTMSVerfahrensschritt(Me, p_recipe.KonfigDeprecatedDontUseIt.get_Proctep(procstep_no))
+            p_recipe.KonfigDeprecatedDontUseIt.initProgrammabschnittFuerTMSVerfahrensschritt(Me, p_recipe.KonfigDeprecatedDontUseIt.Proctep(procstep_no))
         End If
     End Sub
 
     Public Sub initMitProcstepDefaultValues(ByVal procstep_no As Short, ByRef p_konfig As XMLConfig, Optional ByVal p_verfahrensschrittbez As String = Nothing)
-        p_konfig.initProgrammabschnittFuerTMSVerfahrensschritt(Me, p_konfig.get_Proctep(procstep_no))
+        p_konfig.initProgrammabschnittFuerTMSVerfahrensschritt(Me, p_konfig.Proctep(procstep_no))
 
         If Not p_verfahrensschrittbez Is Nothing Then
             m_verfahrensschrittbezeichnung = p_verfahrensschrittbez
@@ -95,17 +95,17 @@ Public Class HlpProgrammabschnitt
         Dim autoDiff_geaendert As Boolean = False
 
         m_sollwert_eingaben_no.Clear()
-        elem = p_konfig.get_TMSVerfahrensschritt(Me.m_procstep_no).FirstElement
+        elem = p_konfig.TMSVerfahrensschritt(Me.m_procstep_no).FirstElement
         Do While elem.Typ <> AnwVerfahrensschritt.enVElementTyp.Ende
             elem.addAufkohlSollwerteBeiLadevorgang(Me, p_konfig, ist_AK_Rezept)
-            elem = p_konfig.get_TMSVerfahrensschritt(Me.m_procstep_no)(elem.getNextElementNoBeiLadevorgang(Me, p_konfig, autoDiff_geaendert))
+            elem = p_konfig.TMSVerfahrensschritt(Me.m_procstep_no)(elem.getNextElementNoBeiLadevorgang(Me, p_konfig, autoDiff_geaendert))
         Loop
 
 
         If autoDiff_geaendert Then
             System.Diagnostics.Debug.WriteLine("addSollwertNosEingabeNachRezeptLaden. korrigiere AutoDiff")
-            Me.addSollwertNoEingabe(p_konfig.get_SollwertNoByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Sollwert_Aufkohlanteil))
-            Me.removeSollwertNoEingabe(p_konfig.get_SollwertNoByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Sollwert_Prozent_von_At))
+            Me.addSollwertNoEingabe(p_konfig.SollwertNoByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Sollwert_Aufkohlanteil))
+            Me.removeSollwertNoEingabe(p_konfig.SollwertNoByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Sollwert_Prozent_von_At))
         End If
     End Sub
 

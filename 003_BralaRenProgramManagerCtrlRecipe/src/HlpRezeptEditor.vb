@@ -669,7 +669,7 @@ Public Class HlpRezeptEditor
         ' The two getters run again after the write-back. With automatic calculation off, they now
         ' read the value just written. The upper limit passed last is the HighRange of the C-level
         ' setpoint configuration.
-        Diff.initDiffBerechnung(p_Werkstoff, p_Werkstueck, p_Prozess, getLegierungsfaktor(fg_werkstoff, p_Werkstoff, wird_LegFak_auto_berechnet, p_recipe), getCarbidgrenze(fg_werkstoff, p_Werkstoff, wird_CarbidGrz_auto_berechnet, p_recipe), p_recipe.KonfigDeprecatedDontUseIt.get_SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Sollwert_C_Pegel).HighRange)
+        Diff.initDiffBerechnung(p_Werkstoff, p_Werkstueck, p_Prozess, getLegierungsfaktor(fg_werkstoff, p_Werkstoff, wird_LegFak_auto_berechnet, p_recipe), getCarbidgrenze(fg_werkstoff, p_Werkstoff, wird_CarbidGrz_auto_berechnet, p_recipe), p_recipe.KonfigDeprecatedDontUseIt.SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Sollwert_C_Pegel).HighRange)
 
         ' This is set only after initDiffBerechnung returned without throwing.
         m_init_Diffusionsberechnung = True
@@ -691,7 +691,7 @@ Public Class HlpRezeptEditor
 
         ' The simulation is initialized afresh, so every call recomputes the whole run from minute
         ' 0.
-        Diff.initDiffBerechnung(p_Werkstoff, p_Werkstueck, p_Prozess, legierungsfaktor, carbidgrenze, p_recipe.KonfigDeprecatedDontUseIt.get_SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Sollwert_C_Pegel).HighRange)
+        Diff.initDiffBerechnung(p_Werkstoff, p_Werkstueck, p_Prozess, legierungsfaktor, carbidgrenze, p_recipe.KonfigDeprecatedDontUseIt.SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Sollwert_C_Pegel).HighRange)
 
         Do
             Counter = Counter + 1
@@ -706,11 +706,11 @@ Public Class HlpRezeptEditor
                         ' with index AktuellerSegmentIndex - 1. For example, a change to segment 3
                         ' at minute 120 after a change at minute 45 stores 75. Segment 1 always
                         ' gets 0.
-                        p_Prozess.get_ProzessSchrittBySegIndex(Diff.AktuellerSegmentIndex - 1).DauerInMinuten = Diff.AktuelleSimulationsMinute - vorherigeMinute
+                        p_Prozess.ProzessSchrittBySegIndex(Diff.AktuellerSegmentIndex - 1).DauerInMinuten = Diff.AktuelleSimulationsMinute - vorherigeMinute
                     Else
-                        p_Prozess.get_ProzessSchrittBySegIndex(Diff.AktuellerSegmentIndex - 1).DauerInMinuten = 0
+                        p_Prozess.ProzessSchrittBySegIndex(Diff.AktuellerSegmentIndex - 1).DauerInMinuten = 0
                     End If
-                    Diagnostics.Debug.WriteLine("berechneDiffSimulationKomplettDurch -> ProcNo: " & Diff.AktuellerSegmentIndex & ", Dauer: " & p_Prozess.get_ProzessSchrittBySegIndex(Diff.AktuellerSegmentIndex - 1).DauerInMinuten)
+                    Diagnostics.Debug.WriteLine("berechneDiffSimulationKomplettDurch -> ProcNo: " & Diff.AktuellerSegmentIndex & ", Dauer: " & p_Prozess.ProzessSchrittBySegIndex(Diff.AktuellerSegmentIndex - 1).DauerInMinuten)
                 End If
                 letzterVerfahrensschritt = Diff.AktuellerSegmentIndex
                 vorherigeMinute = Diff.AktuelleSimulationsMinute
@@ -1321,7 +1321,7 @@ Public Class HlpRezeptEditor
                 Return False
             End If
 
-            If procstep.Verfahrensschritt_No = p_recipe.KonfigDeprecatedDontUseIt.get_ProcstepNoByWerteID(AnwKonfiguration.enProcessStepWerteID.CDiff_Diffusion) Then
+            If procstep.Verfahrensschritt_No = p_recipe.KonfigDeprecatedDontUseIt.ProcstepNoByWerteID(AnwKonfiguration.enProcessStepWerteID.CDiff_Diffusion) Then
                 hat_diffusionsabschnitt = True
             End If
 
@@ -1385,7 +1385,7 @@ Public Class HlpRezeptEditor
     Public Shared Sub setKopfdatenGridsBeiLadevorgang(ByVal p_recipe As AnwRezept, ByRef abschnitt As HlpProgrammabschnitt, ByRef fg_kopfdaten As FGBerechnungsdatenFlexGrid, ByRef fg_werkstoff As FGWerkstoffFlexGrid)
         For Each json_key As AnwKonfiguration.enAufkohlenKonfigMapping In FGBerechnungsdatenFlexGrid.getAufkohlwerteListe
             If p_recipe.KonfigDeprecatedDontUseIt.istValueTypeIDAufkohlungsSollwert(json_key) Then
-                fg_kopfdaten.setValueByAufkohlenKonfigMapping(json_key, abschnitt.Sollwert(p_recipe.KonfigDeprecatedDontUseIt.get_SollwertNoByWerteID(json_key) - 1))
+                fg_kopfdaten.setValueByAufkohlenKonfigMapping(json_key, abschnitt.Sollwert(p_recipe.KonfigDeprecatedDontUseIt.SollwertNoByWerteID(json_key) - 1))
             End If
             If p_recipe.KonfigDeprecatedDontUseIt.istValueTypeIDAufkohlungsUserdate(json_key) Then
                 fg_kopfdaten.setValueByAufkohlenKonfigMapping(json_key, p_recipe.UserdataValuesByValueTypeID(json_key).DblValue)
@@ -1397,14 +1397,14 @@ Public Class HlpRezeptEditor
                 ' Material number, material designation and internal designation are never taken
                 ' from the setpoints.
                 If json_key <> AnwKonfiguration.enAufkohlenKonfigMapping.WerkstoffNr And json_key <> AnwKonfiguration.enAufkohlenKonfigMapping.Werkstoffbezeichnung And json_key <> AnwKonfiguration.enAufkohlenKonfigMapping.Interne_Bezeichnung Then
-                    Diagnostics.Debug.WriteLine("setKopfdatenGridsBeiLadevorgang.FGWerkstoffFlexGrid (is) -> valuetypID: " & json_key.ToString & ", sw: " & abschnitt.Sollwert(p_recipe.KonfigDeprecatedDontUseIt.get_SollwertNoByWerteID(json_key) - 1))
-                    fg_werkstoff.setValueByAufkohlenKonfigMapping(json_key, abschnitt.Sollwert(p_recipe.KonfigDeprecatedDontUseIt.get_SollwertNoByWerteID(json_key) - 1))
+                    Diagnostics.Debug.WriteLine("setKopfdatenGridsBeiLadevorgang.FGWerkstoffFlexGrid (is) -> valuetypID: " & json_key.ToString & ", sw: " & abschnitt.Sollwert(p_recipe.KonfigDeprecatedDontUseIt.SollwertNoByWerteID(json_key) - 1))
+                    fg_werkstoff.setValueByAufkohlenKonfigMapping(json_key, abschnitt.Sollwert(p_recipe.KonfigDeprecatedDontUseIt.SollwertNoByWerteID(json_key) - 1))
                 End If
             End If
             If p_recipe.KonfigDeprecatedDontUseIt.istValueTypeIDAufkohlungsUserdate(json_key) Then
                 ' String user data are read as StrValue, all other user data as DblValue. The
                 ' header data grid always uses DblValue.
-                If p_recipe.KonfigDeprecatedDontUseIt.get_UserdataKonfigByWerteID(json_key).DataType = ICUserdataSetKonfig.enDataType.String Then
+                If p_recipe.KonfigDeprecatedDontUseIt.UserdataKonfigByWerteID(json_key).DataType = ICUserdataSetKonfig.enDataType.String Then
                     fg_werkstoff.setValueByAufkohlenKonfigMapping(json_key, p_recipe.UserdataValuesByValueTypeID(json_key).StrValue)
                 Else
                     fg_werkstoff.setValueByAufkohlenKonfigMapping(json_key, p_recipe.UserdataValuesByValueTypeID(json_key).DblValue)

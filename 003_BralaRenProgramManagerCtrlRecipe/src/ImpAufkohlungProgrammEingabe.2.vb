@@ -69,7 +69,7 @@ Partial Public Class ImpAufkohlungProgrammEingabe
 							CType(fg.Cols(spalte)(0), HlpProgrammabschnitt).AbschnittszeitSekunden = 0
 						End If
 					End If
-					Dim temp_row_index_sollwert_temperatur As Integer = getRowIndexFromSollwertNo(p_recipe.KonfigDeprecatedDontUseIt.get_SollwertNoByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Sollwert_Temperatur), p_recipe, fg)
+					Dim temp_row_index_sollwert_temperatur As Integer = getRowIndexFromSollwertNo(p_recipe.KonfigDeprecatedDontUseIt.SollwertNoByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Sollwert_Temperatur), p_recipe, fg)
 					If reihe = temp_row_index_sollwert_temperatur Then
 						' CInt rounds to a whole number, so the holding steps receive the
 						' temperature without decimals.
@@ -100,23 +100,23 @@ Partial Public Class ImpAufkohlungProgrammEingabe
 				If istSteuerspurVerriegelt(fg, p_recipe, akt_ps_no, akt_st_no, gegen_st_no, spalte) = True Then
 					' A track the step requires is forced on even when a locked track is
 					' already on. Otherwise it is forced off and the conflict is reported.
-					If p_recipe.KonfigDeprecatedDontUseIt.get_Proctep(akt_ps_no).get_SteurspurMustOn(akt_st_no) = True Then
+					If p_recipe.KonfigDeprecatedDontUseIt.Proctep(akt_ps_no).SteurspurMustOn(akt_st_no) = True Then
 						CType(fg.Cols(spalte)(0), HlpProgrammabschnitt).Steuerspur(akt_st_no - 1) = True
-						fg.Cols(spalte)(reihe) = New HlpBooleanInfo(True, p_recipe.KonfigDeprecatedDontUseIt.get_Steuerspur(akt_st_no).ActivText)
+						fg.Cols(spalte)(reihe) = New HlpBooleanInfo(True, p_recipe.KonfigDeprecatedDontUseIt.Steuerspur(akt_st_no).ActivText)
 					Else
 						CType(fg.Cols(spalte)(0), HlpProgrammabschnitt).Steuerspur(akt_st_no - 1) = False
-						fg.Cols(spalte)(reihe) = New HlpBooleanInfo(False, p_recipe.KonfigDeprecatedDontUseIt.get_Steuerspur(akt_st_no).DeactivText)
+						fg.Cols(spalte)(reihe) = New HlpBooleanInfo(False, p_recipe.KonfigDeprecatedDontUseIt.Steuerspur(akt_st_no).DeactivText)
 						fg.korrigiereSelektionBeiComboboxFokus(p_recipe)
 
 						Dim ecsSpr As BralaRen.ProgramManager.ProgramManagerCommon.ECS_Sprachzugriff = ECS_Sprachzugriff.getInstance
 						' Upper bound 4 gives five parts: track name, space, translated text,
 						' ": ", and the name of the track it is locked against.
 						Dim Fehlerstring(4) As String
-						Fehlerstring(0) = p_recipe.KonfigDeprecatedDontUseIt.get_Steuerspur(akt_st_no).Name.TrimEnd(" ")
+						Fehlerstring(0) = p_recipe.KonfigDeprecatedDontUseIt.Steuerspur(akt_st_no).Name.TrimEnd(" ")
 						Fehlerstring(1) = " "
 						Fehlerstring(2) = ecsSpr.translateText(4300, AnwECSRegistry.Sprachkuerzel, "ist verriegelt gegen")
 						Fehlerstring(3) = ": "
-						Fehlerstring(4) = p_recipe.KonfigDeprecatedDontUseIt.get_Steuerspur(gegen_st_no).Name.TrimEnd(" ")
+						Fehlerstring(4) = p_recipe.KonfigDeprecatedDontUseIt.Steuerspur(gegen_st_no).Name.TrimEnd(" ")
 						MessageBox.Show(String.Concat(Fehlerstring), ecsSpr.translateText(1813, AnwECSRegistry.Sprachkuerzel, "Fehler"), MessageBoxButtons.OK, MessageBoxIcon.Error)
 						fg.stelleFokusWiederHer()
 					End If
@@ -181,7 +181,7 @@ Partial Public Class ImpAufkohlungProgrammEingabe
 				Dim l_akt_sw_no As Short = getSollwertNoFromRowIndex(itr_row.Index, fg)
 
 				'//////////////////////////////////////// SOLLWERT AUFKOHLUNG-TEMPERATUR //////////////////////////////////////////
-				If l_akt_sw_no <> p_recipe.KonfigDeprecatedDontUseIt.get_SollwertNoByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Sollwert_Temperatur) Then
+				If l_akt_sw_no <> p_recipe.KonfigDeprecatedDontUseIt.SollwertNoByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Sollwert_Temperatur) Then
 
 					If fg.Cols.Count > FixedColumns Then
 						Dim ps_no As Short = CType(fg.Cols(FixedColumns)(2), HlpIntInfo).Index
@@ -193,7 +193,7 @@ Partial Public Class ImpAufkohlungProgrammEingabe
 									' in a section with the Haerteverlauf or the Aufkohlanteil
 									' track on. Track and setpoint numbers are 1-based, the
 									' arrays 0-based.
-									If CType(fg.Cols(index)(0), HlpProgrammabschnitt).wurdeSollwertEingegeben(l_akt_sw_no) = False And Not (p_recipe.KonfigDeprecatedDontUseIt.get_SollwertNoByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Sollwert_Prozent_von_At) = l_akt_sw_no And CType(fg.Cols(index)(0), HlpProgrammabschnitt).Steuerspur(p_recipe.KonfigDeprecatedDontUseIt.get_SteuerspurNoByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Steuerspur_Haerteverlauf) - 1) Or p_recipe.KonfigDeprecatedDontUseIt.get_SollwertNoByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Sollwert_Prozent_von_At) = l_akt_sw_no And CType(fg.Cols(index)(0), HlpProgrammabschnitt).Steuerspur(p_recipe.KonfigDeprecatedDontUseIt.get_SteuerspurNoByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Steuerspur_Aufkohlanteil) - 1)) Then
+									If CType(fg.Cols(index)(0), HlpProgrammabschnitt).wurdeSollwertEingegeben(l_akt_sw_no) = False And Not (p_recipe.KonfigDeprecatedDontUseIt.SollwertNoByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Sollwert_Prozent_von_At) = l_akt_sw_no And CType(fg.Cols(index)(0), HlpProgrammabschnitt).Steuerspur(p_recipe.KonfigDeprecatedDontUseIt.SteuerspurNoByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Steuerspur_Haerteverlauf) - 1) Or p_recipe.KonfigDeprecatedDontUseIt.SollwertNoByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Sollwert_Prozent_von_At) = l_akt_sw_no And CType(fg.Cols(index)(0), HlpProgrammabschnitt).Steuerspur(p_recipe.KonfigDeprecatedDontUseIt.SteuerspurNoByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Steuerspur_Aufkohlanteil) - 1)) Then
 										CType(fg.Cols(index)(0), HlpProgrammabschnitt).Sollwert(l_akt_sw_no - 1) = p_recipe.KonfigDeprecatedDontUseIt(l_akt_sw_no).DefaultValue
 										fg.Cols(index)(itr_row.Index) = AnwKonfiguration.korrigiereDisplayFormat(p_recipe.KonfigDeprecatedDontUseIt(l_akt_sw_no).Format, CStr(p_recipe.KonfigDeprecatedDontUseIt(l_akt_sw_no).DefaultValue))
 									Else
@@ -217,7 +217,7 @@ Partial Public Class ImpAufkohlungProgrammEingabe
 						If akt_col.Index >= Me.FixedColumns Then
 							Dim ps_no As Short = CType(fg.Cols(akt_col.Index)(2), HlpIntInfo).Index
 							If p_recipe.KonfigDeprecatedDontUseIt.istSollwertNoSollwertDerImAKEditorSichtbarSeinSoll(l_akt_sw_no) = False Then
-								If p_recipe.KonfigDeprecatedDontUseIt.get_Proctep(ps_no).get_SollwertFree(l_akt_sw_no) = True Then
+								If p_recipe.KonfigDeprecatedDontUseIt.Proctep(ps_no).SollwertFree(l_akt_sw_no) = True Then
 									toDisplay_Later = True
 									word_value = CDbl(fg.Cols(akt_col.Index)(itr_row.Index))
 								Else
@@ -225,7 +225,7 @@ Partial Public Class ImpAufkohlungProgrammEingabe
 									' is reset to its default and nothing is carried, because
 									' no earlier section exists to take a value from.
 									If akt_col.Index = Me.FixedColumns Then
-										If p_recipe.KonfigDeprecatedDontUseIt.get_Proctep(ps_no).get_SollwertFree(l_akt_sw_no) = False Then
+										If p_recipe.KonfigDeprecatedDontUseIt.Proctep(ps_no).SollwertFree(l_akt_sw_no) = False Then
 											Debug.WriteLine("SW.NO: " & l_akt_sw_no & ", is nothing: " & (p_recipe.KonfigDeprecatedDontUseIt(l_akt_sw_no) Is Nothing).ToString & ", r.index: " & itr_row.Index)
 											CType(fg.Cols(akt_col.Index)(0), HlpProgrammabschnitt).Sollwert(l_akt_sw_no - 1) = p_recipe.KonfigDeprecatedDontUseIt(l_akt_sw_no).DefaultValue
 											fg.Cols(akt_col.Index)(itr_row.Index) = AnwKonfiguration.korrigiereDisplayFormat(p_recipe.KonfigDeprecatedDontUseIt(l_akt_sw_no).Format, p_recipe.KonfigDeprecatedDontUseIt(l_akt_sw_no).DefaultValue.ToString)
@@ -239,7 +239,7 @@ Partial Public Class ImpAufkohlungProgrammEingabe
 									End If
 								End If
 							Else
-								If CType(fg.Cols(akt_col.Index)(0), HlpProgrammabschnitt).wurdeSollwertEingegeben(l_akt_sw_no) = True Or p_recipe.KonfigDeprecatedDontUseIt.get_SollwertNoByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Sollwert_Prozent_von_At) = l_akt_sw_no And CType(fg.Cols(akt_col.Index)(0), HlpProgrammabschnitt).Steuerspur(p_recipe.KonfigDeprecatedDontUseIt.get_SteuerspurNoByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Steuerspur_Haerteverlauf) - 1) Or p_recipe.KonfigDeprecatedDontUseIt.get_SollwertNoByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Sollwert_Prozent_von_At) = l_akt_sw_no And CType(fg.Cols(akt_col.Index)(0), HlpProgrammabschnitt).Steuerspur(p_recipe.KonfigDeprecatedDontUseIt.get_SteuerspurNoByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Steuerspur_Aufkohlanteil) - 1) Then
+								If CType(fg.Cols(akt_col.Index)(0), HlpProgrammabschnitt).wurdeSollwertEingegeben(l_akt_sw_no) = True Or p_recipe.KonfigDeprecatedDontUseIt.SollwertNoByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Sollwert_Prozent_von_At) = l_akt_sw_no And CType(fg.Cols(akt_col.Index)(0), HlpProgrammabschnitt).Steuerspur(p_recipe.KonfigDeprecatedDontUseIt.SteuerspurNoByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Steuerspur_Haerteverlauf) - 1) Or p_recipe.KonfigDeprecatedDontUseIt.SollwertNoByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Sollwert_Prozent_von_At) = l_akt_sw_no And CType(fg.Cols(akt_col.Index)(0), HlpProgrammabschnitt).Steuerspur(p_recipe.KonfigDeprecatedDontUseIt.SteuerspurNoByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Steuerspur_Aufkohlanteil) - 1) Then
 									toDisplay_Later = True
 									word_value = CDbl(fg.Cols(akt_col.Index)(itr_row.Index))
 								Else
@@ -308,13 +308,13 @@ Partial Public Class ImpAufkohlungProgrammEingabe
 				If c1 < fg.Cols.Count - 1 Then
 					Debug.WriteLine("nächster Schritt = Halte-Schritt: " & CType(fg.Cols(c1 + 1)(0), HlpProgrammabschnitt).istHalteschritt)
 					If CType(fg.Cols(c1 + 1)(0), HlpProgrammabschnitt).istHalteschritt = True Then
-						word_value = CType(fg.Cols(c1)(0), HlpProgrammabschnitt).Sollwert(p_recipe.KonfigDeprecatedDontUseIt.get_SollwertNoByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Sollwert_Temperatur) - 1)
+						word_value = CType(fg.Cols(c1)(0), HlpProgrammabschnitt).Sollwert(p_recipe.KonfigDeprecatedDontUseIt.SollwertNoByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Sollwert_Temperatur) - 1)
 						If c1 > Me.FixedColumns Then
-							word_value = CType(fg.Cols(c1 - 1)(0), HlpProgrammabschnitt).Sollwert(p_recipe.KonfigDeprecatedDontUseIt.get_SollwertNoByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Sollwert_Temperatur) - 1)
+							word_value = CType(fg.Cols(c1 - 1)(0), HlpProgrammabschnitt).Sollwert(p_recipe.KonfigDeprecatedDontUseIt.SollwertNoByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Sollwert_Temperatur) - 1)
 						Else
 							l_procstepNo = CType(fg.Cols(c1)(0), HlpProgrammabschnitt).ProcstepNo
-							l_sollwertNo = p_recipe.KonfigDeprecatedDontUseIt.get_SollwertNoByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Sollwert_Temperatur)
-							word_value = AnwKonfiguration.Get_SollwertDialogInitwert(AnwKonfiguration.enAufkohlenKonfigMapping.Sollwert_Temperatur, p_recipe.KonfigDeprecatedDontUseIt(l_sollwertNo), True, p_recipe.KonfigDeprecatedDontUseIt.get_Proctep(l_procstepNo).get_SollwertFree(l_sollwertNo))
+							l_sollwertNo = p_recipe.KonfigDeprecatedDontUseIt.SollwertNoByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Sollwert_Temperatur)
+							word_value = AnwKonfiguration.SollwertDialogInitwert(AnwKonfiguration.enAufkohlenKonfigMapping.Sollwert_Temperatur, p_recipe.KonfigDeprecatedDontUseIt(l_sollwertNo), True, p_recipe.KonfigDeprecatedDontUseIt.Proctep(l_procstepNo).SollwertFree(l_sollwertNo))
 						End If
 						' After Remove, index c1 points at the former next column. The loop
 						' starts on the first following holding step and stops at the first
@@ -323,8 +323,8 @@ Partial Public Class ImpAufkohlungProgrammEingabe
 						For index As Integer = c1 To fg.Cols.Count - 1
 							If (CType(fg.Cols(index)(0), HlpProgrammabschnitt).istHalteschritt = True) Then
 
-								CType(fg.Cols(index)(0), HlpProgrammabschnitt).Sollwert(p_recipe.KonfigDeprecatedDontUseIt.get_SollwertNoByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Sollwert_Temperatur) - 1) = word_value
-								fg.Cols(index)(getRowIndexFromSollwertNo(p_recipe.KonfigDeprecatedDontUseIt.get_SollwertNoByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Sollwert_Temperatur), p_recipe, fg)) = word_value
+								CType(fg.Cols(index)(0), HlpProgrammabschnitt).Sollwert(p_recipe.KonfigDeprecatedDontUseIt.SollwertNoByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Sollwert_Temperatur) - 1) = word_value
+								fg.Cols(index)(getRowIndexFromSollwertNo(p_recipe.KonfigDeprecatedDontUseIt.SollwertNoByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Sollwert_Temperatur), p_recipe, fg)) = word_value
 							Else
 								Exit For 'wenn istHalteschritt
 							End If

@@ -9,8 +9,8 @@ Imports System.Collections.Generic
 
 
 Imports C1.Win.C1FlexGrid
-Imports BralaRen.ProgramManager.AnwKonfiguration
-Imports HlpAnwVerfahren = BralaRen.ProgramManager.AnwVerfahrensschritt
+Imports BralaRen.ProgramManager.CtrlRecipeEditor.AnwKonfiguration
+Imports HlpAnwVerfahren = BralaRen.ProgramManager.CtrlRecipeEditor.AnwVerfahrensschritt
 
 Partial Public Class ImpAufkohlungProgrammEingabe
   Implements IfProgrammEingabe
@@ -222,7 +222,7 @@ Partial Public Class ImpAufkohlungProgrammEingabe
   ''' grid without step columns gives False.
   ''' </summary>
   Public Function istAKRezeptMitOptimierung(ByVal fg As ProgrammFlexGrid,
-                                       ByVal p_recipe As BralaRen.ProgramManager.AnwRezept) As Boolean
+                                       ByVal p_recipe As BralaRen.ProgramManager.CtrlRecipeEditor.AnwRezept) As Boolean
     Dim ziel_aufkohlanteil_spur_no As Integer
     Dim haerteverlauf_spur_no As Integer
 

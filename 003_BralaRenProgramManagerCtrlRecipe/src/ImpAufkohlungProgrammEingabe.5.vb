@@ -1,4 +1,4 @@
-Imports ECS2000.config.AnwKonfiguration
+Imports BralaRen.ProgramManager.CtrlRecipeEditor.AnwKonfiguration
 Imports ECS2000.Config
 Imports ECS2000.Resources.ressource
 Imports Steema.TeeChart.Styles

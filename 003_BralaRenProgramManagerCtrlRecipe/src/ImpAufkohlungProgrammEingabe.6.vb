@@ -32,10 +32,10 @@ Partial Public Class ImpAufkohlungProgrammEingabe
         minuten_cnt = 0
 
         With ch_graph
-            .Axes.Left.Minimum = p_recipe.KonfigDeprecatedDontUseIt.Item(ref_sollwert_no).LowRange
-            .Axes.Left.Maximum = p_recipe.KonfigDeprecatedDontUseIt.Item(ref_sollwert_no).HighRange
+            .Axes.Left.Minimum = p_recipe.KonfigDeprecatedDontUseIt(ref_sollwert_no).LowRange
+            .Axes.Left.Maximum = p_recipe.KonfigDeprecatedDontUseIt(ref_sollwert_no).HighRange
             ' Gives ten grid steps over the reference range, e.g. 0..1200 gives 120.
-            .Axes.Left.Increment = Math.Abs((p_recipe.KonfigDeprecatedDontUseIt.Item(ref_sollwert_no).HighRange - p_recipe.KonfigDeprecatedDontUseIt.Item(ref_sollwert_no).LowRange) / 10)
+            .Axes.Left.Increment = Math.Abs((p_recipe.KonfigDeprecatedDontUseIt(ref_sollwert_no).HighRange - p_recipe.KonfigDeprecatedDontUseIt(ref_sollwert_no).LowRange) / 10)
             .Axes.Left.Labels.Items.Clear()
         End With
         '###############################################################################################
@@ -95,7 +95,7 @@ Partial Public Class ImpAufkohlungProgrammEingabe
             Loop Until minuten_cnt >= CtrlRecipeEditor.MaxSimMinuten Or p_DiffSim.SimulationsStatus = SEDiffusion.enSimulationsStatus.simuliert
         End If
         '###############################################################################################
-        i_ch_sollwert_range = Math.Abs(p_recipe.KonfigDeprecatedDontUseIt.Item(ref_sollwert_no).HighRange - p_recipe.KonfigDeprecatedDontUseIt.Item(ref_sollwert_no).LowRange)
+        i_ch_sollwert_range = Math.Abs(p_recipe.KonfigDeprecatedDontUseIt(ref_sollwert_no).HighRange - p_recipe.KonfigDeprecatedDontUseIt(ref_sollwert_no).LowRange)
         '###############################################################################################
         For Each fg_col As C1.Win.C1FlexGrid.Column In fg.Cols
             If fg_col.Index >= FixedColumns Then
@@ -133,31 +133,31 @@ Partial Public Class ImpAufkohlungProgrammEingabe
                         ' Every setpoint is rescaled into the reference setpoint's axis range.
                         ' Example: 900 on a 0..1200 setpoint gives 0.75, which on a reference
                         ' range of 0..2 is plotted at 1.5.
-                        rand_t = (wert - p_recipe.KonfigDeprecatedDontUseIt.Item(steuerspur_no).LowRange) / _
-                            (p_recipe.KonfigDeprecatedDontUseIt.Item(steuerspur_no).HighRange - p_recipe.KonfigDeprecatedDontUseIt.Item(steuerspur_no).LowRange)
+                        rand_t = (wert - p_recipe.KonfigDeprecatedDontUseIt(steuerspur_no).LowRange) / _
+                            (p_recipe.KonfigDeprecatedDontUseIt(steuerspur_no).HighRange - p_recipe.KonfigDeprecatedDontUseIt(steuerspur_no).LowRange)
 
-                        wert = i_ch_sollwert_range * rand_t + p_recipe.KonfigDeprecatedDontUseIt.Item(ref_sollwert_no).LowRange
+                        wert = i_ch_sollwert_range * rand_t + p_recipe.KonfigDeprecatedDontUseIt(ref_sollwert_no).LowRange
                         ' Only setpoints for which this check returns False get points from the
                         ' grid in this method.
                         If Not p_recipe.KonfigDeprecatedDontUseIt.istSollwertNoSollwertDerImAKEditorSichtbarSeinSoll(steuerspur_no) Then
                             ' A ramp adds only the right-edge point, so the line runs straight
                             ' from the previous column's value.
-                            If p_recipe.KonfigDeprecatedDontUseIt.Item(steuerspur_no).Funktion = AnwKonfiguration.ICSollwertKonfig.enSollwertFunktion.Rampe Then
+                            If p_recipe.KonfigDeprecatedDontUseIt(steuerspur_no).Funktion = AnwKonfiguration.ICSollwertKonfig.enSollwertFunktion.Rampe Then
                                 ' With a zero range the division above yields NaN or infinity, so
                                 ' the unscaled HighRange is plotted instead.
-                                If p_recipe.KonfigDeprecatedDontUseIt.Item(steuerspur_no).HighRange - p_recipe.KonfigDeprecatedDontUseIt.Item(steuerspur_no).LowRange = 0 Then
-                                    ch_graph.Series.Item(steuerspur_no).Add(t_segment, p_recipe.KonfigDeprecatedDontUseIt.Item(steuerspur_no).HighRange)
+                                If p_recipe.KonfigDeprecatedDontUseIt(steuerspur_no).HighRange - p_recipe.KonfigDeprecatedDontUseIt(steuerspur_no).LowRange = 0 Then
+                                    ch_graph.Series.Item(steuerspur_no).Add(t_segment, p_recipe.KonfigDeprecatedDontUseIt(steuerspur_no).HighRange)
                                 Else
                                     ch_graph.Series.Item(steuerspur_no).Add(t_segment, wert)
                                 End If
                             Else
                                 'sprunghafter Übergang vom Vorwert (1.Spalte) auf neuen Wert
-                                If p_recipe.KonfigDeprecatedDontUseIt.Item(steuerspur_no).HighRange - p_recipe.KonfigDeprecatedDontUseIt.Item(steuerspur_no).LowRange = 0 Then
+                                If p_recipe.KonfigDeprecatedDontUseIt(steuerspur_no).HighRange - p_recipe.KonfigDeprecatedDontUseIt(steuerspur_no).LowRange = 0 Then
                                     ' A step also adds a point 0.01 s after the left edge, so the
                                     ' line jumps almost vertically at the column start and stays
                                     ' flat to its right edge.
-                                    ch_graph.Series.Item(steuerspur_no).Add(t_segment - t_start_seg + 0.01, p_recipe.KonfigDeprecatedDontUseIt.Item(steuerspur_no).HighRange)
-                                    ch_graph.Series.Item(steuerspur_no).Add(t_segment, p_recipe.KonfigDeprecatedDontUseIt.Item(steuerspur_no).HighRange)
+                                    ch_graph.Series.Item(steuerspur_no).Add(t_segment - t_start_seg + 0.01, p_recipe.KonfigDeprecatedDontUseIt(steuerspur_no).HighRange)
+                                    ch_graph.Series.Item(steuerspur_no).Add(t_segment, p_recipe.KonfigDeprecatedDontUseIt(steuerspur_no).HighRange)
                                 Else
                                     ch_graph.Series.Item(steuerspur_no).Add(t_segment - t_start_seg + 0.01, wert)
                                     ch_graph.Series.Item(steuerspur_no).Add(t_segment, wert)
@@ -172,7 +172,7 @@ Partial Public Class ImpAufkohlungProgrammEingabe
                 Next
 
                 '###############################################################################################
-                ch_graph.Series.Item(0).Add(t_segment, p_recipe.KonfigDeprecatedDontUseIt.Item(ref_sollwert_no).HighRange * 3.0)
+                ch_graph.Series.Item(0).Add(t_segment, p_recipe.KonfigDeprecatedDontUseIt(ref_sollwert_no).HighRange * 3.0)
                 ' Registers the column's right edge as a section boundary. The reset at the start
                 ' of the method drops boundaries from an earlier call.
                 m_sollwertchart_abschnitte.nextAbschnittXValue(t_segment)
@@ -188,35 +188,35 @@ Partial Public Class ImpAufkohlungProgrammEingabe
         ' MaxSimMinuten. The Double limit t_segment / 60 is rounded to Integer, so 90 s gives 2.
         ' Without process steps the arrays stay zero and zeros are plotted.
         For t_sim = 1 To (t_segment / 60)
-            If p_recipe.KonfigDeprecatedDontUseIt.Item(no_temp).InGraphAnzeigen = True Then
-                rand_t = (temperatur_sim(t_sim) - p_recipe.KonfigDeprecatedDontUseIt.Item(no_temp).LowRange) / _
-                    (p_recipe.KonfigDeprecatedDontUseIt.Item(no_temp).HighRange - p_recipe.KonfigDeprecatedDontUseIt.Item(no_temp).LowRange)
-                wert = i_ch_sollwert_range * rand_t + p_recipe.KonfigDeprecatedDontUseIt.Item(ref_sollwert_no).LowRange
+            If p_recipe.KonfigDeprecatedDontUseIt(no_temp).InGraphAnzeigen = True Then
+                rand_t = (temperatur_sim(t_sim) - p_recipe.KonfigDeprecatedDontUseIt(no_temp).LowRange) / _
+                    (p_recipe.KonfigDeprecatedDontUseIt(no_temp).HighRange - p_recipe.KonfigDeprecatedDontUseIt(no_temp).LowRange)
+                wert = i_ch_sollwert_range * rand_t + p_recipe.KonfigDeprecatedDontUseIt(ref_sollwert_no).LowRange
                 ' For a zero range the simulated curves plot LowRange, while the grid points above
                 ' plot HighRange.
-                If p_recipe.KonfigDeprecatedDontUseIt.Item(no_temp).HighRange - p_recipe.KonfigDeprecatedDontUseIt.Item(no_temp).LowRange = 0 Then
-                    ch_graph.Series.Item(no_temp).Add(t_sim * 60, p_recipe.KonfigDeprecatedDontUseIt.Item(no_temp).LowRange)
+                If p_recipe.KonfigDeprecatedDontUseIt(no_temp).HighRange - p_recipe.KonfigDeprecatedDontUseIt(no_temp).LowRange = 0 Then
+                    ch_graph.Series.Item(no_temp).Add(t_sim * 60, p_recipe.KonfigDeprecatedDontUseIt(no_temp).LowRange)
                 Else
                     ch_graph.Series.Item(no_temp).Add(t_sim * 60, wert)
                 End If
             End If
-            If p_recipe.KonfigDeprecatedDontUseIt.Item(no_cpegel).InGraphAnzeigen = True Then
-                rand_t = (c_pegel_sim(t_sim) - p_recipe.KonfigDeprecatedDontUseIt.Item(no_cpegel).LowRange) / _
-                    (p_recipe.KonfigDeprecatedDontUseIt.Item(no_cpegel).HighRange - p_recipe.KonfigDeprecatedDontUseIt.Item(no_cpegel).LowRange)
-                wert = i_ch_sollwert_range * rand_t + p_recipe.KonfigDeprecatedDontUseIt.Item(ref_sollwert_no).LowRange
-                If p_recipe.KonfigDeprecatedDontUseIt.Item(no_cpegel).HighRange - p_recipe.KonfigDeprecatedDontUseIt.Item(no_cpegel).LowRange = 0 Then
-                    ch_graph.Series.Item(no_cpegel).Add(t_sim * 60, p_recipe.KonfigDeprecatedDontUseIt.Item(no_cpegel).LowRange)
+            If p_recipe.KonfigDeprecatedDontUseIt(no_cpegel).InGraphAnzeigen = True Then
+                rand_t = (c_pegel_sim(t_sim) - p_recipe.KonfigDeprecatedDontUseIt(no_cpegel).LowRange) / _
+                    (p_recipe.KonfigDeprecatedDontUseIt(no_cpegel).HighRange - p_recipe.KonfigDeprecatedDontUseIt(no_cpegel).LowRange)
+                wert = i_ch_sollwert_range * rand_t + p_recipe.KonfigDeprecatedDontUseIt(ref_sollwert_no).LowRange
+                If p_recipe.KonfigDeprecatedDontUseIt(no_cpegel).HighRange - p_recipe.KonfigDeprecatedDontUseIt(no_cpegel).LowRange = 0 Then
+                    ch_graph.Series.Item(no_cpegel).Add(t_sim * 60, p_recipe.KonfigDeprecatedDontUseIt(no_cpegel).LowRange)
                 Else
                     ch_graph.Series.Item(no_cpegel).Add(t_sim * 60, wert)
                 End If
             End If
 
-            If p_recipe.KonfigDeprecatedDontUseIt.Item(no_randc).InGraphAnzeigen = True Then
-                rand_t = (rand_c_sim(t_sim) - p_recipe.KonfigDeprecatedDontUseIt.Item(no_randc).LowRange) / _
-                    (p_recipe.KonfigDeprecatedDontUseIt.Item(no_randc).HighRange - p_recipe.KonfigDeprecatedDontUseIt.Item(no_randc).LowRange)
-                wert = i_ch_sollwert_range * rand_t + p_recipe.KonfigDeprecatedDontUseIt.Item(ref_sollwert_no).LowRange
-                If p_recipe.KonfigDeprecatedDontUseIt.Item(no_randc).HighRange - p_recipe.KonfigDeprecatedDontUseIt.Item(no_randc).LowRange = 0 Then
-                    ch_graph.Series.Item(no_randc).Add(t_sim * 60, p_recipe.KonfigDeprecatedDontUseIt.Item(no_randc).LowRange)
+            If p_recipe.KonfigDeprecatedDontUseIt(no_randc).InGraphAnzeigen = True Then
+                rand_t = (rand_c_sim(t_sim) - p_recipe.KonfigDeprecatedDontUseIt(no_randc).LowRange) / _
+                    (p_recipe.KonfigDeprecatedDontUseIt(no_randc).HighRange - p_recipe.KonfigDeprecatedDontUseIt(no_randc).LowRange)
+                wert = i_ch_sollwert_range * rand_t + p_recipe.KonfigDeprecatedDontUseIt(ref_sollwert_no).LowRange
+                If p_recipe.KonfigDeprecatedDontUseIt(no_randc).HighRange - p_recipe.KonfigDeprecatedDontUseIt(no_randc).LowRange = 0 Then
+                    ch_graph.Series.Item(no_randc).Add(t_sim * 60, p_recipe.KonfigDeprecatedDontUseIt(no_randc).LowRange)
                 Else
                     ch_graph.Series.Item(no_randc).Add(t_sim * 60, wert)
                 End If
@@ -226,10 +226,10 @@ Partial Public Class ImpAufkohlungProgrammEingabe
         With ch_graph
             Dim ers As ECS_Sprachzugriff = ECS_Sprachzugriff.getInstance
 
-            If p_recipe.KonfigDeprecatedDontUseIt.Item(ref_sollwert_no).Dimension = "" Then
-                .Axes.Left.Title.Text = p_recipe.KonfigDeprecatedDontUseIt.Item(ref_sollwert_no).getTransaltionName(ers, ecs_sprachkuerzel)
+            If p_recipe.KonfigDeprecatedDontUseIt(ref_sollwert_no).Dimension = "" Then
+                .Axes.Left.Title.Text = p_recipe.KonfigDeprecatedDontUseIt(ref_sollwert_no).getTransaltionName(ers, ecs_sprachkuerzel)
             Else
-                .Axes.Left.Title.Text = p_recipe.KonfigDeprecatedDontUseIt.Item(ref_sollwert_no).getTransaltionName(ers, ecs_sprachkuerzel) + " " + p_recipe.KonfigDeprecatedDontUseIt.Item(ref_sollwert_no).Dimension
+                .Axes.Left.Title.Text = p_recipe.KonfigDeprecatedDontUseIt(ref_sollwert_no).getTransaltionName(ers, ecs_sprachkuerzel) + " " + p_recipe.KonfigDeprecatedDontUseIt(ref_sollwert_no).Dimension
             End If
         End With
         '###############################################################################################

@@ -213,10 +213,10 @@ Partial Public Class ImpAufkohlungProgrammEingabe
         Dim akt_End_csteuerung_Sollwert_no As Int16 = -1
         Dim pvat_minshkpk As Double = 0
         Dim akt_maxhkpk As Double = 0
-        C_Csteuerung_Sollwert_no = p_recipe.KonfigDeprecatedDontUseIt.getSollwertNoByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Sollwert_Prozent_von_At)
-        akt_End_csteuerung_Sollwert_no = p_recipe.KonfigDeprecatedDontUseIt.getSteuerspurNoByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Steuerspur_Auto_Diff)
-        akt_maxhkpk = p_recipe.KonfigDeprecatedDontUseIt(p_recipe.KonfigDeprecatedDontUseIt.getSollwertNoByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Sollwert_Prozent_von_At)).HighRange
-        pvat_minshkpk = p_recipe.KonfigDeprecatedDontUseIt(p_recipe.KonfigDeprecatedDontUseIt.getSollwertNoByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Sollwert_Prozent_von_At)).LowRange
+        C_Csteuerung_Sollwert_no = p_recipe.KonfigDeprecatedDontUseIt.SollwertNoByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Sollwert_Prozent_von_At)
+        akt_End_csteuerung_Sollwert_no = p_recipe.KonfigDeprecatedDontUseIt.SteuerspurNoByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Steuerspur_Auto_Diff)
+        akt_maxhkpk = p_recipe.KonfigDeprecatedDontUseIt(p_recipe.KonfigDeprecatedDontUseIt.SollwertNoByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Sollwert_Prozent_von_At)).HighRange
+        pvat_minshkpk = p_recipe.KonfigDeprecatedDontUseIt(p_recipe.KonfigDeprecatedDontUseIt.SollwertNoByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Sollwert_Prozent_von_At)).LowRange
         ' The upper search bound never exceeds 100, even when the configured HighRange is larger.
         ' LowRange is used as configured.
         If akt_maxhkpk > 100 Then akt_maxhkpk = 100
@@ -231,7 +231,7 @@ Partial Public Class ImpAufkohlungProgrammEingabe
         Dim l_DiffSim As New SEDiffusion(True)
 
         ' grobe schritt 
-        For wert As Double = (p_recipe.KonfigDeprecatedDontUseIt(p_recipe.KonfigDeprecatedDontUseIt.getSollwertNoByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Sollwert_Prozent_von_At)).LowRange) To akt_maxhkpk Step OptimierungsSchrittweite(C_Csteuerung_modus, True)
+        For wert As Double = (p_recipe.KonfigDeprecatedDontUseIt(p_recipe.KonfigDeprecatedDontUseIt.SollwertNoByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Sollwert_Prozent_von_At)).LowRange) To akt_maxhkpk Step OptimierungsSchrittweite(C_Csteuerung_modus, True)
             p_Prozess.ProzessSchrittBySegIndex(abschnitts_nr).Ende = wert
             l_rueckgabeWerte.addWert(p_Prozess.ProzessSchrittBySegIndex(abschnitts_nr).Ende, simuliereSteigungsmass(l_DiffSim, p_Werkstoff, p_Werkstueck, p_Prozess, fg_kopfdaten, fg_werkstueck, p_recipe, False, cb_legierungsfaktor_Checked, cb_carbidgrenze_Checked, fg_program, Me.FixedColumns))
             index = index + 1
@@ -283,7 +283,7 @@ Partial Public Class ImpAufkohlungProgrammEingabe
         ' optimizers index columns with the 0-based segment index. Zero or less leaves the grid
         ' untouched.
         If abschnitt > 0 Then
-            Dim pvat_sollwertnummer As Int16 = p_recipe.KonfigDeprecatedDontUseIt.getSollwertNoByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Sollwert_Prozent_von_At)
+            Dim pvat_sollwertnummer As Int16 = p_recipe.KonfigDeprecatedDontUseIt.SollwertNoByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Sollwert_Prozent_von_At)
             Dim pvat As Double = AnwKonfiguration.korrigiereDisplayFormat(p_recipe.KonfigDeprecatedDontUseIt(pvat_sollwertnummer).Format, p_PvAT)
             Debug.WriteLine("macheOptimierungRueckgaengig.col: " & abschnitt + Me.FixedColumns - 1 & ", pvat: " & p_PvAT)
 
@@ -360,15 +360,15 @@ Partial Public Class ImpAufkohlungProgrammEingabe
         ' Saved before the bisection overwrites the step. It is handed back ByRef and is restored
         ' in simulate-only mode.
         urspr_CSteuerung_Sollwert = p_Prozess.ProzessSchrittBySegIndex(abschnitt_mit_CSteuerung).Ende
-        akt_End_csteuerung_Sollwert_no = p_recipe.KonfigDeprecatedDontUseIt.getSollwertNoByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Sollwert_Prozent_von_At)
-        akt_maxhkpk = p_recipe.KonfigDeprecatedDontUseIt(p_recipe.KonfigDeprecatedDontUseIt.getSollwertNoByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Sollwert_Prozent_von_At)).HighRange
-        pvat_minshkpk = p_recipe.KonfigDeprecatedDontUseIt(p_recipe.KonfigDeprecatedDontUseIt.getSollwertNoByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Sollwert_Prozent_von_At)).LowRange
+        akt_End_csteuerung_Sollwert_no = p_recipe.KonfigDeprecatedDontUseIt.SollwertNoByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Sollwert_Prozent_von_At)
+        akt_maxhkpk = p_recipe.KonfigDeprecatedDontUseIt(p_recipe.KonfigDeprecatedDontUseIt.SollwertNoByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Sollwert_Prozent_von_At)).HighRange
+        pvat_minshkpk = p_recipe.KonfigDeprecatedDontUseIt(p_recipe.KonfigDeprecatedDontUseIt.SollwertNoByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Sollwert_Prozent_von_At)).LowRange
         If akt_maxhkpk > 100 Then akt_maxhkpk = 100
 
-        nachkommastellen = p_recipe.KonfigDeprecatedDontUseIt(p_recipe.KonfigDeprecatedDontUseIt.getSollwertNoByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Sollwert_Prozent_von_At)).Nachkommastellen
+        nachkommastellen = p_recipe.KonfigDeprecatedDontUseIt(p_recipe.KonfigDeprecatedDontUseIt.SollwertNoByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Sollwert_Prozent_von_At)).Nachkommastellen
 
         ' zwischenspeichern des c-eingabeparameter um zu sehen ob sich vorne etwas ändert ( wird bei AK Optimierung immer. )
-        ak_verhaeltnis = CType(fg_programm.Cols(abschnitt_mit_CSteuerung + Me.FixedColumns).Item(0), HlpProgrammabschnitt).Sollwert(p_recipe.KonfigDeprecatedDontUseIt.getSollwertNoByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Sollwert_Aufkohlanteil) - 1)
+        ak_verhaeltnis = CType(fg_programm.Cols(abschnitt_mit_CSteuerung + Me.FixedColumns).Item(0), HlpProgrammabschnitt).Sollwert(p_recipe.KonfigDeprecatedDontUseIt.SollwertNoByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Sollwert_Aufkohlanteil) - 1)
         berechnungsschritt = 0
         ' The search starts at the rounded midpoint of the bounds. For example, LowRange 20 with
         ' HighRange 120 (capped to 100) gives 60.0.
@@ -466,7 +466,7 @@ Partial Public Class ImpAufkohlungProgrammEingabe
         ' Each item is the 1-based position of a step in the whole process, not its rank among
         ' carburizing steps. Steps [heat, carburize, diffuse, carburize] give the items 2 and 4.
         For Each x As SEProzess.ProzessSchritt In p_Prozess.ProzessSchritte()
-            If x.Verfahrensschritt_No = p_recipe.KonfigDeprecatedDontUseIt.getProcstepNoByWerteID(AnwKonfiguration.enProcessStepWerteID.CDiff_Carburizing) Then
+            If x.Verfahrensschritt_No = p_recipe.KonfigDeprecatedDontUseIt.ProcstepNoByWerteID(AnwKonfiguration.enProcessStepWerteID.CDiff_Carburizing) Then
                 cob_ak_abschnitte.Items.Add(abschnittNr)
             End If
             abschnittNr += 1

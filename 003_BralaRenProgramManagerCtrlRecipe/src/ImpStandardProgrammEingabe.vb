@@ -1,7 +1,7 @@
 Imports C1.Win.C1FlexGrid
 Imports Steema.TeeChart.Drawing
 Imports Steema.TeeChart.Styles
-Imports Se
+Imports Monitor = Se.Monitor
 Imports BralaRen.ProgramManager.ProgramManagerCommon
 Imports BralaRen.ProgramManager.Diffusion
 Imports BralaRen.ProgramManager.CtrlRecipeEditor.FGBerechnungsdatenFlexGrid

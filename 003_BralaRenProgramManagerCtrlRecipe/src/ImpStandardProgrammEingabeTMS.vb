@@ -6,7 +6,7 @@ Imports Steema.TeeChart.Styles
 
 Imports C1.Win.C1FlexGrid
 
-Imports Se
+Imports Monitor = Se.Monitor
 
 ''' <summary>
 ''' Standard TMS program input. Columns 0 and 1 hold the numbers and names. Every further column is
@@ -881,7 +881,7 @@ Public Class ImpStandardProgrammEingabeTMS
 
 		For Each st_sp As AnwKonfiguration.ICSteuerspurKonfig In p_recipe.KonfigDeprecatedDontUseIt.Steuerspuren
 			fg.Cols(index)(getRowIndexFromSteuerspurNo(st_sp.No, p_recipe)) = _
-				New HlpBooleanInfo(prog_abschnitt.Steuerspur(st_sp.No - 1), p_recipe.KonfigDeprecatedDontUseIt.Steuerspur(st_sp.No).Wert(prog_abschnitt.Steuerspur(st_sp.No - 1)))
+				New HlpBooleanInfo(prog_abschnitt.Steuerspur(st_sp.No - 1), If(prog_abschnitt.Steuerspur(st_sp.No - 1), st_sp.ActivText, st_sp.DeactivText))
 		Next
 		m_eingabe_ist_gesperrt = False
 		fg.select(1, index) 'select verfahrensschritt col
@@ -1447,7 +1447,7 @@ Public Class ImpStandardProgrammEingabeTMS
     If col_index > FixedColumns Then
       Return CType(fg.Cols(col_index)(0), HlpProgrammabschnitt).Steuerspur(p_track_no - 1)
     Else
-      Return p_recipe.KonfigDeprecatedDontUseIt.Proctep(procstep_no).Steuerspur(p_track_no)
+      Return p_recipe.KonfigDeprecatedDontUseIt.Proctep(procstep_no)(CShort(p_track_no))
     End If
   End Function
 

@@ -205,7 +205,7 @@ Public Class ProgrammFlexGrid
         End Get
     End Property
 
-    Public Function istAKRezeptMitOptimierung(ByRef p_recipe As BralaRen.ProgramManager.ProgramManagerCommon.AnwECSRecipeAndConfig.AnwRezept) As Boolean
+    Public Function istAKRezeptMitOptimierung(ByRef p_recipe As AnwRezept) As Boolean
         If Me.IstAufkohlungsprogramm Then
             ' TryCast gives Nothing if the strategy is not ImpAufkohlungProgrammEingabe, and
             ' the call would then fail. IstAufkohlungsprogramm must stay in step with the type
@@ -378,7 +378,7 @@ Public Class ProgrammFlexGrid
     ''' wrap and can have more digits. Example: 3725 gives "01:02:05", and 360000 gives
     ''' "100:00:00".
     ''' </summary>
-    Public Shared Function getSekundenToTimeString(ByVal p_sek As Long, ByVal benutze_AbschnittszeitNichtEditierbar_Str As Boolean) As String
+    Public Shared Function getSekundenToTimeString(ByVal p_sek As Long, Optional ByVal benutze_AbschnittszeitNichtEditierbar_Str As Boolean = False) As String
         Dim hours As Long = Math.Floor(p_sek / 3600)
         Dim min As Long = Math.Floor((p_sek - hours * 3600) / 60)
         Dim sek As Long = CType(Math.Floor(p_sek - hours * 3600 - min * 60), Long)
@@ -1150,17 +1150,17 @@ Public Class ProgrammFlexGrid
             ' The start column's process step must not be a segment follower. Every later
             ' column's step must not be a program segment.
             If (index) = FixedColumns Then
-                If p_recipe.KonfigDeprecatedDontUseIt.Proctep(CUShort(m_imp_programmer.Item(Me, index))).Followers.ProcstepType = AnwECSRecipeAndConfig.ICProcstepFollower.enRecipeProcstepType.ecsSegmentFollower Then
+                If p_recipe.KonfigDeprecatedDontUseIt.Proctep(CUShort(CType(Me.Cols.Item(index).Item(enGridRow.HlpProgrammAbschnitt), HlpProgrammabschnitt).ProcstepNo)).Followers.ProcstepType = AnwECSRecipeAndConfig.ICProcstepFollower.enRecipeProcstepType.ecsSegmentFollower Then
                     p_error = HlpRezeptEditor.enOptimierungsCheckFehlermeldung.Darf_kein_Initsegment_sein
                     Return False
                 End If
             Else
-                If p_recipe.KonfigDeprecatedDontUseIt.Proctep(CUShort(m_imp_programmer.Item(Me, index))).Followers.ProcstepType = AnwECSRecipeAndConfig.ICProcstepFollower.enRecipeProcstepType.ecsProgrammSegment Then
+                If p_recipe.KonfigDeprecatedDontUseIt.Proctep(CUShort(CType(Me.Cols.Item(index).Item(enGridRow.HlpProgrammAbschnitt), HlpProgrammabschnitt).ProcstepNo)).Followers.ProcstepType = AnwECSRecipeAndConfig.ICProcstepFollower.enRecipeProcstepType.ecsProgrammSegment Then
                     p_error = HlpRezeptEditor.enOptimierungsCheckFehlermeldung.Darf_kein_Programmsegment_sein
                     Return False
                 End If
             End If
-            If Not p_recipe.KonfigDeprecatedDontUseIt.Proctep(CUShort(m_imp_programmer.Item(Me, index))).Followers.darfProcstepFolgen(m_imp_programmer.Item(Me, index + 1)) Then
+            If Not p_recipe.KonfigDeprecatedDontUseIt.Proctep(CUShort(CType(Me.Cols.Item(index).Item(enGridRow.HlpProgrammAbschnitt), HlpProgrammabschnitt).ProcstepNo)).Followers.darfProcstepFolgen(CType(Me.Cols.Item(index + 1).Item(enGridRow.HlpProgrammAbschnitt), HlpProgrammabschnitt).ProcstepNo) Then
                 p_error = HlpRezeptEditor.enOptimierungsCheckFehlermeldung.Unerlaubter_Verfahrensschritt_folgt
                 Return False
             End If

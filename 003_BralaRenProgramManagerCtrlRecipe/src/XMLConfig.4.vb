@@ -2,8 +2,8 @@ Option Strict Off
 Option Explicit On 
 
 Imports BralaRen.ProgramManager.Diffusion
-Imports BralaRen.ProgramManager.Diffusion.AnwKonfiguration
-Imports BralaRen.ProgramManager.Diffusion.AnwVerfahrensschritt
+Imports BralaRen.ProgramManager.CtrlRecipeEditor.AnwKonfiguration
+Imports BralaRen.ProgramManager.CtrlRecipeEditor.AnwVerfahrensschritt
 Imports BralaRen.ProgramManager.ProgramManagerCommon.AnwECSRecipeAndConfig
 
 Partial Public Class XMLConfig
@@ -209,7 +209,7 @@ Partial Public Class XMLConfig
     ''' </summary>
     Function setProcstepWerteID(ByVal ps_no As Integer, ByVal werteID As Integer) As Boolean
         Try
-            For Each ps As BralaRen.ProgramManager.Diffusion.AnwKonfiguration.ICProcStep In m_procstep_konfig
+            For Each ps As BralaRen.ProgramManager.CtrlRecipeEditor.AnwKonfiguration.ICProcStep In m_procstep_konfig
                 If ps.No = ps_no Then
                     Return ps.setWerteIDWhileConvertingOldRecipe(werteID)
                 End If
@@ -281,7 +281,7 @@ Partial Public Class XMLConfig
 
     Public ReadOnly Property TMSVerfahrensschritt(ByVal no As Short) As VVerfahrensschritt
         Get
-            Return m_verfahrensschritte.TMSVerfahrensschritt(no)
+            Return m_verfahrensschritte(no)
         End Get
     End Property
 #End Region

@@ -16,7 +16,7 @@ Imports MdbAccess
 Imports Se.Monitor
 
 Imports BralaRen.ProgramManager.ProgramManagerCommon
-Imports AnwKonfiguration
+Imports BralaRen.ProgramManager.CtrlRecipeEditor.AnwKonfiguration
 
 Partial Public Class XMLConfig
 
@@ -338,7 +338,7 @@ Partial Public Class XMLConfig
                 End With
             Next
             ' Track Namen Diffsion
-            If get_SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Online_Diff) = -1 Then
+            If SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Online_Diff) = -1 Then
                 ' A result of -1 is taken to mean the unit has no online diffusion track. In that
                 ' case these eight tracks are required, and Steuerspur_Carbo_Mcp_3_absaugen_läuft
                 ' is not.
@@ -417,7 +417,7 @@ Partial Public Class XMLConfig
 
             'Procstep CDiff_Carburizing Checks
 
-            If Not CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Carburizing), ICProcStep).get_SteuerspurFree(get_SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Abschnittszeit_Eingabe)) Then 'Werte = Steuerspurverwendung
+            If Not CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Carburizing), ICProcStep).SteuerspurFree(SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Abschnittszeit_Eingabe)) Then 'Werte = Steuerspurverwendung
                 ' Rules for CDiff_Carburizing: Steuerspur_Abschnittszeit_Eingabe,
                 ' Steuerspur_Aufkohlanteil, Steuerspur_Auto_Diff, Steuerspur_C_Pegel_Manuell,
                 ' Steuerspur_Haerteverlauf, Steuerspur_Prozent_At_Eingabe, Steuerspur_Rand_C and
@@ -434,7 +434,7 @@ Partial Public Class XMLConfig
                 Return False
             End If
 
-            If Not CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Carburizing), ICProcStep).get_SteuerspurFree(get_SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Aufkohlanteil)) Then 'Werte = Steuerspurverwendung
+            If Not CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Carburizing), ICProcStep).SteuerspurFree(SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Aufkohlanteil)) Then 'Werte = Steuerspurverwendung
                 Se.Monitor.Msg(Se.Monitor.Type.Warning _
                                  , "Is Carborizing-Config failed!" _
                                  , "Unit-No:", p_unit_no _
@@ -446,7 +446,7 @@ Partial Public Class XMLConfig
                 Return False
             End If
 
-            If Not CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Carburizing), ICProcStep).get_SteuerspurFree(get_SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Auto_Diff)) Then 'Werte = Steuerspurverwendung
+            If Not CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Carburizing), ICProcStep).SteuerspurFree(SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Auto_Diff)) Then 'Werte = Steuerspurverwendung
                 Se.Monitor.Msg(Se.Monitor.Type.Warning _
                                   , "Is Carborizing-Config failed!" _
                                   , "Unit-No:", p_unit_no _
@@ -458,7 +458,7 @@ Partial Public Class XMLConfig
                 Return False
             End If
 
-            If Not CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Carburizing), ICProcStep).get_SteuerspurFree(get_SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_C_Pegel_Manuell)) Then 'Werte = Steuerspurverwendung
+            If Not CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Carburizing), ICProcStep).SteuerspurFree(SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_C_Pegel_Manuell)) Then 'Werte = Steuerspurverwendung
                 Se.Monitor.Msg(Se.Monitor.Type.Warning _
                                  , "Is Carborizing-Config failed!" _
                                  , "Unit-No:", p_unit_no _
@@ -470,7 +470,7 @@ Partial Public Class XMLConfig
                 Return False
             End If
 
-            If Not CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Carburizing), ICProcStep).get_SteuerspurFree(get_SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Haerteverlauf)) Then 'Werte = Steuerspurverwendung
+            If Not CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Carburizing), ICProcStep).SteuerspurFree(SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Haerteverlauf)) Then 'Werte = Steuerspurverwendung
                 Se.Monitor.Msg(Se.Monitor.Type.Warning _
                                  , "Is Carborizing-Config failed!" _
                                  , "Unit-No:", p_unit_no _
@@ -482,7 +482,7 @@ Partial Public Class XMLConfig
                 Return False
             End If
 
-            If Not CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Carburizing), ICProcStep).get_SteuerspurFree(get_SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Prozent_At_Eingabe)) Then 'Werte = Steuerspurverwendung
+            If Not CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Carburizing), ICProcStep).SteuerspurFree(SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Prozent_At_Eingabe)) Then 'Werte = Steuerspurverwendung
                 Se.Monitor.Msg(Se.Monitor.Type.Warning _
                                  , "Is Carborizing-Config failed!" _
                                  , "Unit-No:", p_unit_no _
@@ -494,7 +494,7 @@ Partial Public Class XMLConfig
                 Return False
             End If
 
-            If Not CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Carburizing), ICProcStep).get_SteuerspurFree(get_SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Rand_C)) Then 'Werte = Steuerspurverwendung
+            If Not CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Carburizing), ICProcStep).SteuerspurFree(SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Rand_C)) Then 'Werte = Steuerspurverwendung
                 Se.Monitor.Msg(Se.Monitor.Type.Warning _
                                  , "Is Carborizing-Config failed!" _
                                  , "Unit-No:", p_unit_no _
@@ -506,7 +506,7 @@ Partial Public Class XMLConfig
                 Return False
             End If
 
-            If Not CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Carburizing), ICProcStep).get_SteuerspurFree(get_SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Russgrenze)) Then 'Werte = Steuerspurverwendung
+            If Not CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Carburizing), ICProcStep).SteuerspurFree(SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Russgrenze)) Then 'Werte = Steuerspurverwendung
                 Se.Monitor.Msg(Se.Monitor.Type.Warning _
                                  , "Is Carborizing-Config failed!" _
                                  , "Unit-No:", p_unit_no _
@@ -519,7 +519,7 @@ Partial Public Class XMLConfig
             End If
 
             'Procstep CDiff_Heating Checks
-            If Not CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Heating), ICProcStep).SteurspurMustOn(get_SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Abschnittszeit_Eingabe)) Then 'Werte = Steuerspurverwendung
+            If Not CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Heating), ICProcStep).SteurspurMustOn(SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Abschnittszeit_Eingabe)) Then 'Werte = Steuerspurverwendung
                 ' In CDiff_Heating, Steuerspur_Abschnittszeit_Eingabe must be must-on. The same
                 ' rule is repeated for CDiff_HeatingCarburizing, CDiff_CoolingDiffusion,
                 ' CDiff_Cooling and CDiff_Holding.
@@ -534,8 +534,8 @@ Partial Public Class XMLConfig
                 Return False
             End If
 
-            If CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Heating), ICProcStep).SteurspurMustOn(get_SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Aufkohlanteil)) _
-             Or CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Heating), ICProcStep).get_SteuerspurFree(get_SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Aufkohlanteil)) Then 'Werte = Steuerspurverwendung
+            If CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Heating), ICProcStep).SteurspurMustOn(SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Aufkohlanteil)) _
+             Or CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Heating), ICProcStep).SteuerspurFree(SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Aufkohlanteil)) Then 'Werte = Steuerspurverwendung
                 ' "Off" means neither must-on nor free: the check fails when either
                 ' SteurspurMustOn or get_SteuerspurFree returns True. In CDiff_Heating,
                 ' Steuerspur_Aufkohlanteil, Steuerspur_Haerteverlauf and
@@ -553,8 +553,8 @@ Partial Public Class XMLConfig
                 Return False
             End If
 
-            If CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Heating), ICProcStep).SteurspurMustOn(get_SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Haerteverlauf)) _
-             Or CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Heating), ICProcStep).get_SteuerspurFree(get_SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Haerteverlauf)) Then 'Werte = Steuerspurverwendung
+            If CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Heating), ICProcStep).SteurspurMustOn(SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Haerteverlauf)) _
+             Or CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Heating), ICProcStep).SteuerspurFree(SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Haerteverlauf)) Then 'Werte = Steuerspurverwendung
                 Se.Monitor.Msg(Se.Monitor.Type.Warning _
                                  , "Is Carborizing-Config failed!" _
                                  , "Unit-No:", p_unit_no _
@@ -565,8 +565,8 @@ Partial Public Class XMLConfig
                                   )
                 Return False
             End If
-            If CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Heating), ICProcStep).SteurspurMustOn(get_SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Prozent_At_Eingabe)) _
-             Or CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Heating), ICProcStep).get_SteuerspurFree(get_SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Prozent_At_Eingabe)) Then 'Werte = Steuerspurverwendung
+            If CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Heating), ICProcStep).SteurspurMustOn(SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Prozent_At_Eingabe)) _
+             Or CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Heating), ICProcStep).SteuerspurFree(SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Prozent_At_Eingabe)) Then 'Werte = Steuerspurverwendung
                 Se.Monitor.Msg(Se.Monitor.Type.Warning _
                                  , "Is Carborizing-Config failed!" _
                                  , "Unit-No:", p_unit_no _
@@ -580,7 +580,7 @@ Partial Public Class XMLConfig
 
             'Procstep CDiff_HeatingCarburizing Checks
 
-            If Not CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_HeatingCarburizing), ICProcStep).SteurspurMustOn(get_SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Abschnittszeit_Eingabe)) Then 'Werte = Steuerspurverwendung
+            If Not CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_HeatingCarburizing), ICProcStep).SteurspurMustOn(SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Abschnittszeit_Eingabe)) Then 'Werte = Steuerspurverwendung
                 ' CDiff_HeatingCarburizing follows the same must-on and off rules as CDiff_Heating
                 ' for these four tracks.
                 Se.Monitor.Msg(Se.Monitor.Type.Warning _
@@ -594,8 +594,8 @@ Partial Public Class XMLConfig
                 Return False
             End If
 
-            If CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_HeatingCarburizing), ICProcStep).SteurspurMustOn(get_SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Aufkohlanteil)) _
-             Or CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_HeatingCarburizing), ICProcStep).get_SteuerspurFree(get_SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Aufkohlanteil)) Then 'Werte = Steuerspurverwendung
+            If CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_HeatingCarburizing), ICProcStep).SteurspurMustOn(SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Aufkohlanteil)) _
+             Or CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_HeatingCarburizing), ICProcStep).SteuerspurFree(SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Aufkohlanteil)) Then 'Werte = Steuerspurverwendung
                 Se.Monitor.Msg(Se.Monitor.Type.Warning _
                                  , "Is Carborizing-Config failed!" _
                                  , "Unit-No:", p_unit_no _
@@ -607,8 +607,8 @@ Partial Public Class XMLConfig
                 Return False
             End If
 
-            If CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_HeatingCarburizing), ICProcStep).SteurspurMustOn(get_SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Haerteverlauf)) _
-             Or CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_HeatingCarburizing), ICProcStep).get_SteuerspurFree(get_SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Haerteverlauf)) Then 'Werte = Steuerspurverwendung
+            If CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_HeatingCarburizing), ICProcStep).SteurspurMustOn(SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Haerteverlauf)) _
+             Or CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_HeatingCarburizing), ICProcStep).SteuerspurFree(SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Haerteverlauf)) Then 'Werte = Steuerspurverwendung
                 Se.Monitor.Msg(Se.Monitor.Type.Warning _
                                  , "Is Carborizing-Config failed!" _
                                  , "Unit-No:", p_unit_no _
@@ -619,8 +619,8 @@ Partial Public Class XMLConfig
                                   )
                 Return False
             End If
-            If CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_HeatingCarburizing), ICProcStep).SteurspurMustOn(get_SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Prozent_At_Eingabe)) _
-             Or CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_HeatingCarburizing), ICProcStep).get_SteuerspurFree(get_SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Prozent_At_Eingabe)) Then 'Werte = Steuerspurverwendung
+            If CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_HeatingCarburizing), ICProcStep).SteurspurMustOn(SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Prozent_At_Eingabe)) _
+             Or CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_HeatingCarburizing), ICProcStep).SteuerspurFree(SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Prozent_At_Eingabe)) Then 'Werte = Steuerspurverwendung
                 Se.Monitor.Msg(Se.Monitor.Type.Warning _
                                  , "Is Carborizing-Config failed!" _
                                  , "Unit-No:", p_unit_no _
@@ -634,7 +634,7 @@ Partial Public Class XMLConfig
 
             'Procstep CDiff_CoolingDiffusion Checks
 
-            If Not CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_CoolingDiffusion), ICProcStep).SteurspurMustOn(get_SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Abschnittszeit_Eingabe)) Then 'Werte = Steuerspurverwendung
+            If Not CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_CoolingDiffusion), ICProcStep).SteurspurMustOn(SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Abschnittszeit_Eingabe)) Then 'Werte = Steuerspurverwendung
                 ' CDiff_CoolingDiffusion follows the same must-on and off rules as CDiff_Heating
                 ' for these four tracks.
                 Se.Monitor.Msg(Se.Monitor.Type.Warning _
@@ -648,8 +648,8 @@ Partial Public Class XMLConfig
                 Return False
             End If
 
-            If CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_CoolingDiffusion), ICProcStep).SteurspurMustOn(get_SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Aufkohlanteil)) _
-             Or CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_CoolingDiffusion), ICProcStep).get_SteuerspurFree(get_SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Aufkohlanteil)) Then 'Werte = Steuerspurverwendung
+            If CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_CoolingDiffusion), ICProcStep).SteurspurMustOn(SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Aufkohlanteil)) _
+             Or CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_CoolingDiffusion), ICProcStep).SteuerspurFree(SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Aufkohlanteil)) Then 'Werte = Steuerspurverwendung
                 Se.Monitor.Msg(Se.Monitor.Type.Warning _
                                  , "Is Carborizing-Config failed!" _
                                  , "Unit-No:", p_unit_no _
@@ -661,8 +661,8 @@ Partial Public Class XMLConfig
                 Return False
             End If
 
-            If CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_CoolingDiffusion), ICProcStep).SteurspurMustOn(get_SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Haerteverlauf)) _
-             Or CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_CoolingDiffusion), ICProcStep).get_SteuerspurFree(get_SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Haerteverlauf)) Then 'Werte = Steuerspurverwendung
+            If CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_CoolingDiffusion), ICProcStep).SteurspurMustOn(SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Haerteverlauf)) _
+             Or CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_CoolingDiffusion), ICProcStep).SteuerspurFree(SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Haerteverlauf)) Then 'Werte = Steuerspurverwendung
                 Se.Monitor.Msg(Se.Monitor.Type.Warning _
                                  , "Is Carborizing-Config failed!" _
                                  , "Unit-No:", p_unit_no _
@@ -673,8 +673,8 @@ Partial Public Class XMLConfig
                                   )
                 Return False
             End If
-            If CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_CoolingDiffusion), ICProcStep).SteurspurMustOn(get_SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Prozent_At_Eingabe)) _
-             Or CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_CoolingDiffusion), ICProcStep).get_SteuerspurFree(get_SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Prozent_At_Eingabe)) Then 'Werte = Steuerspurverwendung
+            If CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_CoolingDiffusion), ICProcStep).SteurspurMustOn(SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Prozent_At_Eingabe)) _
+             Or CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_CoolingDiffusion), ICProcStep).SteuerspurFree(SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Prozent_At_Eingabe)) Then 'Werte = Steuerspurverwendung
                 Se.Monitor.Msg(Se.Monitor.Type.Warning _
                                  , "Is Carborizing-Config failed!" _
                                  , "Unit-No:", p_unit_no _
@@ -687,7 +687,7 @@ Partial Public Class XMLConfig
             End If
 
             'Procstep CDiff_Cooling Checks
-            If Not CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Cooling), ICProcStep).SteurspurMustOn(get_SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Abschnittszeit_Eingabe)) Then 'Werte = Steuerspurverwendung
+            If Not CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Cooling), ICProcStep).SteurspurMustOn(SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Abschnittszeit_Eingabe)) Then 'Werte = Steuerspurverwendung
                 ' CDiff_Cooling follows the same must-on and off rules as CDiff_Heating for these
                 ' four tracks.
                 Se.Monitor.Msg(Se.Monitor.Type.Warning _
@@ -700,8 +700,8 @@ Partial Public Class XMLConfig
                               )
                 Return False
             End If
-            If CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Cooling), ICProcStep).SteurspurMustOn(get_SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Aufkohlanteil)) _
-             Or CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Cooling), ICProcStep).get_SteuerspurFree(get_SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Aufkohlanteil)) Then 'Werte = Steuerspurverwendung
+            If CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Cooling), ICProcStep).SteurspurMustOn(SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Aufkohlanteil)) _
+             Or CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Cooling), ICProcStep).SteuerspurFree(SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Aufkohlanteil)) Then 'Werte = Steuerspurverwendung
                 Se.Monitor.Msg(Se.Monitor.Type.Warning _
                                  , "Is Carborizing-Config failed!" _
                                  , "Unit-No:", p_unit_no _
@@ -713,8 +713,8 @@ Partial Public Class XMLConfig
                 Return False
             End If
 
-            If CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Cooling), ICProcStep).SteurspurMustOn(get_SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Haerteverlauf)) _
-             Or CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Cooling), ICProcStep).get_SteuerspurFree(get_SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Haerteverlauf)) Then 'Werte = Steuerspurverwendung
+            If CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Cooling), ICProcStep).SteurspurMustOn(SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Haerteverlauf)) _
+             Or CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Cooling), ICProcStep).SteuerspurFree(SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Haerteverlauf)) Then 'Werte = Steuerspurverwendung
                 Se.Monitor.Msg(Se.Monitor.Type.Warning _
                                  , "Is Carborizing-Config failed!" _
                                  , "Unit-No:", p_unit_no _
@@ -725,8 +725,8 @@ Partial Public Class XMLConfig
                                   )
                 Return False
             End If
-            If CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Cooling), ICProcStep).SteurspurMustOn(get_SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Prozent_At_Eingabe)) _
-             Or CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Cooling), ICProcStep).get_SteuerspurFree(get_SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Prozent_At_Eingabe)) Then 'Werte = Steuerspurverwendung
+            If CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Cooling), ICProcStep).SteurspurMustOn(SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Prozent_At_Eingabe)) _
+             Or CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Cooling), ICProcStep).SteuerspurFree(SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Prozent_At_Eingabe)) Then 'Werte = Steuerspurverwendung
                 Se.Monitor.Msg(Se.Monitor.Type.Warning _
                                  , "Is Carborizing-Config failed!" _
                                  , "Unit-No:", p_unit_no _
@@ -740,7 +740,7 @@ Partial Public Class XMLConfig
 
             'Procstep CDiff_Holding Checks
 
-            If Not CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Holding), ICProcStep).SteurspurMustOn(get_SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Abschnittszeit_Eingabe)) Then 'Werte = Steuerspurverwendung
+            If Not CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Holding), ICProcStep).SteurspurMustOn(SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Abschnittszeit_Eingabe)) Then 'Werte = Steuerspurverwendung
                 ' CDiff_Holding follows the same must-on and off rules as CDiff_Heating for these
                 ' four tracks.
                 Se.Monitor.Msg(Se.Monitor.Type.Warning _
@@ -754,8 +754,8 @@ Partial Public Class XMLConfig
                 Return False
             End If
 
-            If CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Holding), ICProcStep).SteurspurMustOn(get_SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Aufkohlanteil)) _
-             Or CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Holding), ICProcStep).get_SteuerspurFree(get_SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Aufkohlanteil)) Then 'Werte = Steuerspurverwendung
+            If CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Holding), ICProcStep).SteurspurMustOn(SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Aufkohlanteil)) _
+             Or CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Holding), ICProcStep).SteuerspurFree(SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Aufkohlanteil)) Then 'Werte = Steuerspurverwendung
                 Se.Monitor.Msg(Se.Monitor.Type.Warning _
                                  , "Is Carborizing-Config failed!" _
                                  , "Unit-No:", p_unit_no _
@@ -767,8 +767,8 @@ Partial Public Class XMLConfig
                 Return False
             End If
 
-            If CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Holding), ICProcStep).SteurspurMustOn(get_SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Haerteverlauf)) _
-             Or CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Holding), ICProcStep).get_SteuerspurFree(get_SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Haerteverlauf)) Then 'Werte = Steuerspurverwendung
+            If CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Holding), ICProcStep).SteurspurMustOn(SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Haerteverlauf)) _
+             Or CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Holding), ICProcStep).SteuerspurFree(SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Haerteverlauf)) Then 'Werte = Steuerspurverwendung
                 Se.Monitor.Msg(Se.Monitor.Type.Warning _
                                  , "Is Carborizing-Config failed!" _
                                  , "Unit-No:", p_unit_no _
@@ -779,8 +779,8 @@ Partial Public Class XMLConfig
                                   )
                 Return False
             End If
-            If CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Holding), ICProcStep).SteurspurMustOn(get_SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Prozent_At_Eingabe)) _
-             Or CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Holding), ICProcStep).get_SteuerspurFree(get_SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Prozent_At_Eingabe)) Then 'Werte = Steuerspurverwendung
+            If CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Holding), ICProcStep).SteurspurMustOn(SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Prozent_At_Eingabe)) _
+             Or CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Holding), ICProcStep).SteuerspurFree(SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Prozent_At_Eingabe)) Then 'Werte = Steuerspurverwendung
                 Se.Monitor.Msg(Se.Monitor.Type.Warning _
                                  , "Is Carborizing-Config failed!" _
                                  , "Unit-No:", p_unit_no _
@@ -794,7 +794,7 @@ Partial Public Class XMLConfig
 
             'Procstep CDiff_Init Checks
 
-            If CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Init), ICProcStep).SteurspurMustOn(get_SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_C_Pegel_Manuell)) Then 'Werte = Steuerspurverwendung
+            If CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Init), ICProcStep).SteurspurMustOn(SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_C_Pegel_Manuell)) Then 'Werte = Steuerspurverwendung
                 ' For CDiff_Init this fails only when Steuerspur_C_Pegel_Manuell is must-on, so
                 ' both free and off pass. CDiff_Init is the only step shown here with no rule for
                 ' Steuerspur_Abschnittszeit_Eingabe.
@@ -809,8 +809,8 @@ Partial Public Class XMLConfig
                 Return False
             End If
 
-            If CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Init), ICProcStep).SteurspurMustOn(get_SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Auto_Diff)) _
-             Or CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Init), ICProcStep).get_SteuerspurFree(get_SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Auto_Diff)) Then 'Werte = Steuerspurverwendung
+            If CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Init), ICProcStep).SteurspurMustOn(SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Auto_Diff)) _
+             Or CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Init), ICProcStep).SteuerspurFree(SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Auto_Diff)) Then 'Werte = Steuerspurverwendung
                 ' In CDiff_Init, Steuerspur_Auto_Diff, Steuerspur_Rand_C and Steuerspur_Russgrenze
                 ' must be off, meaning neither must-on nor free.
                 Se.Monitor.Msg(Se.Monitor.Type.Warning _
@@ -824,8 +824,8 @@ Partial Public Class XMLConfig
                 Return False
             End If
 
-            If CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Init), ICProcStep).SteurspurMustOn(get_SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Rand_C)) _
-             Or CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Init), ICProcStep).get_SteuerspurFree(get_SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Rand_C)) Then 'Werte = Steuerspurverwendung
+            If CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Init), ICProcStep).SteurspurMustOn(SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Rand_C)) _
+             Or CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Init), ICProcStep).SteuerspurFree(SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Rand_C)) Then 'Werte = Steuerspurverwendung
                 Se.Monitor.Msg(Se.Monitor.Type.Warning _
                                  , "Is Carborizing-Config failed!" _
                                  , "Unit-No:", p_unit_no _
@@ -837,8 +837,8 @@ Partial Public Class XMLConfig
                 Return False
             End If
 
-            If CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Init), ICProcStep).SteurspurMustOn(get_SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Russgrenze)) _
-             Or CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Init), ICProcStep).get_SteuerspurFree(get_SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Russgrenze)) Then 'Werte = Steuerspurverwendung
+            If CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Init), ICProcStep).SteurspurMustOn(SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Russgrenze)) _
+             Or CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Init), ICProcStep).SteuerspurFree(SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Russgrenze)) Then 'Werte = Steuerspurverwendung
                 Se.Monitor.Msg(Se.Monitor.Type.Warning _
                                  , "Is Carborizing-Config failed!" _
                                  , "Unit-No:", p_unit_no _
@@ -852,8 +852,8 @@ Partial Public Class XMLConfig
 
             '-----------
 
-            If CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Heating), ICProcStep).SteurspurMustOn(get_SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_C_Pegel_Manuell)) _
-             Or CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Heating), ICProcStep).get_SteuerspurFree(get_SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_C_Pegel_Manuell)) Then 'Werte = Steuerspurverwendung
+            If CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Heating), ICProcStep).SteurspurMustOn(SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_C_Pegel_Manuell)) _
+             Or CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Heating), ICProcStep).SteuerspurFree(SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_C_Pegel_Manuell)) Then 'Werte = Steuerspurverwendung
                 ' CDiff_Heating, CDiff_Cooling and CDiff_Holding also require
                 ' Steuerspur_C_Pegel_Manuell, Steuerspur_Auto_Diff, Steuerspur_Rand_C and
                 ' Steuerspur_Russgrenze to be off. CDiff_HeatingCarburizing and
@@ -870,8 +870,8 @@ Partial Public Class XMLConfig
                 Return False
             End If
 
-            If CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Heating), ICProcStep).SteurspurMustOn(get_SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Auto_Diff)) _
-             Or CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Heating), ICProcStep).get_SteuerspurFree(get_SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Auto_Diff)) Then 'Werte = Steuerspurverwendung
+            If CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Heating), ICProcStep).SteurspurMustOn(SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Auto_Diff)) _
+             Or CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Heating), ICProcStep).SteuerspurFree(SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Auto_Diff)) Then 'Werte = Steuerspurverwendung
                 Se.Monitor.Msg(Se.Monitor.Type.Warning _
                                  , "Is Carborizing-Config failed!" _
                                  , "Unit-No:", p_unit_no _
@@ -883,8 +883,8 @@ Partial Public Class XMLConfig
                 Return False
             End If
 
-            If CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Heating), ICProcStep).SteurspurMustOn(get_SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Rand_C)) _
-             Or CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Heating), ICProcStep).get_SteuerspurFree(get_SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Rand_C)) Then 'Werte = Steuerspurverwendung
+            If CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Heating), ICProcStep).SteurspurMustOn(SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Rand_C)) _
+             Or CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Heating), ICProcStep).SteuerspurFree(SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Rand_C)) Then 'Werte = Steuerspurverwendung
                 Se.Monitor.Msg(Se.Monitor.Type.Warning _
                                  , "Is Carborizing-Config failed!" _
                                  , "Unit-No:", p_unit_no _
@@ -896,8 +896,8 @@ Partial Public Class XMLConfig
                 Return False
             End If
 
-            If CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Heating), ICProcStep).SteurspurMustOn(get_SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Russgrenze)) _
-             Or CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Heating), ICProcStep).get_SteuerspurFree(get_SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Russgrenze)) Then 'Werte = Steuerspurverwendung
+            If CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Heating), ICProcStep).SteurspurMustOn(SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Russgrenze)) _
+             Or CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Heating), ICProcStep).SteuerspurFree(SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Russgrenze)) Then 'Werte = Steuerspurverwendung
                 Se.Monitor.Msg(Se.Monitor.Type.Warning _
                                  , "Is Carborizing-Config failed!" _
                                  , "Unit-No:", p_unit_no _
@@ -911,8 +911,8 @@ Partial Public Class XMLConfig
 
             '------------------------
 
-            If CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Cooling), ICProcStep).SteurspurMustOn(get_SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_C_Pegel_Manuell)) _
-             Or CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Cooling), ICProcStep).get_SteuerspurFree(get_SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_C_Pegel_Manuell)) Then 'Werte = Steuerspurverwendung
+            If CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Cooling), ICProcStep).SteurspurMustOn(SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_C_Pegel_Manuell)) _
+             Or CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Cooling), ICProcStep).SteuerspurFree(SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_C_Pegel_Manuell)) Then 'Werte = Steuerspurverwendung
                 ' CDiff_Cooling gets the same four-track off rule as CDiff_Heating above.
                 Se.Monitor.Msg(Se.Monitor.Type.Warning _
                                  , "Is Carborizing-Config failed!" _
@@ -925,8 +925,8 @@ Partial Public Class XMLConfig
                 Return False
             End If
 
-            If CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Cooling), ICProcStep).SteurspurMustOn(get_SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Auto_Diff)) _
-             Or CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Cooling), ICProcStep).get_SteuerspurFree(get_SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Auto_Diff)) Then 'Werte = Steuerspurverwendung
+            If CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Cooling), ICProcStep).SteurspurMustOn(SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Auto_Diff)) _
+             Or CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Cooling), ICProcStep).SteuerspurFree(SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Auto_Diff)) Then 'Werte = Steuerspurverwendung
                 Se.Monitor.Msg(Se.Monitor.Type.Warning _
                                  , "Is Carborizing-Config failed!" _
                                  , "Unit-No:", p_unit_no _
@@ -938,8 +938,8 @@ Partial Public Class XMLConfig
                 Return False
             End If
 
-            If CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Cooling), ICProcStep).SteurspurMustOn(get_SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Rand_C)) _
-             Or CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Cooling), ICProcStep).get_SteuerspurFree(get_SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Rand_C)) Then 'Werte = Steuerspurverwendung
+            If CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Cooling), ICProcStep).SteurspurMustOn(SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Rand_C)) _
+             Or CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Cooling), ICProcStep).SteuerspurFree(SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Rand_C)) Then 'Werte = Steuerspurverwendung
                 Se.Monitor.Msg(Se.Monitor.Type.Warning _
                                  , "Is Carborizing-Config failed!" _
                                  , "Unit-No:", p_unit_no _
@@ -951,8 +951,8 @@ Partial Public Class XMLConfig
                 Return False
             End If
 
-            If CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Cooling), ICProcStep).SteurspurMustOn(get_SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Russgrenze)) _
-             Or CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Cooling), ICProcStep).get_SteuerspurFree(get_SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Russgrenze)) Then 'Werte = Steuerspurverwendung
+            If CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Cooling), ICProcStep).SteurspurMustOn(SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Russgrenze)) _
+             Or CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Cooling), ICProcStep).SteuerspurFree(SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Russgrenze)) Then 'Werte = Steuerspurverwendung
                 Se.Monitor.Msg(Se.Monitor.Type.Warning _
                                  , "Is Carborizing-Config failed!" _
                                  , "Unit-No:", p_unit_no _
@@ -966,8 +966,8 @@ Partial Public Class XMLConfig
 
             '---------------------------
 
-            If CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Holding), ICProcStep).SteurspurMustOn(get_SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_C_Pegel_Manuell)) _
-             Or CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Holding), ICProcStep).get_SteuerspurFree(get_SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_C_Pegel_Manuell)) Then 'Werte = Steuerspurverwendung
+            If CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Holding), ICProcStep).SteurspurMustOn(SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_C_Pegel_Manuell)) _
+             Or CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Holding), ICProcStep).SteuerspurFree(SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_C_Pegel_Manuell)) Then 'Werte = Steuerspurverwendung
                 ' CDiff_Holding gets the same four-track off rule as CDiff_Heating above.
                 Se.Monitor.Msg(Se.Monitor.Type.Warning _
                                  , "Is Carborizing-Config failed!" _
@@ -980,8 +980,8 @@ Partial Public Class XMLConfig
                 Return False
             End If
 
-            If CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Holding), ICProcStep).SteurspurMustOn(get_SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Auto_Diff)) _
-             Or CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Holding), ICProcStep).get_SteuerspurFree(get_SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Auto_Diff)) Then 'Werte = Steuerspurverwendung
+            If CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Holding), ICProcStep).SteurspurMustOn(SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Auto_Diff)) _
+             Or CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Holding), ICProcStep).SteuerspurFree(SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Auto_Diff)) Then 'Werte = Steuerspurverwendung
                 Se.Monitor.Msg(Se.Monitor.Type.Warning _
                                  , "Is Carborizing-Config failed!" _
                                  , "Unit-No:", p_unit_no _
@@ -993,8 +993,8 @@ Partial Public Class XMLConfig
                 Return False
             End If
 
-            If CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Holding), ICProcStep).SteurspurMustOn(get_SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Rand_C)) _
-             Or CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Holding), ICProcStep).get_SteuerspurFree(get_SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Rand_C)) Then 'Werte = Steuerspurverwendung
+            If CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Holding), ICProcStep).SteurspurMustOn(SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Rand_C)) _
+             Or CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Holding), ICProcStep).SteuerspurFree(SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Rand_C)) Then 'Werte = Steuerspurverwendung
                 Se.Monitor.Msg(Se.Monitor.Type.Warning _
                                  , "Is Carborizing-Config failed!" _
                                  , "Unit-No:", p_unit_no _
@@ -1006,8 +1006,8 @@ Partial Public Class XMLConfig
                 Return False
             End If
 
-            If CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Holding), ICProcStep).SteurspurMustOn(get_SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Russgrenze)) _
-             Or CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Holding), ICProcStep).get_SteuerspurFree(get_SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Russgrenze)) Then 'Werte = Steuerspurverwendung
+            If CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Holding), ICProcStep).SteurspurMustOn(SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Russgrenze)) _
+             Or CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Holding), ICProcStep).SteuerspurFree(SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Russgrenze)) Then 'Werte = Steuerspurverwendung
                 Se.Monitor.Msg(Se.Monitor.Type.Warning _
                                  , "Is Carborizing-Config failed!" _
                                  , "Unit-No:", p_unit_no _
@@ -1027,17 +1027,17 @@ Partial Public Class XMLConfig
             ' adds 1, and fewer than three matches fails. For example, locks on
             ' Steuerspur_Aufkohlanteil and Steuerspur_Haerteverlauf only give 2 and fail.
             Dim s_locks As New List(Of Short)
-            s_locks = getSteuerspurLocks(get_SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Abschnittszeit_Eingabe))
+            s_locks = getSteuerspurLocks(SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Abschnittszeit_Eingabe))
             For Each s_lock As Short In s_locks
-                If s_lock = get_SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Aufkohlanteil) Then
+                If s_lock = SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Aufkohlanteil) Then
                     anzahl_locks += 1
                 End If
 
-                If s_lock = get_SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Haerteverlauf) Then
+                If s_lock = SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Haerteverlauf) Then
                     anzahl_locks += 1
                 End If
 
-                If s_lock = get_SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Prozent_At_Eingabe) Then
+                If s_lock = SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Prozent_At_Eingabe) Then
                     anzahl_locks += 1
                 End If
 
@@ -1063,17 +1063,17 @@ Partial Public Class XMLConfig
             ' Steuerspur_Rand_C, Steuerspur_Russgrenze and Steuerspur_Auto_Diff. anzahl_locks was
             ' reset just above, so the segment end count does not carry over into this one.
             Dim c_locks As New List(Of Short)
-            c_locks = getSteuerspurLocks(get_SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_C_Pegel_Manuell))
+            c_locks = getSteuerspurLocks(SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_C_Pegel_Manuell))
             For Each c_lock As Short In c_locks
-                If c_lock = get_SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Rand_C) Then
+                If c_lock = SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Rand_C) Then
                     anzahl_locks += 1
                 End If
 
-                If c_lock = get_SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Russgrenze) Then
+                If c_lock = SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Russgrenze) Then
                     anzahl_locks += 1
                 End If
 
-                If c_lock = get_SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Auto_Diff) Then
+                If c_lock = SteuerspurNoByWerteID(enAufkohlenKonfigMapping.Steuerspur_Auto_Diff) Then
                     anzahl_locks += 1
                 End If
 
@@ -1093,7 +1093,7 @@ Partial Public Class XMLConfig
             End If
 
             'Stepvals Checks
-            If Not CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Carburizing), ICProcStep).get_SollwertFree(get_SollwertNoByWerteID(enAufkohlenKonfigMapping.Sollwert_Temperatur)) Then
+            If Not CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Carburizing), ICProcStep).SollwertFree(SollwertNoByWerteID(enAufkohlenKonfigMapping.Sollwert_Temperatur)) Then
                 ' Setpoint rules: Sollwert_Temperatur must be free in CDiff_Carburizing,
                 ' CDiff_Diffusion and CDiff_Holding. This is the only per-step rule for
                 ' CDiff_Diffusion.
@@ -1108,7 +1108,7 @@ Partial Public Class XMLConfig
                 Return False
             End If
 
-            If Not CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Diffusion), ICProcStep).get_SollwertFree(get_SollwertNoByWerteID(enAufkohlenKonfigMapping.Sollwert_Temperatur)) Then
+            If Not CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Diffusion), ICProcStep).SollwertFree(SollwertNoByWerteID(enAufkohlenKonfigMapping.Sollwert_Temperatur)) Then
                 Se.Monitor.Msg(Se.Monitor.Type.Warning _
                                 , "Is Carborizing-Config failed!" _
                                 , "Unit-No:", p_unit_no _
@@ -1120,7 +1120,7 @@ Partial Public Class XMLConfig
                 Return False
             End If
 
-            If Not CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Holding), ICProcStep).get_SollwertFree(get_SollwertNoByWerteID(enAufkohlenKonfigMapping.Sollwert_Temperatur)) Then
+            If Not CType(ProcstepByWerteID(enProcessStepWerteID.CDiff_Holding), ICProcStep).SollwertFree(SollwertNoByWerteID(enAufkohlenKonfigMapping.Sollwert_Temperatur)) Then
                 Se.Monitor.Msg(Se.Monitor.Type.Warning _
                                 , "Is Carborizing-Config failed!" _
                                 , "Unit-No:", p_unit_no _

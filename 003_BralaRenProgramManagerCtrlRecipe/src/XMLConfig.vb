@@ -1,6 +1,6 @@
 Imports System.IO
 Imports System.Text
-Imports Se
+Imports Monitor = Se.Monitor
 Imports BralaRen.ProgramManager.ProgramManagerCommon
 
 Partial Public Class XMLConfig

@@ -1,6 +1,6 @@
 Imports System.IO
 Imports System.Xml
-Imports Se
+Imports Monitor = Se.Monitor
 Imports ECS2000.Config
 Imports BralaRen.ProgramManager.ProgramManagerCommon
 Imports BralaRen.ProgramManager.Diffusion
@@ -608,51 +608,51 @@ Public Class XMLMaterial
                     ' And (not AndAlso) evaluates every lookup even after a comparison has failed,
                     ' so a lookup that throws makes the result False whatever the earlier
                     ' comparisons gave.
-                    Return ((m_Al >= p_ref_konfig.get_SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Al).LowRange) And _
-                            (m_Al <= p_ref_konfig.get_SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Al).HighRange) And _
-                            (m_C >= p_ref_konfig.get_SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_C).LowRange) And _
-                            (m_C <= p_ref_konfig.get_SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_C).HighRange) And _
-                            (m_Cr >= p_ref_konfig.get_SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Cr).LowRange) And _
-                            (m_Cr <= p_ref_konfig.get_SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Cr).HighRange) And _
-                            (m_Cu >= p_ref_konfig.get_SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Cu).LowRange) And _
-                            (m_Cu <= p_ref_konfig.get_SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Cu).HighRange) And _
-                            (m_Mn >= p_ref_konfig.get_SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Mn).LowRange) And _
-                            (m_Mn <= p_ref_konfig.get_SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Mn).HighRange) And _
-                            (m_Mo >= p_ref_konfig.get_SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Mo).LowRange) And _
-                            (m_Mo <= p_ref_konfig.get_SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Mo).HighRange) And _
-                            (m_Ni >= p_ref_konfig.get_SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Ni).LowRange) And _
-                            (m_Ni <= p_ref_konfig.get_SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Ni).HighRange) And _
-                            (m_P >= p_ref_konfig.get_SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_P).LowRange) And _
-                            (m_P <= p_ref_konfig.get_SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_P).HighRange) And _
-                            (m_S >= p_ref_konfig.get_SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_S).LowRange) And _
-                            (m_S <= p_ref_konfig.get_SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_S).HighRange) And _
-                            (m_Si >= p_ref_konfig.get_SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Si).LowRange) And _
-                            (m_Si <= p_ref_konfig.get_SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Si).HighRange) And _
-                            (m_V >= p_ref_konfig.get_SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_V).LowRange) And _
-                            (m_V <= p_ref_konfig.get_SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_V).HighRange))
+                    Return ((m_Al >= p_ref_konfig.SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Al).LowRange) And _
+                            (m_Al <= p_ref_konfig.SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Al).HighRange) And _
+                            (m_C >= p_ref_konfig.SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_C).LowRange) And _
+                            (m_C <= p_ref_konfig.SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_C).HighRange) And _
+                            (m_Cr >= p_ref_konfig.SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Cr).LowRange) And _
+                            (m_Cr <= p_ref_konfig.SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Cr).HighRange) And _
+                            (m_Cu >= p_ref_konfig.SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Cu).LowRange) And _
+                            (m_Cu <= p_ref_konfig.SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Cu).HighRange) And _
+                            (m_Mn >= p_ref_konfig.SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Mn).LowRange) And _
+                            (m_Mn <= p_ref_konfig.SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Mn).HighRange) And _
+                            (m_Mo >= p_ref_konfig.SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Mo).LowRange) And _
+                            (m_Mo <= p_ref_konfig.SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Mo).HighRange) And _
+                            (m_Ni >= p_ref_konfig.SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Ni).LowRange) And _
+                            (m_Ni <= p_ref_konfig.SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Ni).HighRange) And _
+                            (m_P >= p_ref_konfig.SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_P).LowRange) And _
+                            (m_P <= p_ref_konfig.SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_P).HighRange) And _
+                            (m_S >= p_ref_konfig.SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_S).LowRange) And _
+                            (m_S <= p_ref_konfig.SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_S).HighRange) And _
+                            (m_Si >= p_ref_konfig.SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Si).LowRange) And _
+                            (m_Si <= p_ref_konfig.SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Si).HighRange) And _
+                            (m_V >= p_ref_konfig.SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_V).LowRange) And _
+                            (m_V <= p_ref_konfig.SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_V).HighRange))
                 Else
-                    Return ((m_Al >= p_ref_konfig.get_UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Al).LowRange) And _
-                            (m_Al <= p_ref_konfig.get_UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Al).HighRange) And _
-                            (m_C >= p_ref_konfig.get_UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_C).LowRange) And _
-                            (m_C <= p_ref_konfig.get_UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_C).HighRange) And _
-                            (m_Cr >= p_ref_konfig.get_UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Cr).LowRange) And _
-                            (m_Cr <= p_ref_konfig.get_UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Cr).HighRange) And _
-                            (m_Cu >= p_ref_konfig.get_UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Cu).LowRange) And _
-                            (m_Cu <= p_ref_konfig.get_UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Cu).HighRange) And _
-                            (m_Mn >= p_ref_konfig.get_UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Mn).LowRange) And _
-                            (m_Mn <= p_ref_konfig.get_UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Mn).HighRange) And _
-                            (m_Mo >= p_ref_konfig.get_UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Mo).LowRange) And _
-                            (m_Mo <= p_ref_konfig.get_UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Mo).HighRange) And _
-                            (m_Ni >= p_ref_konfig.get_UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Ni).LowRange) And _
-                            (m_Ni <= p_ref_konfig.get_UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Ni).HighRange) And _
-                            (m_P >= p_ref_konfig.get_UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_P).LowRange) And _
-                            (m_P <= p_ref_konfig.get_UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_P).HighRange) And _
-                            (m_S >= p_ref_konfig.get_UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_S).LowRange) And _
-                            (m_S <= p_ref_konfig.get_UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_S).HighRange) And _
-                            (m_Si >= p_ref_konfig.get_UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Si).LowRange) And _
-                            (m_Si <= p_ref_konfig.get_UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Si).HighRange) And _
-                            (m_V >= p_ref_konfig.get_UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_V).LowRange) And _
-                            (m_V <= p_ref_konfig.get_UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_V).HighRange))
+                    Return ((m_Al >= p_ref_konfig.UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Al).LowRange) And _
+                            (m_Al <= p_ref_konfig.UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Al).HighRange) And _
+                            (m_C >= p_ref_konfig.UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_C).LowRange) And _
+                            (m_C <= p_ref_konfig.UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_C).HighRange) And _
+                            (m_Cr >= p_ref_konfig.UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Cr).LowRange) And _
+                            (m_Cr <= p_ref_konfig.UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Cr).HighRange) And _
+                            (m_Cu >= p_ref_konfig.UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Cu).LowRange) And _
+                            (m_Cu <= p_ref_konfig.UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Cu).HighRange) And _
+                            (m_Mn >= p_ref_konfig.UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Mn).LowRange) And _
+                            (m_Mn <= p_ref_konfig.UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Mn).HighRange) And _
+                            (m_Mo >= p_ref_konfig.UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Mo).LowRange) And _
+                            (m_Mo <= p_ref_konfig.UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Mo).HighRange) And _
+                            (m_Ni >= p_ref_konfig.UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Ni).LowRange) And _
+                            (m_Ni <= p_ref_konfig.UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Ni).HighRange) And _
+                            (m_P >= p_ref_konfig.UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_P).LowRange) And _
+                            (m_P <= p_ref_konfig.UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_P).HighRange) And _
+                            (m_S >= p_ref_konfig.UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_S).LowRange) And _
+                            (m_S <= p_ref_konfig.UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_S).HighRange) And _
+                            (m_Si >= p_ref_konfig.UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Si).LowRange) And _
+                            (m_Si <= p_ref_konfig.UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Si).HighRange) And _
+                            (m_V >= p_ref_konfig.UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_V).LowRange) And _
+                            (m_V <= p_ref_konfig.UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_V).HighRange))
                 End If
             Catch ex As Exception
                 Debug.WriteLine(ex.ToString)
@@ -678,247 +678,247 @@ Public Class XMLMaterial
                 ' The lower bound is applied before the upper one, so with LowRange above
                 ' HighRange the value ends at HighRange. For example, Low 0.5, High 0.2 and a
                 ' value of 0.1 give 0.5 first, then 0.2.
-                If m_Al < p_ref_konfig.get_SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Al).LowRange Then
-                    m_Al = p_ref_konfig.get_SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Al).LowRange
+                If m_Al < p_ref_konfig.SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Al).LowRange Then
+                    m_Al = p_ref_konfig.SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Al).LowRange
                     LaEingaben = True
                 End If
 
-                If m_Al > p_ref_konfig.get_SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Al).HighRange Then
-                    m_Al = p_ref_konfig.get_SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Al).HighRange
+                If m_Al > p_ref_konfig.SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Al).HighRange Then
+                    m_Al = p_ref_konfig.SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Al).HighRange
                     LaEingaben = True
                 End If
             Else
-                If m_Al < p_ref_konfig.get_UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Al).LowRange Then
-                    m_Al = p_ref_konfig.get_UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Al).LowRange
+                If m_Al < p_ref_konfig.UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Al).LowRange Then
+                    m_Al = p_ref_konfig.UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Al).LowRange
                     LaEingaben = True
                 End If
 
-                If m_Al > p_ref_konfig.get_UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Al).HighRange Then
-                    m_Al = p_ref_konfig.get_UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Al).HighRange
+                If m_Al > p_ref_konfig.UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Al).HighRange Then
+                    m_Al = p_ref_konfig.UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Al).HighRange
                     LaEingaben = True
                 End If
             End If
 
             If p_ref_konfig.istValueTypeIDAufkohlungsSollwert(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_C) = True Then
-                If m_C < p_ref_konfig.get_SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_C).LowRange Then
-                    m_C = p_ref_konfig.get_SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_C).LowRange
+                If m_C < p_ref_konfig.SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_C).LowRange Then
+                    m_C = p_ref_konfig.SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_C).LowRange
                     LaEingaben = True
                 End If
 
-                If m_C > p_ref_konfig.get_SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_C).HighRange Then
-                    m_C = p_ref_konfig.get_SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_C).HighRange
+                If m_C > p_ref_konfig.SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_C).HighRange Then
+                    m_C = p_ref_konfig.SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_C).HighRange
                     LaEingaben = True
                 End If
             Else
-                If m_C < p_ref_konfig.get_UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_C).LowRange Then
-                    m_C = p_ref_konfig.get_UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_C).LowRange
+                If m_C < p_ref_konfig.UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_C).LowRange Then
+                    m_C = p_ref_konfig.UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_C).LowRange
                     LaEingaben = True
                 End If
 
-                If m_C > p_ref_konfig.get_UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_C).HighRange Then
-                    m_C = p_ref_konfig.get_UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_C).HighRange
+                If m_C > p_ref_konfig.UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_C).HighRange Then
+                    m_C = p_ref_konfig.UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_C).HighRange
                     LaEingaben = True
                 End If
             End If
 
             If p_ref_konfig.istValueTypeIDAufkohlungsSollwert(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Cr) = True Then
-                If m_Cr < p_ref_konfig.get_SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Cr).LowRange Then
-                    m_Cr = p_ref_konfig.get_SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Cr).LowRange
+                If m_Cr < p_ref_konfig.SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Cr).LowRange Then
+                    m_Cr = p_ref_konfig.SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Cr).LowRange
                     LaEingaben = True
                 End If
 
-                If m_Cr > p_ref_konfig.get_SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Cr).HighRange Then
-                    m_Cr = p_ref_konfig.get_SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Cr).HighRange
+                If m_Cr > p_ref_konfig.SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Cr).HighRange Then
+                    m_Cr = p_ref_konfig.SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Cr).HighRange
                     LaEingaben = True
                 End If
             Else
-                If m_Cr < p_ref_konfig.get_UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Cr).LowRange Then
-                    m_Cr = p_ref_konfig.get_UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Cr).LowRange
+                If m_Cr < p_ref_konfig.UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Cr).LowRange Then
+                    m_Cr = p_ref_konfig.UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Cr).LowRange
                     LaEingaben = True
                 End If
 
-                If m_Cr > p_ref_konfig.get_UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Cr).HighRange Then
-                    m_Cr = p_ref_konfig.get_UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Cr).HighRange
+                If m_Cr > p_ref_konfig.UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Cr).HighRange Then
+                    m_Cr = p_ref_konfig.UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Cr).HighRange
                     LaEingaben = True
                 End If
             End If
 
             If p_ref_konfig.istValueTypeIDAufkohlungsSollwert(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Cu) = True Then
-                If m_Cu < p_ref_konfig.get_SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Cu).LowRange Then
-                    m_Cu = p_ref_konfig.get_SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Cu).LowRange
+                If m_Cu < p_ref_konfig.SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Cu).LowRange Then
+                    m_Cu = p_ref_konfig.SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Cu).LowRange
                     LaEingaben = True
                 End If
 
-                If m_Cu > p_ref_konfig.get_SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Cu).HighRange Then
-                    m_Cu = p_ref_konfig.get_SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Cu).HighRange
+                If m_Cu > p_ref_konfig.SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Cu).HighRange Then
+                    m_Cu = p_ref_konfig.SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Cu).HighRange
                     LaEingaben = True
                 End If
 
             Else
-                If m_Cu < p_ref_konfig.get_UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Cu).LowRange Then
-                    m_Cu = p_ref_konfig.get_UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Cu).LowRange
+                If m_Cu < p_ref_konfig.UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Cu).LowRange Then
+                    m_Cu = p_ref_konfig.UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Cu).LowRange
                     LaEingaben = True
                 End If
 
-                If m_Cu > p_ref_konfig.get_UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Cu).HighRange Then
-                    m_Cu = p_ref_konfig.get_UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Cu).HighRange
+                If m_Cu > p_ref_konfig.UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Cu).HighRange Then
+                    m_Cu = p_ref_konfig.UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Cu).HighRange
                     LaEingaben = True
                 End If
 
             End If
 
             If p_ref_konfig.istValueTypeIDAufkohlungsSollwert(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Mn) = True Then
-                If m_Mn < p_ref_konfig.get_SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Mn).LowRange Then
-                    m_Mn = p_ref_konfig.get_SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Mn).LowRange
+                If m_Mn < p_ref_konfig.SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Mn).LowRange Then
+                    m_Mn = p_ref_konfig.SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Mn).LowRange
                     LaEingaben = True
                 End If
 
-                If m_Mn > p_ref_konfig.get_SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Mn).HighRange Then
-                    m_Mn = p_ref_konfig.get_SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Mn).HighRange
+                If m_Mn > p_ref_konfig.SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Mn).HighRange Then
+                    m_Mn = p_ref_konfig.SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Mn).HighRange
                     LaEingaben = True
                 End If
             Else
-                If m_Mn < p_ref_konfig.get_UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Mn).LowRange Then
-                    m_Mn = p_ref_konfig.get_UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Mn).LowRange
+                If m_Mn < p_ref_konfig.UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Mn).LowRange Then
+                    m_Mn = p_ref_konfig.UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Mn).LowRange
                     LaEingaben = True
                 End If
 
-                If m_Mn > p_ref_konfig.get_UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Mn).HighRange Then
-                    m_Mn = p_ref_konfig.get_UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Mn).HighRange
+                If m_Mn > p_ref_konfig.UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Mn).HighRange Then
+                    m_Mn = p_ref_konfig.UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Mn).HighRange
                     LaEingaben = True
                 End If
 
             End If
 
             If p_ref_konfig.istValueTypeIDAufkohlungsSollwert(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Mo) = True Then
-                If m_Mo < p_ref_konfig.get_SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Mo).LowRange Then
-                    m_Mo = p_ref_konfig.get_SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Mo).LowRange
+                If m_Mo < p_ref_konfig.SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Mo).LowRange Then
+                    m_Mo = p_ref_konfig.SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Mo).LowRange
                     LaEingaben = True
                 End If
 
-                If m_Mo > p_ref_konfig.get_SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Mo).HighRange Then
-                    m_Mo = p_ref_konfig.get_SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Mo).HighRange
+                If m_Mo > p_ref_konfig.SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Mo).HighRange Then
+                    m_Mo = p_ref_konfig.SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Mo).HighRange
                     LaEingaben = True
                 End If
             Else
-                If m_Mo < p_ref_konfig.get_UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Mo).LowRange Then
-                    m_Mo = p_ref_konfig.get_UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Mo).LowRange
+                If m_Mo < p_ref_konfig.UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Mo).LowRange Then
+                    m_Mo = p_ref_konfig.UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Mo).LowRange
                     LaEingaben = True
                 End If
 
-                If m_Mo > p_ref_konfig.get_UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Mo).HighRange Then
-                    m_Mo = p_ref_konfig.get_UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Mo).HighRange
+                If m_Mo > p_ref_konfig.UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Mo).HighRange Then
+                    m_Mo = p_ref_konfig.UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Mo).HighRange
                     LaEingaben = True
                 End If
             End If
 
             If p_ref_konfig.istValueTypeIDAufkohlungsSollwert(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Ni) = True Then
-                If m_Ni < p_ref_konfig.get_SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Ni).LowRange Then
-                    m_Ni = p_ref_konfig.get_SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Ni).LowRange
+                If m_Ni < p_ref_konfig.SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Ni).LowRange Then
+                    m_Ni = p_ref_konfig.SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Ni).LowRange
                     LaEingaben = True
                 End If
 
-                If m_Ni > p_ref_konfig.get_SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Ni).HighRange Then
-                    m_Ni = p_ref_konfig.get_SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Ni).HighRange
+                If m_Ni > p_ref_konfig.SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Ni).HighRange Then
+                    m_Ni = p_ref_konfig.SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Ni).HighRange
                     LaEingaben = True
                 End If
             Else
-                If m_Ni < p_ref_konfig.get_UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Ni).LowRange Then
-                    m_Ni = p_ref_konfig.get_UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Ni).LowRange
+                If m_Ni < p_ref_konfig.UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Ni).LowRange Then
+                    m_Ni = p_ref_konfig.UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Ni).LowRange
                     LaEingaben = True
                 End If
 
-                If m_Ni > p_ref_konfig.get_UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Ni).HighRange Then
-                    m_Ni = p_ref_konfig.get_UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Ni).HighRange
+                If m_Ni > p_ref_konfig.UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Ni).HighRange Then
+                    m_Ni = p_ref_konfig.UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Ni).HighRange
                     LaEingaben = True
                 End If
             End If
 
             If p_ref_konfig.istValueTypeIDAufkohlungsSollwert(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_P) = True Then
-                If m_P < p_ref_konfig.get_SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_P).LowRange Then
-                    m_P = p_ref_konfig.get_SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_P).LowRange
+                If m_P < p_ref_konfig.SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_P).LowRange Then
+                    m_P = p_ref_konfig.SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_P).LowRange
                     LaEingaben = True
                 End If
 
-                If m_P > p_ref_konfig.get_SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_P).HighRange Then
-                    m_P = p_ref_konfig.get_SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_P).HighRange
+                If m_P > p_ref_konfig.SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_P).HighRange Then
+                    m_P = p_ref_konfig.SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_P).HighRange
                     LaEingaben = True
                 End If
             Else
-                If m_P < p_ref_konfig.get_UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_P).LowRange Then
-                    m_P = p_ref_konfig.get_UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_P).LowRange
+                If m_P < p_ref_konfig.UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_P).LowRange Then
+                    m_P = p_ref_konfig.UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_P).LowRange
                     LaEingaben = True
                 End If
 
-                If m_P > p_ref_konfig.get_UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_P).HighRange Then
-                    m_P = p_ref_konfig.get_UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_P).HighRange
+                If m_P > p_ref_konfig.UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_P).HighRange Then
+                    m_P = p_ref_konfig.UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_P).HighRange
                     LaEingaben = True
                 End If
             End If
 
             If p_ref_konfig.istValueTypeIDAufkohlungsSollwert(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_S) = True Then
-                If m_S < p_ref_konfig.get_SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_S).LowRange Then
-                    m_S = p_ref_konfig.get_SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_S).LowRange
+                If m_S < p_ref_konfig.SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_S).LowRange Then
+                    m_S = p_ref_konfig.SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_S).LowRange
                     LaEingaben = True
                 End If
 
-                If m_S > p_ref_konfig.get_SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_S).HighRange Then
-                    m_S = p_ref_konfig.get_SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_S).HighRange
+                If m_S > p_ref_konfig.SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_S).HighRange Then
+                    m_S = p_ref_konfig.SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_S).HighRange
                     LaEingaben = True
                 End If
             Else
-                If m_S < p_ref_konfig.get_UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_S).LowRange Then
-                    m_S = p_ref_konfig.get_UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_S).LowRange
+                If m_S < p_ref_konfig.UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_S).LowRange Then
+                    m_S = p_ref_konfig.UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_S).LowRange
                     LaEingaben = True
                 End If
 
-                If m_S > p_ref_konfig.get_UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_S).HighRange Then
-                    m_S = p_ref_konfig.get_UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_S).HighRange
+                If m_S > p_ref_konfig.UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_S).HighRange Then
+                    m_S = p_ref_konfig.UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_S).HighRange
                     LaEingaben = True
                 End If
             End If
 
             If p_ref_konfig.istValueTypeIDAufkohlungsSollwert(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Si) = True Then
-                If m_Si < p_ref_konfig.get_SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Si).LowRange Then
-                    m_Si = p_ref_konfig.get_SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Si).LowRange
+                If m_Si < p_ref_konfig.SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Si).LowRange Then
+                    m_Si = p_ref_konfig.SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Si).LowRange
                     LaEingaben = True
                 End If
 
-                If m_Si > p_ref_konfig.get_SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Si).HighRange Then
-                    m_Si = p_ref_konfig.get_SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Si).HighRange
+                If m_Si > p_ref_konfig.SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Si).HighRange Then
+                    m_Si = p_ref_konfig.SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Si).HighRange
                     LaEingaben = True
                 End If
             Else
-                If m_Si < p_ref_konfig.get_UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Si).LowRange Then
-                    m_Si = p_ref_konfig.get_UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Si).LowRange
+                If m_Si < p_ref_konfig.UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Si).LowRange Then
+                    m_Si = p_ref_konfig.UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Si).LowRange
                     LaEingaben = True
                 End If
 
-                If m_Si > p_ref_konfig.get_UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Si).HighRange Then
-                    m_Si = p_ref_konfig.get_UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Si).HighRange
+                If m_Si > p_ref_konfig.UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Si).HighRange Then
+                    m_Si = p_ref_konfig.UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_Si).HighRange
                     LaEingaben = True
                 End If
             End If
 
 
             If p_ref_konfig.istValueTypeIDAufkohlungsSollwert(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_V) = True Then
-                If m_V < p_ref_konfig.get_SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_V).LowRange Then
-                    m_V = p_ref_konfig.get_SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_V).LowRange
+                If m_V < p_ref_konfig.SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_V).LowRange Then
+                    m_V = p_ref_konfig.SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_V).LowRange
                     LaEingaben = True
                 End If
 
-                If m_V > p_ref_konfig.get_SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_V).HighRange Then
-                    m_V = p_ref_konfig.get_SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_V).HighRange
+                If m_V > p_ref_konfig.SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_V).HighRange Then
+                    m_V = p_ref_konfig.SollwertKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_V).HighRange
                     LaEingaben = True
                 End If
             Else
-                If m_V < p_ref_konfig.get_UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_V).LowRange Then
-                    m_V = p_ref_konfig.get_UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_V).LowRange
+                If m_V < p_ref_konfig.UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_V).LowRange Then
+                    m_V = p_ref_konfig.UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_V).LowRange
                     LaEingaben = True
                 End If
 
-                If m_V > p_ref_konfig.get_UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_V).HighRange Then
-                    m_V = p_ref_konfig.get_UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_V).HighRange
+                If m_V > p_ref_konfig.UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_V).HighRange Then
+                    m_V = p_ref_konfig.UserdataKonfigByWerteID(AnwKonfiguration.enAufkohlenKonfigMapping.Anteil_V).HighRange
                     LaEingaben = True
                 End If
             End If

@@ -961,7 +961,7 @@ Public Class XMLProcstep
 
                 ' The addElement overload above takes no exit, so the single pointer to the
                 ' end is added here as pointer 1.
-                p_verfahrensschritt.Item(last_element_no_without_ende_element).addZeiger(1, p_own_ende_element_no, VZeiger.enZeigerTyp.Orthogonal, False, 30, New List(Of Point), p_verfahrensschritt.ProcstepNo)
+                p_verfahrensschritt(last_element_no_without_ende_element).addZeiger(1, p_own_ende_element_no, VZeiger.enZeigerTyp.Orthogonal, False, 30, New List(Of Point), p_verfahrensschritt.ProcstepNo)
 
                 ' Letzte Id abspeichern
                 p_last_element_no = next_element_no
@@ -2320,7 +2320,7 @@ Public Class XMLProcstep
 
         For Each subsubarticle1 As XmlNode In subarticle.ChildNodes
             If (subsubarticle1.Name = "Element") Then
-                readElement(subsubarticle1, verfahrensschritte.Item(id), ecs_sprachkuerzel, p_sprachen, p_read_configurator_relevant_things, p_konfig, p_expand_ak_maktros)
+                readElement(subsubarticle1, verfahrensschritte(id), ecs_sprachkuerzel, p_sprachen, p_read_configurator_relevant_things, p_konfig, p_expand_ak_maktros)
             End If
         Next
     End Sub
@@ -2416,7 +2416,7 @@ Public Class XMLProcstep
                         addElementsForAKMakro(e_typ, p_konfig, p_verfahrensschritt, ecs_sprachkuerzel, p_sprachen, p_read_configurator_relevant_things, el_exit_no, e_id, temp_no, True)
                     Else
                         p_verfahrensschritt.addElement(e_id, e_typ, posx, posy, p_sprachen, 0)
-                        p_verfahrensschritt.Item(e_id).addZeiger(1, el_exit_no, el_typ, el_flipped, el_labeldistance, el_ploys, p_verfahrensschritt.ProcstepNo)
+                        p_verfahrensschritt(e_id).addZeiger(1, el_exit_no, el_typ, el_flipped, el_labeldistance, el_ploys, p_verfahrensschritt.ProcstepNo)
                     End If
                 End If
             Next
@@ -2431,7 +2431,7 @@ Public Class XMLProcstep
 
                 If ((subsubarticle1.Name = "WindowTexts") And (p_read_configurator_relevant_things)) Then
                     If (subsubarticle1.Attributes("EPAM_TextNo") IsNot Nothing) Then
-                        p_verfahrensschritt.Item(e_id).EPAM_Text_No = CByte(subsubarticle1.Attributes("EPAM_TextNo").Value)
+                        p_verfahrensschritt(e_id).EPAM_Text_No = CByte(subsubarticle1.Attributes("EPAM_TextNo").Value)
                     End If
 
                     Dim window_texts As New HlpSprachkuerzelStringInfoListe
@@ -2448,8 +2448,8 @@ Public Class XMLProcstep
 
                     ' Languages missing from the file are filled in for the element type
                     ' before the list replaces the element's texts.
-                    Call VElement.fuegeFehlendeSprachenInFenstertexteEin(p_verfahrensschritt.Item(e_id).Typ, False, window_texts, p_sprachen)
-                    p_verfahrensschritt.Item(e_id).replaceFenstertexteListe(window_texts)
+                    Call VElement.fuegeFehlendeSprachenInFenstertexteEin(p_verfahrensschritt(e_id).Typ, False, window_texts, p_sprachen)
+                    p_verfahrensschritt(e_id).replaceFenstertexteListe(window_texts)
                 End If
 
                 If (subsubarticle1.Name = "Track") Then
@@ -2459,7 +2459,7 @@ Public Class XMLProcstep
                     ' ExitNo.
                     If ((e_typ = enVElementTyp.Spur_Und) Or (e_typ = enVElementTyp.Spur_Verriegelung) Or (e_typ = enVElementTyp.Spurzustands_Verzweigung)) Then
                         If (subsubarticle1.Attributes("No") IsNot Nothing) Then
-                            p_verfahrensschritt.Item(e_id).addSteuerspurNo(CShort(subsubarticle1.Attributes("No").Value))
+                            p_verfahrensschritt(e_id).addSteuerspurNo(CShort(subsubarticle1.Attributes("No").Value))
                         Else
                             Throw New Exception("XMLProcstep.readElement.Track no No or ExitNo")
                         End If
@@ -2467,7 +2467,7 @@ Public Class XMLProcstep
                         If ((subsubarticle1.Attributes("No") IsNot Nothing) And (subsubarticle1.Attributes("ExitNo") IsNot Nothing)) Then
 
 
-                            p_verfahrensschritt.Item(e_id).addSteuerspurNo(CShort(subsubarticle1.Attributes("No").Value))
+                            p_verfahrensschritt(e_id).addSteuerspurNo(CShort(subsubarticle1.Attributes("No").Value))
 
                             Dim el_typ As VZeiger.enZeigerTyp = VZeiger.enZeigerTyp.Orthogonal
                             Dim el_flipped As Boolean = False
@@ -2496,7 +2496,7 @@ Public Class XMLProcstep
                                 Next
                             End If
 
-                            p_verfahrensschritt.Item(e_id).addZeiger(count_ze, CShort(subsubarticle1.Attributes("ExitNo").Value), el_typ, el_flipped, el_labeldistance, el_ploys, p_verfahrensschritt.ProcstepNo)
+                            p_verfahrensschritt(e_id).addZeiger(count_ze, CShort(subsubarticle1.Attributes("ExitNo").Value), el_typ, el_flipped, el_labeldistance, el_ploys, p_verfahrensschritt.ProcstepNo)
                             count_ze += 1
                         Else
                             Throw New Exception("XMLProcstep.readElement.Track no No or ExitNo")
@@ -2534,7 +2534,7 @@ Public Class XMLProcstep
                             Next
                         End If
 
-                        p_verfahrensschritt.Item(e_id).addZeiger(count_ze, CShort(subsubarticle1.Attributes("ExitNo").Value), el_typ, el_flipped, el_labeldistance, el_ploys, p_verfahrensschritt.ProcstepNo)
+                        p_verfahrensschritt(e_id).addZeiger(count_ze, CShort(subsubarticle1.Attributes("ExitNo").Value), el_typ, el_flipped, el_labeldistance, el_ploys, p_verfahrensschritt.ProcstepNo)
                         count_ze += 1
                     Else
                         Throw New Exception("XMLProcstep.readElement.Pointer no ExitNo")
@@ -2543,7 +2543,7 @@ Public Class XMLProcstep
 
                 If (subsubarticle1.Name = "SetValue") Then
                     If (subsubarticle1.Attributes("No") IsNot Nothing) Then
-                        p_verfahrensschritt.Item(e_id).addSollwertNo(CShort(subsubarticle1.Attributes("No").Value))
+                        p_verfahrensschritt(e_id).addSollwertNo(CShort(subsubarticle1.Attributes("No").Value))
                     Else
                         Throw New Exception("XMLProcstep.readElement.SetValue no No")
                     End If

@@ -4,6 +4,7 @@ Public Class Monitor
 
   Public Enum Type
     Info
+    Information = Info
     Warning
     [Error]
     Err

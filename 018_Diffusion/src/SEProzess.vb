@@ -141,7 +141,7 @@ Public Class SEProzess
 
         Public Property ColumnGridIndex As Integer
         Public Property Verfahrensschritt_No As Integer
-        Public Property DauerInMinuten As Double
+        Public Property DauerInMinuten As Integer
         Public Property Temp_Typ As Temperatursteuerung
         Public Property Temp_Strg As Double
         Public Property CPegel_Typ As C_Pegel_Steuerung

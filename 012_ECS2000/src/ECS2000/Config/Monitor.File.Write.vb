@@ -3,10 +3,11 @@ Imports System.IO
 Namespace ECS2000.Config
 ''' <summary>
 ''' The file monitor that CLS_Registry logs its registry failures to: one log file per client and
-''' day in WorkPath (ClientName_yyyyMMdd.log). Friend, so that it does not hide Se.Monitor from
-''' the programs that import ECS2000.Config.
+''' day in WorkPath (ClientName_yyyyMMdd.log). Nested in CLS_Registry, so that it does not hide
+''' Se.Monitor from the programs that import ECS2000.Config.
 ''' </summary>
-Friend NotInheritable Class Monitor
+Partial Public Class CLS_Registry
+Private NotInheritable Class Monitor
     Friend NotInheritable Class File
         Friend Class Write
             Enum MonDebugLevel
@@ -46,5 +47,6 @@ Friend NotInheritable Class Monitor
             End Sub
         End Class
     End Class
+End Class
 End Class
 End Namespace
