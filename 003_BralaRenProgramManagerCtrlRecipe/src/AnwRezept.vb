@@ -495,7 +495,7 @@ Partial Public Class AnwRezept
                 For Each sollwert As HlpDoubleInfo In abschnitt.Sollwerte
                     If sollwert.Index >= 1 AndAlso Not _konfig.Proctep(abschnitt.VerfahrensschrittNo).SollwertFree(CShort(sollwert.Index)) Then
                         If seg_no = 0 Then
-                            Me(seg_no, sollwert.Index) = _konfig.Sollwerte(sollwert.Index).DefaultValue
+                            Me(seg_no, sollwert.Index) = _konfig(sollwert.Index).DefaultValue
                         Else
                             Me(seg_no, sollwert.Index) = Me(seg_no - 1, sollwert.Index)
                         End If

@@ -709,7 +709,7 @@ Public Class AnwRezeptverwaltung
             ' matches any case.
             If dateiname.EndsWith(".xml") Then
                 Dim Nummerstr As String = dateiname.Remove(dateiname.LastIndexOf("."), dateiname.Length - dateiname.LastIndexOf("."))
-                Nummerstr = Nummerstr.Remove(0, Nummerstr.LastIndexOf("\") + 1)
+                Nummerstr = Nummerstr.Remove(0, Nummerstr.LastIndexOfAny("\/".ToCharArray()) + 1)
                 Dim RezeptNummer As Integer = 0
                 If (Integer.TryParse(Nummerstr, RezeptNummer)) Then
                     If (RezeptNummer > aktuellGroessteRezeptNr) Then aktuellGroessteRezeptNr = RezeptNummer
@@ -824,7 +824,7 @@ Public Class AnwRezeptverwaltung
     Public Shared Function getDateinameOnlyFromPfad(ByVal str_dateiname_plus_pfad As String) As String
         Dim pos As Integer = str_dateiname_plus_pfad.LastIndexOf(".")
         Dim tmp As String = str_dateiname_plus_pfad.Remove(pos, str_dateiname_plus_pfad.Length - pos)
-        Dim pos2 As Integer = str_dateiname_plus_pfad.LastIndexOf("\")
+        Dim pos2 As Integer = str_dateiname_plus_pfad.LastIndexOfAny("\/".ToCharArray())
         If pos2 >= 0 Then Return tmp.Remove(0, pos2 + 1) Else Return tmp
     End Function
 

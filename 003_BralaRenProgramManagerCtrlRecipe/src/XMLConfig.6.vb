@@ -208,9 +208,9 @@ Partial Public Class XMLConfig
                      ' Index 0 is never treated as locked. The first segment has no previous
                      ' value, so a locked setpoint must equal the configured default instead.
                      If sollwert.Index >= 1 And Proctep(abschnitt.VerfahrensschrittNo).SollwertFree(CShort(sollwert.Index)) = False Then
-                        If sollwert.Wert <> Me.Sollwerte(sollwert.Index).DefaultValue Then
-                           Msg(Type.Information, "Setvalue-Enabled-Error(1)", "SetVal.No: " & sollwert.Index, "ProcS.No: " & abschnitt.VerfahrensschrittNo, "Seg.No: " & abschnitt.SegmentNo, "Def.Val: " & Me.Sollwerte(sollwert.Index).DefaultValue, "Sp.Val: " & sollwert.Wert)
-                           Debug.WriteLine("********** sw_no: " & sollwert.Index & ", ProcstepNo: " & abschnitt.VerfahrensschrittNo & ", AbschnittNo: " & abschnitt.SegmentNo & ", Sollwert-Enabled-Error(1), , default: " & Me.Sollwerte(sollwert.Index).DefaultValue & ", actualVal: " & sollwert.Wert)
+                        If sollwert.Wert <> Me(sollwert.Index).DefaultValue Then
+                           Msg(Type.Information, "Setvalue-Enabled-Error(1)", "SetVal.No: " & sollwert.Index, "ProcS.No: " & abschnitt.VerfahrensschrittNo, "Seg.No: " & abschnitt.SegmentNo, "Def.Val: " & Me(sollwert.Index).DefaultValue, "Sp.Val: " & sollwert.Wert)
+                           Debug.WriteLine("********** sw_no: " & sollwert.Index & ", ProcstepNo: " & abschnitt.VerfahrensschrittNo & ", AbschnittNo: " & abschnitt.SegmentNo & ", Sollwert-Enabled-Error(1), , default: " & Me(sollwert.Index).DefaultValue & ", actualVal: " & sollwert.Wert)
                            Return False
                         End If
                      End If
@@ -220,12 +220,12 @@ Partial Public Class XMLConfig
                      ' The limits are inclusive; only values strictly below LowRange or above
                      ' HighRange fail. The first segment is not range-checked. Index 0 is
                      ' range-checked here even though it is never lock-checked.
-                     If sollwert.Wert < Me.Sollwerte(sollwert.Index).LowRange Then
+                     If sollwert.Wert < Me(sollwert.Index).LowRange Then
                         Debug.WriteLine("istRezeptGueltigBezueglichDerKonfig - SegNo: " & abschnitt.SegmentNo & ", SwNo: " & sollwert.Index & ", Sollwert below Min")
                         Msg(Type.Information, "Setvalue below LowRange-Value", "SetvalueNo:" & sollwert.Index, "SegNo:" & abschnitt.SegmentNo, "Value:" & sollwert.Wert)
                         Return False
                      End If
-                     If sollwert.Wert > Me.Sollwerte(sollwert.Index).HighRange Then
+                     If sollwert.Wert > Me(sollwert.Index).HighRange Then
                         Debug.WriteLine("istRezeptGueltigBezueglichDerKonfig - SegNo: " & abschnitt.SegmentNo & ", SwNo: " & sollwert.Index & ", Sollwert above Max")
                         Msg(Type.Information, "Setvalue above High Range-Value", "SetvalueNo:" & sollwert.Index, "SegNo:" & abschnitt.SegmentNo, "Value:" & sollwert.Wert)
                         Return False

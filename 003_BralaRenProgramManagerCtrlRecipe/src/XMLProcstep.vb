@@ -1312,7 +1312,7 @@ Public Class XMLProcstep
                 Case AnwKonfiguration.enProcessStepWerteID.CDiff_Cooling
                     ps3 = createProcstep(p_doc, p_standard_ak_config.ProcstepNoByWerteID(AnwKonfiguration.enProcessStepWerteID.CDiff_Cooling), "Kühlen")
                     createAKProcstepStartElementAsXML(p_doc, ps3, 1, 2, New Point(0, 0), VZeiger.enZeigerTyp.Orthogonal, False, New List(Of Point), VElement.erzeugeDefaultFenstertexteInAllenSprachen(enVElementTyp.Start, False, sprachen))
-                    doExpandAKMakroAndClientSpecificSetvaluesAndTracks(enVElementTyp.AK_Makro_Kuehlen, prozessschritt.No, ps3, p_standard_ak_config, p_doc, p_expand_makros, sprachen)
+                    doExpandAKMakroAndClientSpecificSetvaluesAndTracks(enVElementTyp.AK_Makro_KuehlenDiffusion, prozessschritt.No, ps3, p_standard_ak_config, p_doc, p_expand_makros, sprachen)
                     createAKProcstepEndeElementAsXML(p_doc, ps3, 3, New Point(0, 0), VElement.erzeugeDefaultFenstertexteInAllenSprachen(enVElementTyp.Ende, False, sprachen))
                     pss.AppendChild(ps3)
 
@@ -1333,7 +1333,7 @@ Public Class XMLProcstep
                 Case AnwKonfiguration.enProcessStepWerteID.CDiff_CoolingDiffusion
                     ps6 = createProcstep(p_doc, p_standard_ak_config.ProcstepNoByWerteID(AnwKonfiguration.enProcessStepWerteID.CDiff_CoolingDiffusion), "Kühlen-Diffusion")
                     createAKProcstepStartElementAsXML(p_doc, ps6, 1, 2, New Point(0, 0), VZeiger.enZeigerTyp.Orthogonal, False, New List(Of Point), VElement.erzeugeDefaultFenstertexteInAllenSprachen(enVElementTyp.Ende, False, sprachen))
-                    doExpandAKMakroAndClientSpecificSetvaluesAndTracks(enVElementTyp.AK_Makro_KuehlenDiffusion, prozessschritt.No, ps6, p_standard_ak_config, p_doc, p_expand_makros, sprachen)
+                    doExpandAKMakroAndClientSpecificSetvaluesAndTracks(enVElementTyp.AK_Makro_Kuehlen, prozessschritt.No, ps6, p_standard_ak_config, p_doc, p_expand_makros, sprachen)
                     createAKProcstepEndeElementAsXML(p_doc, ps6, 3, New Point(0, 0), VElement.erzeugeDefaultFenstertexteInAllenSprachen(enVElementTyp.Ende, False, sprachen))
                     pss.AppendChild(ps6)
 

@@ -260,7 +260,7 @@ Public Class UCRecipeGroupSelection
         Get
             ' Each access asks the grid again, so callers that read Rezepte several times get a
             ' fresh list each time.
-            Return my_flexGroupControl.Item(True)
+            Return my_flexGroupControl.Rezepte(True)
         End Get
     End Property
 

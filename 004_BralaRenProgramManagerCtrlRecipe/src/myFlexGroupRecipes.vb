@@ -362,11 +362,11 @@ Public Class myFlexGroupRecipes
             ' list.
             For Each selRow As C1.Win.C1FlexGrid.Row In Grid.Rows
                 For Each rezept As AnwECSExport.ICRezept In p_ecs_export.Rezepte
-                    ' Rows with Index 0 are skipped. A row matches the first recipe whose ID
+                    ' Fixed rows and group nodes are skipped. A row matches the first recipe whose ID
                     ' equals the Guid stored in its file cell. The result follows grid order,
                     ' including the current sort and filter, not the order of
                     ' p_ecs_export.Rezepte.
-                    If selRow.Index > 0 AndAlso TryCast(Grid.Rows(selRow.Index).Item(enGridColumnIndex.Dateiname_and_ID), ICDateiname_AND_ID).Guid.Equals(rezept.ID) Then
+                    If selRow.Index >= Grid.Rows.Fixed AndAlso Not selRow.IsNode AndAlso TryCast(Grid.Rows(selRow.Index).Item(enGridColumnIndex.Dateiname_and_ID), ICDateiname_AND_ID).Guid.Equals(rezept.ID) Then
                         rezepte.Add(New AnwECSExport.ICRezept(rezept))
                         Exit For
                     End If
@@ -381,11 +381,11 @@ Public Class myFlexGroupRecipes
     End Function
 
     ''' <summary>
-    ''' Default property. Rezepte() returns the selected recipes, Rezepte(False) returns all
+    ''' Rezepte() returns the selected recipes, Rezepte(False) returns all
     ''' listed recipes in ListBox mode. The result is Nothing if none are found or if an error
     ''' occurs.
     ''' </summary>
-    Default Public ReadOnly Property Rezepte(Optional ByVal only_selected As Boolean = True) As List(Of HlpRezeptInfo)
+    Public ReadOnly Property Rezepte(Optional ByVal only_selected As Boolean = True) As List(Of HlpRezeptInfo)
         Get
             Try
                 Dim rezepte_liste As New List(Of HlpRezeptInfo)

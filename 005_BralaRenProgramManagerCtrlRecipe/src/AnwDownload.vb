@@ -118,12 +118,12 @@ Public Class AnwDownload
         Else
             Dim prozess_arg As String
             ' Parts are joined without spaces. For example, unit "U1", ID 3, slot 5 and path
-            ' C:\t\e.mdb give -N:"U1"-I:"3"-S:"5"-P:"C:\t\e.mdb.
-            prozess_arg = "-N:""" & p_program.Anlage & """-I:""" & p_program.AnlagenID & """-S:""" & p_program.Programspeicherplatz & """-P:""" & pfad_zu_leerer_recipe_mdb
+            ' C:\t\e.mdb give -N:"U1"-I:"3"-S:"5"-P:"C:\t\e.mdb".
+            prozess_arg = "-N:""" & p_program.Anlage & """-I:""" & p_program.AnlagenID & """-S:""" & p_program.Programspeicherplatz & """-P:""" & pfad_zu_leerer_recipe_mdb & """"
             ' Only slot 0 together with the registry flag for the operating program adds the
-            ' running-unit switch. Its leading quote then follows the path directly.
+            ' running-unit switch.
             If p_program.Programspeicherplatz = 0 And AnwECSRegistry.allowRecipeDownloadToOperatingProgramIfUnitStateIsSomethingLikeRunning Then
-                prozess_arg = prozess_arg & """-AllowRunningUnit"""
+                prozess_arg = prozess_arg & "-AllowRunningUnit"
             End If
             pag_buttons_sperren.BackButtonEnabled = DevComponents.DotNetBar.eWizardButtonState.[True]
             pag_buttons_sperren.FinishButtonEnabled = DevComponents.DotNetBar.eWizardButtonState.[True]
@@ -394,11 +394,11 @@ Public Class AnwDownload
 
                 Dim download_Rezept As New AnwRezept
                 ' The upload is imported without a reference unit. Any result other than
-                ' Abgeschlossen is logged and shown as a conversion error, and no comparison
+                ' OK is logged and shown as a conversion error, and no comparison
                 ' runs.
                 Dim importstatus As AnwRezept.enE2000RezeptImport = download_Rezept.importiereECS2000REZRezeptFromUploadOrImport(AnwUpload.getRezeptUploadFileDateinameMitPfadUndEndung(p_ofenID, p_programmspeicherplatz_no), AnwECSRegistry.PfadRecipeUploadDestination, AnwECSExport.ohneReferenzofenID, Nothing, p_procstep_catalog, False)
 
-                If importstatus <> AnwRezept.enE2000RezeptImport.Abgeschlossen Then
+                If importstatus <> AnwRezept.enE2000RezeptImport.OK Then
                     Se.Monitor.Msg(Se.Monitor.Type.Error, "Recipe-Upload error", importstatus, importstatus.ToString, "No: " & p_programmspeicherplatz_no, "Is operating prg: " & (Not p_ctrl_editor Is Nothing).ToString)
                     fg_result.addResultRow(False, ecs_sprache.translateText(3705, AnwECSRegistry.Sprachkuerzel, "Das Programm konnte nicht konvertiert werden") & "!", p_upload_timer.Programmname)
                 Else
@@ -957,6 +957,31 @@ Public Class AnwDownload
         Upload_empfangen_beendet = 7
 
         Fehler = 5 '* Anwendung
+
+        ' The names the transfer programs (001, 008) give these states, in the order AnwDownload raises them.
+        Uploadstart = Init
+        noDownloadRunning = Init
+        Abgebrochen = Init
+        Leerlauf = Anwendungsstart
+        NothingMeansNothing = Anwendungsstart
+        SendeDownload = Download_senden_gestartet
+        SchreibstartRueckmeldung = Download_senden_gestartet
+        downloadStartetLoescheSteuerwort1und2 = Download_senden_gestartet
+        VergleicheDownload = Download_senden_beendet
+        downloadAktivSendeDatenAllerFGaufDB20 = Download_senden_beendet
+        SendeUpload = Upload_zum_Vergleich_empfangen_gestartet
+        TransferingPreviousProgramFromUnitToPC = Upload_zum_Vergleich_empfangen_gestartet
+        RezeptVedgleichAktiv = Upload_zum_Vergleich_empfangen_gestartet
+        senteDatenAufSteuerungWirdAufKorrektheituntersucht = Upload_zum_Vergleich_empfangen_gestartet
+        DownloadErfolgreich = Upload_zum_Vergleich_empfangen_beendet
+        downloadFertigSetzeAnwDownloadStatusAufNoDownloadRunning = Upload_zum_Vergleich_empfangen_beendet
+        ButForSureAndBecauSECSIsCrassSomeErrorHasAccured = Fehler
+        DownloadFehlgeschlagen = Fehler
+        AbgebrocheneUebertragung = Fehler
+        waehrendUploadAufSteuerungWurdeAbgebrochen = Fehler
+        UploadAktiv = Upload_empfangen_gestartet
+        uploadStartetSendeSteuerwort1auf80 = Upload_empfangen_gestartet
+        uploadAktivLoescheSteuerwort1und2 = Upload_empfangen_beendet
 
     End Enum
 End Class

@@ -194,10 +194,10 @@ Public Class AnwUpload
 				, p_referenzofen_id, p_ofengruppe, p_procstep_catalog, False)
 			Debug.WriteLine("importiereECS2000REZRezeptFromUploadOrImport.result: " & result.ProgrammImportResult.ToString)
 
-			If result.ProgrammImportResult = AnwRezept.enE2000RezeptImport.fileExists Then
+			If result.ProgrammImportResult = AnwRezept.enE2000RezeptImport.OK Then
 				Dim is_recipe_of_typ_carb As Boolean = result.Programm.istAufkohlProgramm
 				Dim diff_time_and_to_high_or_low As Boolean = False
-				Dim sichtbares_ergebnis As HlpRecipeSegmentComparison.enQuestionResult = HlpRecipeSegmentComparison.enQuestionResult.undefiniert
+				Dim sichtbares_ergebnis As HlpRecipeSegmentComparison.enQuestionResult = HlpRecipeSegmentComparison.enQuestionResult.None
 				Dim histeress_abschnitte As HlpRecipeSegmentComparison = New HlpRecipeSegmentComparison
 				If is_recipe_of_typ_carb Then
 					' Starts True, so no difference is flagged unless the check leaves it False.
@@ -251,7 +251,7 @@ Public Class AnwUpload
 				End If
 				Return result
 			End If
-			' Non-fileExists results are returned as they are, with ExtendedResult still
+			' Non-OK results are returned as they are, with ExtendedResult still
 			' undefiniert.
 			Se.Monitor.Msg(Se.Monitor.Type.Error, "Recipe.Upload Error: " & result.ProgrammImportResult.ToString _
 				& ", Download-Status: " & AnwECSRegistry.RecipeDownloadStatus.ToString)

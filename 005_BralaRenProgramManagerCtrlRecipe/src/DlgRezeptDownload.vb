@@ -101,7 +101,7 @@ Public Class DlgRezeptDownload
 
             ' The installation list comes from the first recipe's oven group. Load rejects mixed
             ' groups, so this list fits every recipe.
-            For Each ICRezeptInfo As HlpIntInfo In p_ecs_export.get_getOfenListeFromOfengruppe(p_rezepte(0).Ofengruppe)
+            For Each ICRezeptInfo As HlpIntInfo In p_ecs_export.getOfenListeFromOfengruppe(p_rezepte(0).Ofengruppe)
                 Me.cob_anlagen.Items.Add(New HlpIntInfo(ICRezeptInfo.Index, ICRezeptInfo.Bezeichnung, False))
             Next
             Me.m_sperre_controlevents = False

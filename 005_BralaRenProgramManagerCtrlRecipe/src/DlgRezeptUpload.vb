@@ -528,7 +528,7 @@ Public Class DlgRezeptUpload
 
                     ' Among the extended results, only the diffusion exception aborts. The other
                     ' known extended results still go on to be saved.
-                    If resultInfo.ProgrammImportResult = AnwRezept.enE2000RezeptImport.erfolgreich_importiert Then
+                    If resultInfo.ProgrammImportResult = AnwRezept.enE2000RezeptImport.OK Then
                         If resultInfo.ExtendedResult <> AnwUpload.ICLeseRezeptEinResult.enExtResult.undefiniert Then
 
 

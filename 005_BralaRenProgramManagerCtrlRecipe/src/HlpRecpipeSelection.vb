@@ -1,7 +1,7 @@
 Imports BralaRen.ProgramManager.ProgramManagerCommon
 Imports BralaRen.ProgramManager.CtrlRecipeEditor
 Imports ECS2000.OPCConnectionKeeper
-Imports Se
+Imports Monitor = Se.Monitor
 
 ''' <summary>
 ''' Diese Klasse dient als HilfsContainer für Funktionen, die sowohl im CtrlRecipeSelection, als auch in anderen Ansichten mit einem

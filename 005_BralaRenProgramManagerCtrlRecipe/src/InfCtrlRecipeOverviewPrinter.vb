@@ -1,4 +1,4 @@
-Imports BralaRen.ProgramManager.ProgramManagerCommon.AnwDownload
+Imports BralaRen.ProgramManager.CtrlRecipeSelection.AnwDownload
 
 Public Interface InfAnwendungsstatus
     Sub setzteAnwendungsstatus(ByVal status As DownloadStatus)

@@ -204,7 +204,7 @@ Public Class RezeptverwaltungFlexGrid
         'mit ofengruppe suchen
         Dim versuchrezepte As Boolean = False
         Dim z As Integer = 0
-        For Each rez As AnwECSExport.ICRezept In ecs_export.get_sucheRezepte(with_ofengruppe, ofengruppe, with_ofen, ofenID, erstellt_von, erstellt_bis, veraendert_von, veraendert_bis, with_name, name, with_bemerkung, bemerkung)
+        For Each rez As AnwECSExport.ICRezept In ecs_export.sucheRezepte(with_ofengruppe, ofengruppe, with_ofen, ofenID, erstellt_von, erstellt_bis, veraendert_von, veraendert_bis, with_name, name, with_bemerkung, bemerkung)
             addRezept(rez.Dateiname, rez.Rezeptname, rez.Nr, rez.Bemerkung, rez.ID, rez.Ofengruppe, rez.ReferenzOfenID, rez.ErstelltAmString, rez.LetzteAenderungString, rez.Versuchsrezept)
             If rez.ID.Equals(vormalRezeptID) Then
                 versuchrezepte = True

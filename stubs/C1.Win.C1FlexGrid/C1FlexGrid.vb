@@ -41,6 +41,7 @@ Namespace C1.Win.C1FlexGrid
         Public Event BeforeSort(sender As Object, e As SortColEventArgs)
         Public Event AfterSort(sender As Object, e As SortColEventArgs)
         Public Event MouseHoverCell(sender As Object, e As EventArgs)
+        Public Event AfterDataRefresh(sender As Object, e As ListChangedEventArgs)
 
         Private ReadOnly _vs As New VScrollBar With {.Dock = DockStyle.Right, .Visible = False}
         Private ReadOnly _hs As New HScrollBar With {.Dock = DockStyle.Bottom, .Visible = False}
@@ -113,8 +114,16 @@ Namespace C1.Win.C1FlexGrid
             Return True
         End Function
 
+        ''' <summary>Fixed rows (headings, a filter row) hold any text.</summary>
         Private Function DataTypeOf(row As Integer, col As Integer) As Type
-            Return If(Cols(col).DataType, Rows(row).DataType)
+            Return If(row < Rows.Fixed, Nothing, If(Cols(col).DataType, Rows(row).DataType))
+        End Function
+
+        ''' <summary>Where a cell is shown in the grid, in client coordinates.</summary>
+        Public Function GetCellRect(row As Integer, col As Integer) As Rectangle
+            Dim xs() As Integer = Nothing, ws() As Integer = Nothing, ys() As Integer = Nothing, hs() As Integer = Nothing
+            ComputeLayout(xs, ws, ys, hs)
+            Return New Rectangle(xs(col), ys(row), ws(col), hs(row))
         End Function
 
         Public Function GetCellRange(row As Integer, col As Integer) As CellRange
@@ -203,13 +212,14 @@ Namespace C1.Win.C1FlexGrid
             Rows.Count = fr + t.DefaultView.Count
             For i As Integer = 0 To t.Columns.Count - 1
                 Cols(fc + i).DataType = t.Columns(i).DataType
-                If fr > 0 Then SetData(fr - 1, fc + i, t.Columns(i).ColumnName)
+                If fr > 0 Then SetData(0, fc + i, t.Columns(i).ColumnName)
                 For r As Integer = 0 To t.DefaultView.Count - 1
                     Dim v As Object = t.DefaultView(r)(i)
                     GetCell(fr + r, fc + i, True).Value = If(TypeOf v Is DBNull, Nothing, v)
                 Next
             Next
             Invalidate()
+            RaiseEvent AfterDataRefresh(Me, e)
         End Sub
 
         ''' <summary>Sets the number of columns, fixed columns, default width and the widths and data types of single

@@ -2,7 +2,10 @@
 ' beside. It leaves on this machine what the installer would: the HKLM keys (Mono keeps its own
 ' registry), the configuration file read through CLS_File, the folders, the databases
 ' ECS_CONFIG.MDB, ECS_Instruments.MDB, TXT_ProgramManager.mdb and EmptyRecipe_V4.mdb (SQLite files
-' read through the OleDb stand-in) and a small sample plant. Every address points at this machine.
+' read through the OleDb stand-in), a small sample plant with the state of each unit's controller
+' (read by the map file stand-in, stubs/ECS_MapFile) and the transfer tool ECS_RecipeDownloadCMD.exe
+' (stubs/ECS_RecipeDownloadCMD), which keeps the units' program slots. Every address points at this
+' machine.
 ' Run: mono EcsHost.exe [base folder]
 Imports System.Data.OleDb
 Imports System.IO
@@ -41,9 +44,14 @@ Namespace EcsHost
             Dim sLayout As String = Path.Combine(sBaseFolder, "Layout")
             Dim sSecurity As String = Path.Combine(sBaseFolder, "Security")
             Dim sCPA As String = Path.Combine(sBaseFolder, "CPA")
+            Dim sTool As String = Path.Combine(sSystem, "ECS_RecipeDownloadCMD")
+            Dim sUnits As String = Path.Combine(sBaseFolder, "Units")
+            For Each sFolder As String In New String() {sTool, sUnits}
+                If Directory.Exists(sFolder) Then Directory.Delete(sFolder, True)
+            Next
             For Each sFolder As String In New String() {sSystem, sWork, sLanguage, sHelp, sLayout, sSecurity, _
                     Path.Combine(sRecipes, "1001"), Path.Combine(sRecipes, "1002"), Path.Combine(sRecipes, "1003"), _
-                    Path.Combine(sCPA, "Backup"), Path.Combine(sSystem, "ECS_RecipeDownloadCMD")}
+                    Path.Combine(sCPA, "Backup"), sTool}
                 Directory.CreateDirectory(sFolder)
             Next
 
@@ -96,6 +104,14 @@ Namespace EcsHost
             CreateInstrumentsDatabase(Path.Combine(sSystem, "ECS_Instruments.MDB"))
             CreateLanguageDatabase(Path.Combine(sLanguage, "TXT_ProgramManager.mdb"))
             CreateEmptyRecipeDatabase(Path.Combine(sSystem, "EmptyRecipe_V4.mdb"))
+
+            ' The controllers: Ofen 1 stands in Reset, Ofen 2 runs its program. Their program slots
+            ' start empty.
+            For iUnit As Integer = 1 To 2
+                Directory.CreateDirectory(Path.Combine(sUnits, iUnit.ToString("00")))
+                File.WriteAllText(Path.Combine(sUnits, iUnit.ToString("00"), "State.txt"), If(iUnit = 1, "0", "1"))
+            Next
+            p_CopyWithReferences(GetType(ECS_RecipeDownloadCMD.RecipeDownloadCMD).Assembly.Location, sTool)
         End Sub
 
         ' Two furnace groups with one furnace each.
@@ -120,12 +136,12 @@ Namespace EcsHost
                              iUnit, iUnit, "Ofen " & iUnit, True, False, iUnit, oInstrument, Guid.NewGuid(), "", "", Guid.NewGuid())
                     p_Insert(conn, "Istwert", "Anlage, Nr, Aktiv, Bezeichnung, Format, Einheit, ScaleMin, ScaleMax", iUnit, 1, True, "Temperatur", "0", "°C", 0.0, 1200.0)
                     p_Insert(conn, "Istwert", "Anlage, Nr, Aktiv, Bezeichnung, Format, Einheit, ScaleMin, ScaleMax", iUnit, 2, True, "C-Pegel", "0.00", "%C", 0.0, 2.0)
-                    p_Insert(conn, "Sollwert", "Anlage, Nr, Aktiv, Bezeichnung, Einheit, Rampe, ScaleMin, ScaleMax, Format, Farbe, Linie, LinieStaerke, LinieShape, Graphik, OID, ValueTypeID", iUnit, 1, True, "Temperatur", "°C", True, 0.0, 1200.0, "0", 0, 2, 1, 1, True, Guid.NewGuid(), 1)
-                    p_Insert(conn, "Sollwert", "Anlage, Nr, Aktiv, Bezeichnung, Einheit, Rampe, ScaleMin, ScaleMax, Format, Farbe, Linie, LinieStaerke, LinieShape, Graphik, OID, ValueTypeID", iUnit, 2, True, "C-Pegel", "%C", False, 0.0, 2.0, "0.00", 0, 2, 1, 1, True, Guid.NewGuid(), 2)
+                    p_Insert(conn, "Sollwert", "Anlage, Nr, Aktiv, Bezeichnung, Einheit, Rampe, ScaleMin, ScaleMax, Format, Farbe, Linie, LinieStaerke, LinieShape, Graphik, OID, ValueTypeID", iUnit, 1, True, "Temperatur", "°C", False, 0.0, 1200.0, "0", 0, 2, 1, 1, True, Guid.NewGuid(), 1)
+                    p_Insert(conn, "Sollwert", "Anlage, Nr, Aktiv, Bezeichnung, Einheit, Rampe, ScaleMin, ScaleMax, Format, Farbe, Linie, LinieStaerke, LinieShape, Graphik, OID, ValueTypeID", iUnit, 2, True, "C-Pegel", "%C", True, 0.0, 2.0, "0.00", 0, 2, 1, 1, True, Guid.NewGuid(), 2)
                     p_Insert(conn, "Spur", "Anlage, Nr, Aktiv, Bezeichnung, Lock1, Lock2, Lock3, Lock4, Lock5, Lock6, Lock7, Lock8, Graphik, Farbe, Linie, LinieStaerke, LinieShape, ZustandOn, ZustandOff, OID, ValueTypeID", _
                              iUnit, 1, True, "Gas ein", 0, 0, 0, 0, 0, 0, 0, 0, True, 0, 2, 1, 1, "On", "Off", Guid.NewGuid(), 0)
-                    p_Insert(conn, "Verfahren", "OID, Anlage, Nr, Aktiv, Bezeichnung, Sollwert1, Sollwert2, Spur1, ValueTypeID", Guid.NewGuid(), iUnit, 1, True, "Aufheizen", True, False, 0, 0)
-                    p_Insert(conn, "Verfahren", "OID, Anlage, Nr, Aktiv, Bezeichnung, Sollwert1, Sollwert2, Spur1, ValueTypeID", Guid.NewGuid(), iUnit, 2, True, "Aufkohlen", True, True, 1, 0)
+                    p_Insert(conn, "Verfahren", "OID, Anlage, Nr, Aktiv, Bezeichnung, Sollwert1, Sollwert2, Spur1, ValueTypeID", Guid.NewGuid(), iUnit, 1, True, "Aufheizen", False, True, 0, 0)
+                    p_Insert(conn, "Verfahren", "OID, Anlage, Nr, Aktiv, Bezeichnung, Sollwert1, Sollwert2, Spur1, ValueTypeID", Guid.NewGuid(), iUnit, 2, True, "Aufkohlen", False, False, 1, 0)
                     p_Insert(conn, "Kopfdaten", "Nr, Anlage, Aktiv, Bezeichnung, Typ, Laenge, Format, Ausrichtung, Einheit, EingabeMax, EingabeMin, ProgId, SortID", 1, iUnit, True, "Werkstoff", 0, 20, "", 0, "", 0.0F, 0.0F, 1, 1)
                     p_Insert(conn, "Regelkreise", "Anlage, Nr, Aktiv, Bezeichnung, Einheit, Format, ReglerATyp, ReglerBTyp, Grenzwert1, Grenzwert2, ToleranzPlus, ToleranzMinus, ScaleMin, ScaleMax, OID", _
                              iUnit, 1, True, "Temperatur", "°C", "0", 1S, 0S, 0.0, 0.0, 10.0, 10.0, 0.0, 1200.0, Guid.NewGuid())
@@ -173,12 +189,23 @@ Namespace EcsHost
             Using conn As OleDbConnection = p_NewDatabase(sFile)
                 p_CreateTable(conn, "ProgInfo", "ProgNumber INT, ProgName TEXT, ActNumOfSeg INT, MaxNumOfSeg INT, ActNumOfLoops INT, MaxNumOfLoops INT, ActNumOfSetpVal INT, MaxNumOfSetpVal INT, " & _
                     "ActNumOfTracks INT, MaxNumOfTracks INT, ActNumOfProgUserData INT, MaxNumOfProgUserData INT, DateCreate DATETIME, DateChange DATETIME")
-                p_CreateTable(conn, "SetpVal", "Number INT, Name TEXT, " & p_Columns("Seg{0:00} DOUBLE", 0, 99))
+                ' SetpVal holds each segment's process step and time ("hh:mm:ss") beside the setpoints.
+                p_CreateTable(conn, "SetpVal", "Number INT, Name TEXT, " & p_Columns("Seg{0:00} TEXT", 0, 99))
                 p_CreateTable(conn, "Tracks", "Number INT, Name TEXT, " & p_Columns("Seg{0:00} INT", 0, 99))
                 p_CreateTable(conn, "Loops", "Number INT, " & p_Columns("Loop{0} INT", 1, 8))
                 p_CreateTable(conn, "UserDataConfig", "Nr INT, ValueTypeID INT, UserDataType TEXT, Elements INT, ElementSize INT, UserDataFormat TEXT, Name TEXT, Dimension TEXT, LowRange TEXT, HighRange TEXT, [ReadOnly] BIT, Hidden BIT, Encrypted BIT")
                 p_CreateTable(conn, "UserData", "Number INT, Value TEXT")
             End Using
+        End Sub
+
+        ' Copies an assembly and the assemblies it references from its folder, as far as they are there.
+        Private Shared Sub p_CopyWithReferences(ByVal sFile As String, ByVal sFolder As String)
+            Dim sTarget As String = Path.Combine(sFolder, Path.GetFileName(sFile))
+            If Not File.Exists(sFile) OrElse File.Exists(sTarget) Then Return
+            File.Copy(sFile, sTarget)
+            For Each oName As Reflection.AssemblyName In Reflection.Assembly.ReflectionOnlyLoadFrom(sFile).GetReferencedAssemblies()
+                p_CopyWithReferences(Path.Combine(Path.GetDirectoryName(sFile), oName.Name & ".dll"), sFolder)
+            Next
         End Sub
 
         Private Shared Function p_NewDatabase(ByVal sFile As String) As OleDbConnection

@@ -464,6 +464,30 @@ Namespace My
             "    <SetValue No=""6"" Name=""CO"" Max=""100"" SetvalueID=""30038"" />"&Global.Microsoft.VisualBasic.ChrW(13)&Global.Microsoft.VisualBasic.ChrW(10)& _
             "    <SetValue No=""7"" Name=""H2"" Max=""100"" SetvalueID=""30037"" />"&Global.Microsoft.VisualBasic.ChrW(13)&Global.Microsoft.VisualBasic.ChrW(10)& _
             "    <SetValue No=""8"" Name=""Aufkohlzeit%"" Max=""100"" Format=""129"" SetvalueID=""30039"" />"&Global.Microsoft.VisualBasic.ChrW(13)&Global.Microsoft.VisualBasic.ChrW(10)& _
+            "    <SetValue No=""9"" Name=""Arbeitsspiel"" SetvalueID=""30060"" />"&Global.Microsoft.VisualBasic.ChrW(13)&Global.Microsoft.VisualBasic.ChrW(10)& _
+            "    <SetValue No=""10"" Name=""AT2 Anzahl"" SetvalueID=""30061"" />"&Global.Microsoft.VisualBasic.ChrW(13)&Global.Microsoft.VisualBasic.ChrW(10)& _
+            "    <SetValue No=""11"" Name=""AT3 Anzahl"" SetvalueID=""30062"" />"&Global.Microsoft.VisualBasic.ChrW(13)&Global.Microsoft.VisualBasic.ChrW(10)& _
+            "    <SetValue No=""12"" Name=""AT4 Anzahl"" SetvalueID=""30063"" />"&Global.Microsoft.VisualBasic.ChrW(13)&Global.Microsoft.VisualBasic.ChrW(10)& _
+            "    <SetValue No=""13"" Name=""Diff%"" SetvalueID=""30064"" />"&Global.Microsoft.VisualBasic.ChrW(13)&Global.Microsoft.VisualBasic.ChrW(10)& _
+            "    <SetValue No=""14"" Name=""Aufkohlzeit Eingabe"" SetvalueID=""30065"" />"&Global.Microsoft.VisualBasic.ChrW(13)&Global.Microsoft.VisualBasic.ChrW(10)& _
+            "    <SetValue No=""15"" Name=""Härteverlauf Eingabe"" SetvalueID=""30066"" />"&Global.Microsoft.VisualBasic.ChrW(13)&Global.Microsoft.VisualBasic.ChrW(10)& _
+            "    <SetValue No=""16"" Name=""Abschnittszeit Eingabe"" SetvalueID=""30067"" />"&Global.Microsoft.VisualBasic.ChrW(13)&Global.Microsoft.VisualBasic.ChrW(10)& _
+            "    <SetValue No=""17"" Name=""C-Mitte Eingabe"" SetvalueID=""30068"" />"&Global.Microsoft.VisualBasic.ChrW(13)&Global.Microsoft.VisualBasic.ChrW(10)& _
+            "    <SetValue No=""18"" Name=""Diff-Temperatur"" SetvalueID=""30069"" />"&Global.Microsoft.VisualBasic.ChrW(13)&Global.Microsoft.VisualBasic.ChrW(10)& _
+            "    <SetValue No=""19"" Name=""Druck min"" SetvalueID=""30070"" />"&Global.Microsoft.VisualBasic.ChrW(13)&Global.Microsoft.VisualBasic.ChrW(10)& _
+            "    <SetValue No=""20"" Name=""Druck max"" SetvalueID=""30071"" />"&Global.Microsoft.VisualBasic.ChrW(13)&Global.Microsoft.VisualBasic.ChrW(10)& _
+            "    <SetValue No=""21"" Name=""Druck"" SetvalueID=""30072"" />"&Global.Microsoft.VisualBasic.ChrW(13)&Global.Microsoft.VisualBasic.ChrW(10)& _
+            "    <SetValue No=""22"" Name=""AT2 voll"" SetvalueID=""30073"" />"&Global.Microsoft.VisualBasic.ChrW(13)&Global.Microsoft.VisualBasic.ChrW(10)& _
+            "    <SetValue No=""23"" Name=""AT3 voll"" SetvalueID=""30074"" />"&Global.Microsoft.VisualBasic.ChrW(13)&Global.Microsoft.VisualBasic.ChrW(10)& _
+            "    <SetValue No=""24"" Name=""AT4 voll"" SetvalueID=""30075"" />"&Global.Microsoft.VisualBasic.ChrW(13)&Global.Microsoft.VisualBasic.ChrW(10)& _
+            "    <SetValue No=""25"" Name=""Diff% voll"" SetvalueID=""30076"" />"&Global.Microsoft.VisualBasic.ChrW(13)&Global.Microsoft.VisualBasic.ChrW(10)& _
+            "    <SetValue No=""26"" Name=""Aufkohlzeit"" SetvalueID=""30077"" />"&Global.Microsoft.VisualBasic.ChrW(13)&Global.Microsoft.VisualBasic.ChrW(10)& _
+            "    <SetValue No=""27"" Name=""Härteverlauf"" SetvalueID=""30078"" />"&Global.Microsoft.VisualBasic.ChrW(13)&Global.Microsoft.VisualBasic.ChrW(10)& _
+            "    <SetValue No=""28"" Name=""C-Mitte"" SetvalueID=""30079"" />"&Global.Microsoft.VisualBasic.ChrW(13)&Global.Microsoft.VisualBasic.ChrW(10)& _
+            "    <SetValue No=""29"" Name=""Restzeit gesamt"" SetvalueID=""30080"" />"&Global.Microsoft.VisualBasic.ChrW(13)&Global.Microsoft.VisualBasic.ChrW(10)& _
+            "    <SetValue No=""30"" Name=""Offset-Zeit"" SetvalueID=""30081"" />"&Global.Microsoft.VisualBasic.ChrW(13)&Global.Microsoft.VisualBasic.ChrW(10)& _
+            "    <SetValue No=""31"" Name=""Aufkohlmodus"" SetvalueID=""30082"" />"&Global.Microsoft.VisualBasic.ChrW(13)&Global.Microsoft.VisualBasic.ChrW(10)& _
+            "    <SetValue No=""32"" Name=""Restzeit Abschnitt"" SetvalueID=""30083"" />"&Global.Microsoft.VisualBasic.ChrW(13)&Global.Microsoft.VisualBasic.ChrW(10)& _
             "  </SetValues>"&Global.Microsoft.VisualBasic.ChrW(13)&Global.Microsoft.VisualBasic.ChrW(10)& _
             "  <Tracks>"&Global.Microsoft.VisualBasic.ChrW(13)&Global.Microsoft.VisualBasic.ChrW(10)& _
             "    <Default Axis=""1"" On=""Ein"" Off=""Aus"" />"&Global.Microsoft.VisualBasic.ChrW(13)&Global.Microsoft.VisualBasic.ChrW(10)& _
@@ -475,6 +499,14 @@ Namespace My
             "    <Track No=""6"" Name=""% von AT"" Locks=""5,7,8"" TrackID=""30046"" />"&Global.Microsoft.VisualBasic.ChrW(13)&Global.Microsoft.VisualBasic.ChrW(10)& _
             "    <Track No=""7"" Name=""Aufkohlungszeit."" Locks=""5,6,8"" TrackID=""30048"" />"&Global.Microsoft.VisualBasic.ChrW(13)&Global.Microsoft.VisualBasic.ChrW(10)& _
             "    <Track No=""8"" Name=""Härteverlauf"" Locks=""5-7"" TrackID=""30049"" />"&Global.Microsoft.VisualBasic.ChrW(13)&Global.Microsoft.VisualBasic.ChrW(10)& _
+            "    <Track No=""9"" Name=""Absaugung ein"" TrackID=""30084"" />"&Global.Microsoft.VisualBasic.ChrW(13)&Global.Microsoft.VisualBasic.ChrW(10)& _
+            "    <Track No=""10"" Name=""Abschnittszeit-Offset"" TrackID=""30085"" />"&Global.Microsoft.VisualBasic.ChrW(13)&Global.Microsoft.VisualBasic.ChrW(10)& _
+            "    <Track No=""11"" Name=""C-Pegel Markierung"" TrackID=""30086"" />"&Global.Microsoft.VisualBasic.ChrW(13)&Global.Microsoft.VisualBasic.ChrW(10)& _
+            "    <Track No=""12"" Name=""Mcp Ap"" TrackID=""30088"" />"&Global.Microsoft.VisualBasic.ChrW(13)&Global.Microsoft.VisualBasic.ChrW(10)& _
+            "    <Track No=""13"" Name=""Mcp Steuerung"" TrackID=""30089"" />"&Global.Microsoft.VisualBasic.ChrW(13)&Global.Microsoft.VisualBasic.ChrW(10)& _
+            "    <Track No=""14"" Name=""McPos 1 und 2"" TrackID=""30090"" />"&Global.Microsoft.VisualBasic.ChrW(13)&Global.Microsoft.VisualBasic.ChrW(10)& _
+            "    <Track No=""15"" Name=""Uhr aus"" TrackID=""30091"" />"&Global.Microsoft.VisualBasic.ChrW(13)&Global.Microsoft.VisualBasic.ChrW(10)& _
+            "    <Track No=""16"" Name=""Uhr ein"" TrackID=""30092"" />"&Global.Microsoft.VisualBasic.ChrW(13)&Global.Microsoft.VisualBasic.ChrW(10)& _
             "  </Tracks>"&Global.Microsoft.VisualBasic.ChrW(13)&Global.Microsoft.VisualBasic.ChrW(10)& _
             "  <UserDataSets>"&Global.Microsoft.VisualBasic.ChrW(13)&Global.Microsoft.VisualBasic.ChrW(10)& _
             Global.Microsoft.VisualBasic.ChrW(9)&Global.Microsoft.VisualBasic.ChrW(9)&"<UserDataSet No=""1"" Name=""Aufkohlungstiefe"" Min=""0.3"" Max=""8"" Format=""130"" Dimension="""" ValueTypeID=""30023"" DataType=""IEC_REAL"" Elements=""1"" ElementSize=""4"" DataAttribute_Readonly=""false"" DataAttribute_Hidden=""false"" DataAttribute_Encrypted=""false"" />"&Global.Microsoft.VisualBasic.ChrW(13)&Global.Microsoft.VisualBasic.ChrW(10)& _
@@ -517,7 +549,7 @@ Namespace My
             Global.Microsoft.VisualBasic.ChrW(9)&"  <Follower ProcStepType=""2"">3,4</Follower>"&Global.Microsoft.VisualBasic.ChrW(13)&Global.Microsoft.VisualBasic.ChrW(10)& _
             "    </Step>"&Global.Microsoft.VisualBasic.ChrW(13)&Global.Microsoft.VisualBasic.ChrW(10)& _
             "    <Step No=""4"" Name=""AK"" ProcessStepID=""30054"">"&Global.Microsoft.VisualBasic.ChrW(13)&Global.Microsoft.VisualBasic.ChrW(10)& _
-            "      <SetValueOn>2-5,8</SetValueOn>"&Global.Microsoft.VisualBasic.ChrW(13)&Global.Microsoft.VisualBasic.ChrW(10)& _
+            "      <SetValueOn>1-5,8</SetValueOn>"&Global.Microsoft.VisualBasic.ChrW(13)&Global.Microsoft.VisualBasic.ChrW(10)& _
             "      <EnableOn>1-8</EnableOn>"&Global.Microsoft.VisualBasic.ChrW(13)&Global.Microsoft.VisualBasic.ChrW(10)& _
             Global.Microsoft.VisualBasic.ChrW(9)&"  <Follower ProcStepType=""2"">3,4,5,7</Follower>"&Global.Microsoft.VisualBasic.ChrW(13)&Global.Microsoft.VisualBasic.ChrW(10)& _
             "    </Step>"&Global.Microsoft.VisualBasic.ChrW(13)&Global.Microsoft.VisualBasic.ChrW(10)& _
@@ -528,7 +560,7 @@ Namespace My
             Global.Microsoft.VisualBasic.ChrW(9)&"  <Follower ProcStepType=""2"">6</Follower>"&Global.Microsoft.VisualBasic.ChrW(13)&Global.Microsoft.VisualBasic.ChrW(10)& _
             "    </Step>"&Global.Microsoft.VisualBasic.ChrW(13)&Global.Microsoft.VisualBasic.ChrW(10)& _
             "    <Step No=""6"" Name=""Diff"" ProcessStepID=""30056"">"&Global.Microsoft.VisualBasic.ChrW(13)&Global.Microsoft.VisualBasic.ChrW(10)& _
-            "      <SetValueOn>2,4,5</SetValueOn>"&Global.Microsoft.VisualBasic.ChrW(13)&Global.Microsoft.VisualBasic.ChrW(10)& _
+            "      <SetValueOn>1-2,4-5</SetValueOn>"&Global.Microsoft.VisualBasic.ChrW(13)&Global.Microsoft.VisualBasic.ChrW(10)& _
             "      <EnableOn>1-2,5-6</EnableOn>"&Global.Microsoft.VisualBasic.ChrW(13)&Global.Microsoft.VisualBasic.ChrW(10)& _
             Global.Microsoft.VisualBasic.ChrW(9)&"  <Follower ProcStepType=""2"">6,7,8</Follower>"&Global.Microsoft.VisualBasic.ChrW(13)&Global.Microsoft.VisualBasic.ChrW(10)& _
             "    </Step>"&Global.Microsoft.VisualBasic.ChrW(13)&Global.Microsoft.VisualBasic.ChrW(10)& _
@@ -538,6 +570,7 @@ Namespace My
             Global.Microsoft.VisualBasic.ChrW(9)&"  <Follower ProcStepType=""2"">8</Follower>"&Global.Microsoft.VisualBasic.ChrW(13)&Global.Microsoft.VisualBasic.ChrW(10)& _
             "    </Step>"&Global.Microsoft.VisualBasic.ChrW(13)&Global.Microsoft.VisualBasic.ChrW(10)& _
             "    <Step No=""8"" Name=""Halten"" ProcessStepID=""30058"">"&Global.Microsoft.VisualBasic.ChrW(13)&Global.Microsoft.VisualBasic.ChrW(10)& _
+            "      <SetValueOn>1</SetValueOn>"&Global.Microsoft.VisualBasic.ChrW(13)&Global.Microsoft.VisualBasic.ChrW(10)& _
             "      <StateOn>5</StateOn>"&Global.Microsoft.VisualBasic.ChrW(13)&Global.Microsoft.VisualBasic.ChrW(10)& _
             Global.Microsoft.VisualBasic.ChrW(9)&"  <Follower ProcStepType=""2"">2,7,8</Follower>"&Global.Microsoft.VisualBasic.ChrW(13)&Global.Microsoft.VisualBasic.ChrW(10)& _
             "    </Step>"&Global.Microsoft.VisualBasic.ChrW(13)&Global.Microsoft.VisualBasic.ChrW(10)& _

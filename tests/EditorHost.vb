@@ -1,0 +1,96 @@
+Imports BralaRen.ProgramManager.ProgramManagerCommon
+Imports BralaRen.ProgramManager.CtrlRecipeEditor
+
+' A host form for the recipe editor tests: it places the CtrlRecipeEditor on itself and joins it
+' as the programs' main forms do (installation, initControl, then the plant and recipes read
+' through AnwRezeptverwaltung), on the sample plant of the ECS 2000 host set-up.
+Public Class EditorHost
+  Inherits Form
+  Implements InfRezeptEditorEvents
+
+  Public ReadOnly Editor As New CtrlRecipeEditor
+  Public ReadOnly Export As New AnwECSExport
+  Public Status As AnwECSRegistry.enAnwStatus
+  Public RezeptNo As String, RezeptName As String
+  Public LoginLevel As Integer = 100
+  ' The message boxes the jobs showed (caption: text); each is answered with MeldungsAntwort,
+  ' or OK where the box has no such button.
+  Public ReadOnly Meldungen As New List(Of String)
+  Public MeldungsAntwort As DialogResult = DialogResult.Yes
+  Private WithEvents m_wache As New Timer With {.Interval = 100}
+
+  Public Sub New(Optional ByVal offline As Boolean = False)
+    SampleHost.Install()
+    Width = 1200 : Height = 900
+    Editor.Dock = DockStyle.Fill
+    Controls.Add(Editor)
+    Editor.OfflineSimulationsmodus = offline
+    CreateControl()
+    AnwInstallation.installiereAnwendungUndSimulation()
+    Editor.initControl(AnwECSRegistry.Sprachkuerzel, Export, Me, False)
+    Dim result As AnwRezeptverwaltung.enFillRezeptverwaltung = AnwRezeptverwaltung.leseAnlagenUndRezepteEin(Export, offline, True, Editor, Nothing, Nothing)
+    If result <> AnwRezeptverwaltung.enFillRezeptverwaltung.OK Then Throw New InvalidOperationException("leseAnlagenUndRezepteEin: " & result.ToString)
+    m_wache.Start()
+  End Sub
+
+  Private Sub m_wache_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles m_wache.Tick
+    For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+      If f.Visible AndAlso (TypeOf f Is MyMsgBox OrElse f.GetType().Name = "MessageBoxForm") Then
+        Dim feld As Reflection.FieldInfo = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        Dim lb() As Control = f.Controls.Find("lb_text", True)
+        Meldungen.Add(f.Text & ": " & If(feld IsNot Nothing, CStr(feld.GetValue(f)), If(lb.Length > 0, lb(0).Text, "")))
+        Dim alle As List(Of Button) = Knoepfe(f)
+        Dim knopf As Button = If(alle.FirstOrDefault(Function(b) b.DialogResult = MeldungsAntwort OrElse b.Text = MeldungsAntwort.ToString), alle.First())
+        knopf.PerformClick()
+      End If
+    Next
+  End Sub
+
+  Protected Overrides Sub OnFormClosed(ByVal e As FormClosedEventArgs)
+    m_wache.Stop()
+    MyBase.OnFormClosed(e)
+  End Sub
+
+  Private Shared Function Knoepfe(ByVal c As Control) As List(Of Button)
+    Dim liste As New List(Of Button)
+    For Each k As Control In c.Controls
+      If TypeOf k Is Button AndAlso k.Visible Then liste.Add(DirectCast(k, Button)) Else liste.AddRange(Knoepfe(k))
+    Next
+    Return liste
+  End Function
+
+  ' A control of the editor (or of a dialog) by its designer name.
+  Public Shared Function Ctl(Of T As Control)(ByVal parent As Control, ByVal name As String) As T
+    Return DirectCast(parent.Controls.Find(name, True)(0), T)
+  End Function
+
+  Public Sub aktualisiereStatus(ByVal status As AnwECSRegistry.enAnwStatus, ByVal RezeptDatenWurdenGeaendert As Boolean, ByRef p_recipe As AnwRezept) Implements InfRezeptEditorEvents.aktualisiereStatus
+    Me.Status = status
+  End Sub
+
+  Public Sub updateStatuslleiste(ByVal rezept_no As String, ByVal rezept_name As String) Implements InfRezeptEditorEvents.updateStatuslleiste
+    RezeptNo = rezept_no : RezeptName = rezept_name
+  End Sub
+
+  Public ReadOnly Property UserLoginLevel() As Integer Implements InfRezeptEditorEvents.UserLoginLevel
+    Get
+      Return LoginLevel
+    End Get
+  End Property
+
+  ' Answers the next modal dialog of type T the job opens: a timer finds it through
+  ' Application.OpenForms and hands it to antwort, which sets its fields and clicks its button.
+  Public Shared Sub Antworte(Of T As Form)(ByVal antwort As Action(Of T))
+    Dim timer As New Timer With {.Interval = 100}
+    AddHandler timer.Tick, Sub()
+                             For Each f As Form In Application.OpenForms
+                               If TypeOf f Is T AndAlso f.Visible Then
+                                 timer.Stop()
+                                 antwort(DirectCast(f, T))
+                                 Return
+                               End If
+                             Next
+                           End Sub
+    timer.Start()
+  End Sub
+End Class
