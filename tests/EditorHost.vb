@@ -19,16 +19,23 @@ Public Class EditorHost
   Public MeldungsAntwort As DialogResult = DialogResult.Yes
   Private WithEvents m_wache As New Timer With {.Interval = 100}
 
+  Private m_offline As Boolean
+
+  ' Shows the form; its Load joins the editor, as the programs' Load does.
   Public Sub New(Optional ByVal offline As Boolean = False)
     SampleHost.Install()
+    m_offline = offline
     Width = 1200 : Height = 900
     Editor.Dock = DockStyle.Fill
     Controls.Add(Editor)
-    Editor.OfflineSimulationsmodus = offline
-    CreateControl()
+    Show()
+  End Sub
+
+  Private Sub EditorHost_Load(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
     AnwInstallation.installiereAnwendungUndSimulation()
+    Editor.OfflineSimulationsmodus = m_offline
     Editor.initControl(AnwECSRegistry.Sprachkuerzel, Export, Me, False)
-    Dim result As AnwRezeptverwaltung.enFillRezeptverwaltung = AnwRezeptverwaltung.leseAnlagenUndRezepteEin(Export, offline, True, Editor, Nothing, Nothing)
+    Dim result As AnwRezeptverwaltung.enFillRezeptverwaltung = AnwRezeptverwaltung.leseAnlagenUndRezepteEin(Export, m_offline, True, Editor, Nothing, Nothing)
     If result <> AnwRezeptverwaltung.enFillRezeptverwaltung.OK Then Throw New InvalidOperationException("leseAnlagenUndRezepteEin: " & result.ToString)
     m_wache.Start()
   End Sub

@@ -10,7 +10,7 @@ Imports BralaRen.ProgramManager.CtrlRecipeEditor
 Imports BralaRen.ProgramManager
 Imports ECS2000
 Imports DevComponents.DotNetBar
-Imports Se
+Imports Monitor = Se.Monitor
 
 
 ''' <summary>
@@ -35,7 +35,7 @@ Public Class frmMain
     ''' </summary>
     Private m_zu_loeschende_temporaere_Dateien As New System.Collections.Generic.List(Of String)
 
-    Private m_sdt_procstep_catalog As New CtrlRecipeEditor.XMLProcstepCatalog
+    Private m_sdt_procstep_catalog As New XMLProcstepCatalog
 
     Friend m_ECS_Export As AnwECSExport = New AnwECSExport
 
@@ -290,7 +290,7 @@ Public Class frmMain
             End Try
 
             ' Anything other than gesamteinlesung_geklappt ends the application.
-            If Not CtrlRecipeEditor.AnwRezeptverwaltung.leseAnlagenUndRezepteEin(Me.m_ECS_Export, False, True, Nothing, Nothing, Nothing) = AnwRezeptverwaltung.enFillRezeptverwaltung.gesamteinlesung_geklappt Then
+            If Not AnwRezeptverwaltung.leseAnlagenUndRezepteEin(Me.m_ECS_Export, False, True, Nothing, Nothing, Nothing) = AnwRezeptverwaltung.enFillRezeptverwaltung.gesamteinlesung_geklappt Then
                 MessageBox.Show(hlp_ecs_spache.translateText(4660, AnwECSRegistry.Sprachkuerzel, "Error while reading Unit-configuration and programms") + "!", hlp_ecs_spache.translateText(1813, AnwECSRegistry.Sprachkuerzel, "Fehler"), MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Monitor.Terminate()
                 Me.m_keine_Nachfrage_fuer_Anwendung_schliessen = True
@@ -304,7 +304,7 @@ Public Class frmMain
                 Me.m_sdt_procstep_catalog = New XMLProcstepCatalog
                 ' A catalog that cannot be read ends the application. Other exceptions from the
                 ' catalog are only logged and startup continues.
-                If Not Me.m_sdt_procstep_catalog.readCatalog(CtrlRecipeEditor.XMLProcstepCatalog.StandardPathAndFilename) Then
+                If Not Me.m_sdt_procstep_catalog.readCatalog(XMLProcstepCatalog.StandardPathAndFilename) Then
                     Diagnostics.Debug.WriteLine("readCatalog -> fehlgeschlagen")
                     Monitor.Terminate()
                     Me.m_keine_Nachfrage_fuer_Anwendung_schliessen = True
@@ -712,7 +712,7 @@ Public Class frmMain
     ''' <summary>
     ''' Only the first selected recipe is used, however many are selected.
     ''' </summary>
-    Public ReadOnly Property selektiertesRezept() As ProgramManagerCommon.HlpRezeptInfo Implements CtrlRecipeSelection.InfRezepteSuchenEvents.selektiertesRezept
+    Public ReadOnly Property selektiertesRezept() As ProgramManagerCommon.HlpRezeptInfo
         Get
             If Me.ti_gruppensuche.Visible Then
                 Return Me.my_gruppensuche.Rezepte(0)
@@ -820,9 +820,7 @@ Public Class frmMain
         Me.setzteAnwendungsstatus(status)
     End Sub
 
-    'Used by CtrlRecipeSelection.InfRezepteSuchenEvents
-    Public Property AnlagenName() As String _
-        Implements CtrlRecipeSelection.InfRezepteSuchenEvents.AnlagenName
+    Public Property AnlagenName() As String
         Get
             Return Me.m_anlage_name
         End Get
@@ -831,9 +829,7 @@ Public Class frmMain
         End Set
     End Property
 
-    'Used by CtrlRecipeSelection.InfRezepteSuchenEvents
-    Public Property AnlagenNr() As Integer _
-        Implements CtrlRecipeSelection.InfRezepteSuchenEvents.AnlagenNr
+    Public Property AnlagenNr() As Integer
         Get
             Return Me.m_anlage_nr
         End Get
@@ -843,16 +839,14 @@ Public Class frmMain
     End Property
 
 
-    Public ReadOnly Property UploadProzess() As System.Diagnostics.Process _
-        Implements CtrlRecipeSelection.InfRezepteSuchenEvents.UploadProzess
+    Public ReadOnly Property UploadProzess() As System.Diagnostics.Process
         Get
             Return Me.m_upload_Prozess
         End Get
     End Property
 
 
-    Public ReadOnly Property DownloadProzess() As System.Diagnostics.Process _
-        Implements CtrlRecipeSelection.InfRezepteSuchenEvents.DownloadProzess, CtrlRecipeSelection.InfAnwendungsstatus.DownloadProzess
+    Public ReadOnly Property DownloadProzess() As System.Diagnostics.Process
         Get
             Return Me.m_download_Prozess
         End Get
@@ -863,6 +857,13 @@ Public Class frmMain
         ' vom Timer wird nun kein Check der Leseberechtigung mehr durchgeführt, da nur Methode aufgerufen wird, welche ein Event feuert
         ' das auf einen Usereinloggstatusänderung abprüft!!!!
         Throw New System.Exception("Besser ma überdenken")
+    End Sub
+
+    ''' <summary>
+    ''' The user's rights at start: the login state is read and applied as on a LoginStatus event.
+    ''' </summary>
+    Private Sub initECSBenutzerRechte()
+        Me.m_cLoginLevelInfo_LoginStatus(CalleBexTypes.LLEVENTCONST.TIMER_TICKED)
     End Sub
 
     ''' <summary>

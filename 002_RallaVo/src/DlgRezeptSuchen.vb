@@ -104,7 +104,7 @@ Public Class DlgRezeptSuchen
         Me.Close()
     End Sub
 
-    Public Sub DoErgebnisListeDoubleClick() Implements InfRezepteSuchenEvents.DoErgebnisListeDoubleClick
+    Public Sub DoErgebnisListeDoubleClick()
 
     End Sub
 

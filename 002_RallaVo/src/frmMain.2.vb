@@ -22,7 +22,7 @@ Partial Public Class frmMain
 
 #Region "Props"
 
-    Public ReadOnly Property UserLoginLevel() As Integer
+    Public ReadOnly Property UserLoginLevel() As Integer Implements InfRezeptEditorEvents.UserLoginLevel
         Get
             Return m_DORDANOR_CurUserData.UserLoginLevel
         End Get
@@ -140,6 +140,8 @@ Partial Public Class frmMain
             ' until it has run.
             startErrorState = enStartErrorState.editor_sichtbar_umschalten
             editor_sichtbar_umschalten(False)
+            ' The stored mode's button is checked first, because aktualisiereStatus reads AktuellerModus.
+            AktuellerModus = CType(My.Settings.aktuellerModus, enModusStatus)
             startErrorState = enStartErrorState.aktualisiereStatus
             aktualisiereStatus(AnwECSRegistry.enAnwStatus.Unbekannt, True, False, Nothing, False, False)
         Catch ex As Exception
@@ -190,6 +192,26 @@ Partial Public Class frmMain
 
     End Function
 
+    ' Each scheme button sets the ribbon's colour table and stores it; Load applies it at the next start.
+    Private Sub bi_farbschema_blau_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bi_farbschema_blau.Click
+        Me.rib_ctrl.Office2007ColorTable = Rendering.eOffice2007ColorScheme.Blue
+        My.Settings.Farbschema = CByte(Me.rib_ctrl.Office2007ColorTable)
+    End Sub
+
+    Private Sub bi_farbschema_schwarz_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bi_farbschema_schwarz.Click
+        Me.rib_ctrl.Office2007ColorTable = Rendering.eOffice2007ColorScheme.Black
+        My.Settings.Farbschema = CByte(Me.rib_ctrl.Office2007ColorTable)
+    End Sub
+
+    Private Sub bi_farbschema_silber_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bi_farbschema_silber.Click
+        Me.rib_ctrl.Office2007ColorTable = Rendering.eOffice2007ColorScheme.Silver
+        My.Settings.Farbschema = CByte(Me.rib_ctrl.Office2007ColorTable)
+    End Sub
+
+    Private Sub bi_farbschema_vistaglass_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bi_farbschema_vistaglass.Click
+        Me.rib_ctrl.Office2007ColorTable = Rendering.eOffice2007ColorScheme.VistaGlass
+        My.Settings.Farbschema = CByte(Me.rib_ctrl.Office2007ColorTable)
+    End Sub
 
 #End Region
 

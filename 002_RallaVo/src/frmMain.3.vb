@@ -2,8 +2,6 @@ Option Explicit On
 Option Strict On
 
 Imports BralaRen.ProgramManager.ProgramManagerCommon
-Imports BralaRen.ProgramManager.CtrlRecipeEditor
-Imports Se
 
 Imports CalleBex
 Imports DORDANOR2000
@@ -189,7 +187,7 @@ Partial Public Class frmMain
             '
             '***********************  dynamisches Farbschema    **************************
             '
-            start_error_state = enStartErrorState.rib_ctrl_SelectedRibbonTabItem
+            start_error_state = enStartErrorState.Office2007ColorTable
             Me.rib_ctrl.Office2007ColorTable = CType(My.Settings.Farbschema, Rendering.eOffice2007ColorScheme)
 
             '
@@ -375,7 +373,7 @@ Partial Public Class frmMain
     ''' <param name="p_recipe">betroffenes Rezept</param>
     Public Sub aktualisiereStatus(ByVal status As AnwECSRegistry.enAnwStatus, _
                                     ByVal RezeptDatenWurdenGeaendert As Boolean, _
-                                    ByRef p_recipe As AnwRezept)
+                                    ByRef p_recipe As AnwRezept) Implements InfRezeptEditorEvents.aktualisiereStatus
         ' This overload never passes anything on to the editor. Only the form status is updated,
         ' with no forced change and no read-mode change.
         aktualisiereStatus(status, False, RezeptDatenWurdenGeaendert, p_recipe, False, False)

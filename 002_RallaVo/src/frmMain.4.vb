@@ -4,7 +4,6 @@ Imports BralaRen.ProgramManager.ProgramManagerCommon
 Imports BralaRen.ProgramManager.CtrlRecipeEditor
 Imports BralaRen.ProgramManager.CtrlRecipeSelection
 Imports BralaRen.ProgramManager.CtrlRecipeGroupSelection
-Imports Se
 Partial Public Class frmMain
     Inherits DevComponents.DotNetBar.Office2007RibbonForm
     Implements InfRezeptEditorEvents
@@ -81,12 +80,12 @@ Partial Public Class frmMain
 
             ' Only recipes assigned to a furnace group in the current ECS system configuration may
             ' be sent.
-            If Not m_ECS_Export.istOfengruppeEineAktuelleECSOfengruppe(my_rezept_editor.RezeptInfo.Ofengruppe) Then
+            If Not m_DORDANOR_Export.istOfengruppeEineAktuelleECSOfengruppe(my_rezept_editor.RezeptInfo.Ofengruppe) Then
                 System.Windows.Forms.MessageBox.Show(spr.translateText(1700, AnwECSRegistry.Sprachkuerzel, "Das Rezept ist keiner aktuellen Ofengruppe in der ECS-Systemkonfiguration zugeordnet und kann somit nicht ans Gerät gesendet werden") & ".", spr.translateText(1718, AnwECSRegistry.Sprachkuerzel, "Rezeptverwaltung"), MessageBoxButtons.OK, MessageBoxIcon.Stop)
                 Return
             End If
-            Dim DLG As New DlgRezeptDownload(m_ECS_Export, _Rezepte, AnwECSRegistry.Sprachkuerzel, Me.AktuellerBenutzerName, m_OPCConnectionKeeper, my_rezept_editor.StandardProcstepCatalog, _
-                                             m_ECS_CurUserData.UserLoginLevel)
+            Dim DLG As New DlgRezeptDownload(m_DORDANOR_Export, _Rezepte, AnwECSRegistry.Sprachkuerzel, Me.AktuellerBenutzerName, m_OPCConnectionKeeper, my_rezept_editor.StandardProcstepCatalog, _
+                                             m_DORDANOR_CurUserData.UserLoginLevel)
             If DLG.ShowDialog() = Windows.Forms.DialogResult.OK Then
 
 
@@ -108,7 +107,7 @@ Partial Public Class frmMain
             ' Returns if the user keeps unsaved changes; the upload dialog is not opened then.
             If Not my_rezept_editor.sollenDieVeraenderungenVerworfenWerden() Then Return
 
-            Dim DLG As New DlgRezeptUpload(m_ECS_Export, False, AnwECSRegistry.Sprachkuerzel, m_OPCConnectionKeeper, my_rezept_editor.StandardProcstepCatalog)
+            Dim DLG As New DlgRezeptUpload(m_DORDANOR_Export, False, AnwECSRegistry.Sprachkuerzel, m_OPCConnectionKeeper, my_rezept_editor.StandardProcstepCatalog)
             If DLG.ShowDialog() = Windows.Forms.DialogResult.OK Then
                 ' The dialog can return OK without a recipe; in that case nothing is loaded.
                 If DLG.Rezept IsNot Nothing Then
@@ -166,7 +165,7 @@ Partial Public Class frmMain
         '
         '   Instanzierung des Dialogs
         '
-        Dim sucher As New DlgRezeptGruppenSuche(m_ECS_Export, my_rezept_editor.OfflineSimulationsmodus, AktuellerBenutzerName, m_OPCConnectionKeeper, my_rezept_editor.StandardProcstepCatalog, m_ECS_CurUserData.UserLoginLevel)
+        Dim sucher As New DlgRezeptGruppenSuche(m_DORDANOR_Export, my_rezept_editor.OfflineSimulationsmodus, AktuellerBenutzerName, m_OPCConnectionKeeper, my_rezept_editor.StandardProcstepCatalog, m_DORDANOR_CurUserData.UserLoginLevel)
         If sucher.ShowDialog() = Windows.Forms.DialogResult.OK Then
             Me.Cursor = Cursors.WaitCursor
             Try
@@ -205,7 +204,7 @@ Partial Public Class frmMain
         Me.Cursor = Cursors.WaitCursor
         Dim _spZugriff As ECS_Sprachzugriff = ECS_Sprachzugriff.getInstance()
         ' A failed re-read here closes the whole form rather than keeping stale data open.
-        If AnwRezeptverwaltung.leseAnlagenUndRezepteEin(m_ECS_Export, My_Rezept_Editor.OfflineSimulationsmodus, True, my_rezept_editor, Nothing, Nothing) <> AnwRezeptverwaltung.enFillRezeptverwaltung.OK Then
+        If AnwRezeptverwaltung.leseAnlagenUndRezepteEin(m_DORDANOR_Export, My_Rezept_Editor.OfflineSimulationsmodus, True, my_rezept_editor, Nothing, Nothing) <> AnwRezeptverwaltung.enFillRezeptverwaltung.OK Then
             MessageBox.Show(_spZugriff.translateText(4605, AnwECSRegistry.Sprachkuerzel, "Error while reading Unit-configuration and programms") & "!", _spZugriff.translateText(1813, AnwECSRegistry.Sprachkuerzel, "Fehler"), MessageBoxButtons.OK, MessageBoxIcon.Error)
             Me.aktualisiereStatus(AnwECSRegistry.enAnwStatus.Uninitialisiert, True, False, Nothing, False, False)
             ' Set right before Close; this is the only place in the form that sets it to True,
@@ -253,7 +252,7 @@ Partial Public Class frmMain
                 Else
                     AnwECSRegistry.PfadDiffSiumulation = _fDlg.SelectedPath
                 End If
-                If AnwRezeptverwaltung.leseAnlagenUndRezepteEin(m_ECS_Export, My_Rezept_Editor.OfflineSimulationsmodus, True, my_rezept_editor, Nothing, Nothing) <> AnwRezeptverwaltung.enFillRezeptverwaltung.OK Then
+                If AnwRezeptverwaltung.leseAnlagenUndRezepteEin(m_DORDANOR_Export, My_Rezept_Editor.OfflineSimulationsmodus, True, my_rezept_editor, Nothing, Nothing) <> AnwRezeptverwaltung.enFillRezeptverwaltung.OK Then
                     my_rezept_editor.korrigiereSelektionBeiComboboxFokus()
                     MessageBox.Show(_spZugriff.translateText(4605, AnwECSRegistry.Sprachkuerzel, "Error while reading Unit-configuration and programms") & "!", _spZugriff.translateText(1813, AnwECSRegistry.Sprachkuerzel, "Fehler"), MessageBoxButtons.OK, MessageBoxIcon.Error)
                     my_rezept_editor.stelleFokusWiederHer()
@@ -324,7 +323,7 @@ Partial Public Class frmMain
         If _fDlg.ShowDialog = Windows.Forms.DialogResult.OK Then
             Me.Cursor = Cursors.WaitCursor
             ' Returns the number of recipe files copied; it is also shown to the user.
-            Dim AnzahlKopien As Integer = AnwRezeptverwaltung.sichereAlleRezepteAusDemECSExport(m_ECS_Export, _fDlg.SelectedPath)
+            Dim AnzahlKopien As Integer = AnwRezeptverwaltung.sichereAlleRezepteAusDemECSExport(m_DORDANOR_Export, _fDlg.SelectedPath)
             ' The backup folder is remembered only if at least one recipe was copied; with a count
             ' of 0 the previous folder is kept and the box reports 0.
             If AnzahlKopien > 0 Then

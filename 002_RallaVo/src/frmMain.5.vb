@@ -26,11 +26,6 @@ Partial Public Class frmMain
 #End Region
 
 #Region "Modusstatus"
-    Public Enum enModusStatus
-        Modus_Normale_Rezeptverwaltung
-        Modus_Offline_Diffusion
-        Modus_OPTIPRO_OCCS
-    End Enum
     Public Property AktuellerModus() As enModusStatus
         Get
             If Me.rb_modus_rezeptverwaltung.Checked Then
@@ -58,9 +53,8 @@ Partial Public Class frmMain
             If value = enModusStatus.Modus_Normale_Rezeptverwaltung Then
                 Me.rb_modus_rezeptverwaltung.Checked = True
                 sl_anwendung_modus.Text = Me.AktuellerModusText
-                ' The value is stored as a Byte of the enum value: 0 for normal management, 1 for
-                ' offline diffusion, 2 for OPTIPRO. Enum members must therefore stay within 0 to
-                ' 255.
+                ' The value is stored as a Byte of the enum value: 1 for normal management, 2 for
+                ' offline diffusion, 3 for OPTIPRO.
                 My.Settings.aktuellerModus = CType(Me.AktuellerModus, Byte)
             ElseIf value = enModusStatus.Modus_Offline_Diffusion Then
                 Me.rb_modus_offlinediffusion.Checked = True
@@ -232,7 +226,7 @@ Partial Public Class frmMain
         End If
     End Sub
 
-    Private Sub bi_dordanor2000_rezepte_importieren_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bi_dordanor2000_rezepte_importieren.Click
+    Private Sub bi_dordanor2000_rezepte_importieren_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bi_ecs2000_rezepte_importieren.Click
         If Me.NurLesemodus Then Exit Sub
         Dim recipe_import_dlg As DlgECSRezeptImport = New DlgECSRezeptImport(AnwECSRegistry.Sprachkuerzel, Me.m_DORDANOR_Export, Me.my_rezept_editor.StandardProcstepCatalog)
         ' The import runs only after the dialog is confirmed, and it uses the editor's current
@@ -334,7 +328,7 @@ Partial Public Class frmMain
     ''' <summary>
     ''' This is the editor's data-changed callback; it only writes a debug line.
     ''' </summary>
-    Public Sub rezeptdatenGeaendert() Implements BralaRen.ProgramManager.CtrlRecipeEditor.InfRezeptEditorEvents.rezeptdatenGeaendert
+    Public Sub rezeptdatenGeaendert()
         Debug.Print("event from editor -> data changed")
     End Sub
 
@@ -383,10 +377,13 @@ Partial Public Class frmMain
             Return Me.m_DORDANOR_CurUserData.UserName
         End Get
     End Property
-    Public ReadOnly Property CalleBex_Language() As String
+    Public Property CalleBex_Language() As String
         Get
             Return Me.m_CalleBex.Language
         End Get
+        Set(ByVal value As String)
+            Me.m_CalleBex.Language = value
+        End Set
     End Property
 #End Region
 
@@ -397,7 +394,7 @@ Partial Public Class frmMain
     ''' whose application is not released or is locked gives (True, False). Any other user gives
     ''' (True, True). If UpdateCurrentUser returns False, the UI is left unchanged.
     ''' </summary>
-    Private Sub m_cLoginLevelInfo_LoginStatus(ByRef enuStatus As CalleBexTypes.LLEVENTCONST)
+    Private Sub m_cLoginLevelInfo_LoginStatus(ByRef enuStatus As CalleBexTypes.LLEVENTCONST) Handles m_CalleBexInfo.LoginStatus
         Debug.WriteLine("Event -> m_cLoginLevelInfo_LoginStatus")
 
         Try

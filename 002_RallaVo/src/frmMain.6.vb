@@ -11,6 +11,15 @@ Partial Public Class frmMain : Inherits DevComponents.DotNetBar.Office2007Ribbon
   'damit auch wirklich beendet wird 
 
 #Region "UserLogin"
+  ''' <summary>
+  ''' Reads the signed-in user and sets the window to his rights, as a LoginStatus event does.
+  ''' False when the login service can't tell who is signed in.
+  ''' </summary>
+  Private Function initDORDANORLogin() As Boolean
+    If Not Me.m_CalleBex.UpdateCurrentUser(Me.m_DORDANOR_CurUserData) Then Return False
+    Me.m_cLoginLevelInfo_LoginStatus(CalleBexTypes.LLEVENTCONST.TIMER_TICKED)
+    Return True
+  End Function
 #End Region
 
 #Region "Dongle-Freischaltung"
@@ -158,8 +167,8 @@ Partial Public Class frmMain : Inherits DevComponents.DotNetBar.Office2007Ribbon
 
     ' A red or blinking red status refreshes with the second argument False. Every other status
     ' passes True.
-    If Me.m_CalleBex.get_Status("APP_RALLAVO") = CalleBexTypes.LLOBJSTATUS.LLOS_Farbe_rot OrElse _
-       Me.m_CalleBex.get_Status("APP_RALLAVO") = CalleBexTypes.LLOBJSTATUS.LLOS_Farbe_rot_blink Then
+    If Me.m_CalleBex.Status("APP_RALLAVO") = CalleBexTypes.LLOBJSTATUS.LLOS_Farbe_rot OrElse _
+       Me.m_CalleBex.Status("APP_RALLAVO") = CalleBexTypes.LLOBJSTATUS.LLOS_Farbe_rot_blink Then
       'Rot funktioniert nicht, wenn:
       'Eigene App:
       'Lesemodus ohne Passwort übernommen

@@ -32,7 +32,7 @@ Partial Public Class frmMain
     'Wird vom Windows Form-Designer benötigt.
     Private components As System.ComponentModel.IContainer
 
-    Friend WithEvents bi_dordanor2000_rezepte_importieren As DevComponents.DotNetBar.ButtonItem
+    Friend WithEvents bi_ecs2000_rezepte_importieren As DevComponents.DotNetBar.ButtonItem
     Friend WithEvents RibbonPanel5 As DevComponents.DotNetBar.RibbonPanel
     Friend WithEvents rib_sicherung As DevComponents.DotNetBar.RibbonBar
     Friend WithEvents rti_sicherung As DevComponents.DotNetBar.RibbonTabItem

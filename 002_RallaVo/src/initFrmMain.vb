@@ -260,6 +260,20 @@ Public Class initFrmMain
 #Region "Initialisierung der Sprachtexte"
 
     ''' <summary>
+    ''' One sub item for each language of Languages.xml; a click on it switches the language
+    ''' (frmMain.SpracheAendernClick reads the language from the item's Tag).
+    ''' </summary>
+    Public Shared Sub initSprachen(ByRef p_bi_sprachen As DevComponents.DotNetBar.ButtonItem, ByRef p_frmMain As frmMain)
+        Dim xml_sprachen As XMLLanguages = XMLLanguages.getInstance
+        If xml_sprachen Is Nothing Then Return
+        For Each sprache As XMLLanguages.ICSprache In xml_sprachen.Sprachen
+            Dim item As New DevComponents.DotNetBar.ButtonItem With {.Name = "bi_sprache_" & sprache.ECSKuerzel, .Text = New Globalization.CultureInfo(sprache.UICulture).NativeName, .Tag = sprache}
+            AddHandler item.Click, AddressOf p_frmMain.SpracheAendernClick
+            p_bi_sprachen.SubItems.Add(item)
+        Next
+    End Sub
+
+    ''' <summary>
     ''' Fills all captions in the given language. The start button image is only set on the first
     ''' call. The texts are set on every call, so calling this again switches the language.
     ''' </summary>

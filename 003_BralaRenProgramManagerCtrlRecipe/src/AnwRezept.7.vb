@@ -118,9 +118,9 @@ Partial Public Class AnwRezept
 #Region "clientSpecificMethods"
     Private ReadOnly Property SegmenteDepriciated() As List(Of ICDepreciatedSegment)
       Get
-        ' The first segment lists only the tracks that are on, and tracks that are off there are
-        ' never listed. Later segments list only tracks that changed against the previous segment.
-        ' Segment numbers keep ps.SegmentNo.
+        ' The first segment lists every track, on or off, since the reader starts it from the process
+        ' step's track states. Later segments list only tracks that changed against the previous
+        ' segment. Segment numbers keep ps.SegmentNo.
         Dim vorigesSegment As ICSegment = Nothing
         Dim ProgSchritte As New List(Of ICDepreciatedSegment)
         For Each ps As ICSegment In m_schritte
@@ -129,11 +129,7 @@ Partial Public Class AnwRezept
           Dim tracksOn, tracksOff As New List(Of Short)
 
           For Each vt As HlpIntBooleanInfo In ps.Steuerpuren
-            If vorigesSegment Is Nothing Then
-              If vt.Wert Then
-                tracksOn.Add(vt.Index)
-              End If
-            ElseIf vt.Wert <> vorigesSegment.Steuerspur(vt.Index) Then
+            If vorigesSegment Is Nothing OrElse vt.Wert <> vorigesSegment.Steuerspur(vt.Index) Then
               If vt.Wert Then
                 tracksOn.Add(vt.Index)
               Else

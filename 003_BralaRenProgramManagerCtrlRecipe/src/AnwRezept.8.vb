@@ -438,7 +438,7 @@ Partial Public Class AnwRezept
                     addSegment(new_seg)
                 Next
 
-                convertOldLoopListInNewLoopListDepreceated(p_ecs_recipe.LoopList)
+                m_loops.AddRange(convertOldLoopListInNewLoopListDepreceated(p_ecs_recipe.LoopList))
 
                 For Each datenfeld_value As HlpIntInfo In p_ecs_recipe.DatenfelderValues
                     addDatafieldValue(New HlpIntInfo(datenfeld_value.Index, datenfeld_value.Bezeichnung, False))

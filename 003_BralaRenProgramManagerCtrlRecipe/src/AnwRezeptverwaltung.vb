@@ -16,6 +16,10 @@ Public Class AnwRezeptverwaltung
         OK
         reorganisiereProcstepCatalogFehlgeschlagen
         unbekannter_Fehler
+        ' The names the programs compare with (002, 001, 008).
+        success = OK
+        gesamteinlesung_geklappt = OK
+        RezeptAnlageLoadOK = OK
     End Enum
 
     ''' <summary>

@@ -214,7 +214,7 @@ Public Class HlpFrmMain
 	End Sub
 
 	Public Shared Sub initControls(ByVal p_frmMain As frmMain)
-		p_frmMain.my_editor.initControl(AnwECSRegistry.Sprachkuerzel, p_frmMain.m_ECS_Export, p_frmMain, True)
+		p_frmMain.my_editor.initControl(AnwECSRegistry.Sprachkuerzel, p_frmMain.m_DORDANOR_Export, p_frmMain, True)
 
 		p_frmMain.fg_status_download.init(11, InfFGResult.enModus.einModusNurAnzeigenTabellarisch)
 		p_frmMain.fg_status_betriebsprogramm_laden.init(11, InfFGResult.enModus.einModusNurAnzeigenTabellarisch)
@@ -247,7 +247,7 @@ Public Class HlpFrmMain
 		p_frmMain.AnlagenNr = CInt(p_GetCommandLineArg("-unitno"))
 		p_frmMain.AnlagenName = p_GetCommandLineArg("-unitname")
 
-		If p_frmMain.m_ECS_Export.entsprechenParameterEinerAktuellenAnlage(p_frmMain.AnlagenNr, p_frmMain.AnlagenName) = True Then
+		If p_frmMain.m_DORDANOR_Export.entsprechenParameterEinerAktuellenAnlage(p_frmMain.AnlagenNr, p_frmMain.AnlagenName) = True Then
 			' The unit number must not be negative for the UInt32 conversion. Example: -unitno=7
 			' stores 7.
 			AnwECSRegistry.AnlagenNrFuerBetriebsprogrammAnlagenbedienungsFernsteuerung = CType(p_frmMain.AnlagenNr, UInt32)

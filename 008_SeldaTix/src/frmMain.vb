@@ -314,7 +314,7 @@ Public Class frmMain : Inherits DevComponents.DotNetBar.Office2007RibbonForm
 
             ' Must succeed before starteEmpfangen, which passes m_anlage_nr and m_anlage_name to
             ' the upload.
-            If Not HlpFrmMain.getDORDANORAnlagenParameter(Me) Then
+            If Not HlpFrmMain.getECSAnlagenParameter(Me) Then
                 setzteAnwendungsstatus(AnwDownload.DownloadStatus.AbgebrocheneUebertragung)
                 m_keine_Nachfrage_fuer_Anwendung_schliessen = True
                 MessageBox.Show(sprach_z.translateText(17, AnwECSRegistry.Sprachkuerzel, "Die Parameter für die Anlagensteuerung konnten nicht ausgelesen werden") & ".", sprach_z.translateText(1705, AnwECSRegistry.Sprachkuerzel, "Es ist ein unerwarteter Fehler aufgetreten"), MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -576,6 +576,13 @@ Public Class frmMain : Inherits DevComponents.DotNetBar.Office2007RibbonForm
     End Sub
 
     ''' <summary>
+    ''' The user's rights at start: the login state is read and applied as on a LoginStatus event.
+    ''' </summary>
+    Private Sub initDORDANORBenutzerRechte()
+        m_cLoginLevelInfo_LoginStatus(LLEVENTCONST.TIMER_TICKED)
+    End Sub
+
+    ''' <summary>
     ''' The wizard is enabled only when the user update succeeds, a user is logged in, and
     ''' APP_Online is neither DISABLED nor INVISIBLE. Any exception disables it.
     ''' </summary>
@@ -648,7 +655,7 @@ Public Class frmMain : Inherits DevComponents.DotNetBar.Office2007RibbonForm
     ''' <summary>
     ''' Reflects m_DORDANOR_CurUserData only as of the last UpdateCurrentUser call.
     ''' </summary>
-    Public ReadOnly Property UserLoginLevel() As Integer
+    Public ReadOnly Property UserLoginLevel() As Integer Implements InfRezeptEditorEvents.UserLoginLevel
         Get
             Return m_DORDANOR_CurUserData.UserLoginLevel
         End Get

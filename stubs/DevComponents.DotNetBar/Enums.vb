@@ -108,6 +108,9 @@ Namespace DevComponents.DotNetBar.Rendering
 
     Public Enum eOffice2007ColorScheme
         Black
+        Blue
+        Silver
+        VistaGlass
     End Enum
 
 End Namespace

@@ -44,5 +44,23 @@ Namespace My.Resources
                 resourceCulture = value
             End Set
         End Property
+
+        Friend ReadOnly Property Pic_Betriebsprog_Warnung() As System.Drawing.Bitmap
+            Get
+                Return CType(ResourceManager.GetObject("Pic_Betriebsprog_Warnung", resourceCulture), System.Drawing.Bitmap)
+            End Get
+        End Property
+
+        Friend ReadOnly Property Pic_Programminhaltsverzeichnis() As System.Drawing.Bitmap
+            Get
+                Return CType(ResourceManager.GetObject("Pic_Programminhaltsverzeichnis", resourceCulture), System.Drawing.Bitmap)
+            End Get
+        End Property
+
+        Friend ReadOnly Property Pic_Programminhaltsverzeichnis_mit_Geraet() As System.Drawing.Bitmap
+            Get
+                Return CType(ResourceManager.GetObject("Pic_Programminhaltsverzeichnis_mit_Geraet", resourceCulture), System.Drawing.Bitmap)
+            End Get
+        End Property
     End Module
 End Namespace
