@@ -836,7 +836,7 @@ Public Class AnwRezeptverwaltung
     ''' "C:\R\12.xml" gives "12.xml", and a name without '\' comes back unchanged.
     ''' </summary>
     Public Shared Function getDateinameWithExtensionOnlyFromPfad(ByVal str_dateiname_plus_pfad As String) As String
-        Dim pos2 As Integer = str_dateiname_plus_pfad.LastIndexOf("\")
+        Dim pos2 As Integer = str_dateiname_plus_pfad.LastIndexOfAny("\/".ToCharArray())
         If pos2 >= 0 Then Return str_dateiname_plus_pfad.Remove(0, pos2 + 1) Else Return str_dateiname_plus_pfad
     End Function
 

@@ -451,7 +451,6 @@ Public Class AnwECSRegistry
     Public Enum enAnwStatus As Byte
         Fehler = 0
         AnwStatusFehler = 0
-        formatfehler = 0
         unbestimmt = 0
         nicht_definiert = 0
         beliebig = 0
@@ -490,6 +489,7 @@ Public Class AnwECSRegistry
         WerkstoffAendern = 3
         waitingForSave = 3
         waitingForEditRecipe = 3
+        formatfehler = 3
         RezeptNeu = 4
         neues_Rezept_Initialzustand = 4
         AnwStatusGeaendertKopiert = 4
