@@ -17,6 +17,9 @@ Public Class EditorHost
   ' or OK where the box has no such button.
   Public ReadOnly Meldungen As New List(Of String)
   Public MeldungsAntwort As DialogResult = DialogResult.Yes
+  ' Answers every other dialog a job opens (once each): sets its fields and clicks its button.
+  Public DialogAntwort As Action(Of Form)
+  Private ReadOnly m_beantwortet As New HashSet(Of Form)
   Private WithEvents m_wache As New Timer With {.Interval = 100}
 
   Private m_offline As Boolean
@@ -46,9 +49,12 @@ Public Class EditorHost
         Dim feld As Reflection.FieldInfo = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
         Dim lb() As Control = f.Controls.Find("lb_text", True)
         Meldungen.Add(f.Text & ": " & If(feld IsNot Nothing, CStr(feld.GetValue(f)), If(lb.Length > 0, lb(0).Text, "")))
-        Dim alle As List(Of Button) = Knoepfe(f)
-        Dim knopf As Button = If(alle.FirstOrDefault(Function(b) b.DialogResult = MeldungsAntwort OrElse b.Text = MeldungsAntwort.ToString), alle.First())
+        Dim liste As List(Of Button) = Knoepfe(f)
+        Dim knopf As Button = If(liste.FirstOrDefault(Function(b) b.DialogResult = MeldungsAntwort OrElse b.Text = MeldungsAntwort.ToString), liste.First())
         knopf.PerformClick()
+      ElseIf f.Visible AndAlso f IsNot Me AndAlso DialogAntwort IsNot Nothing AndAlso m_beantwortet.Add(f) Then
+        ' Answered outside this tick, so that the boxes the answer opens are answered too.
+        BeginInvoke(New Action(Sub() DialogAntwort(f)))
       End If
     Next
   End Sub
@@ -71,6 +77,22 @@ Public Class EditorHost
     Return DirectCast(parent.Controls.Find(name, True)(0), T)
   End Function
 
+  Public Shared Sub Klicke(ByVal parent As Control, ByVal name As String)
+    Ctl(Of Button)(parent, name).PerformClick()
+    Application.DoEvents()
+  End Sub
+
+  ' Opens a tab of the editor as a user does, through its tab strip.
+  Public Sub Reiter(ByVal text As String)
+    Dim reiter As RadioButton = Alle(Editor).OfType(Of RadioButton)().First(Function(rb) rb.Text = text)
+    reiter.PerformClick()
+    Application.DoEvents()
+  End Sub
+
+  Private Shared Function Alle(ByVal c As Control) As IEnumerable(Of Control)
+    Return c.Controls.Cast(Of Control)().SelectMany(Function(k) {k}.Concat(Alle(k)))
+  End Function
+
   Public Sub aktualisiereStatus(ByVal status As AnwECSRegistry.enAnwStatus, ByVal RezeptDatenWurdenGeaendert As Boolean, ByRef p_recipe As AnwRezept) Implements InfRezeptEditorEvents.aktualisiereStatus
     Me.Status = status
   End Sub
@@ -85,19 +107,4 @@ Public Class EditorHost
     End Get
   End Property
 
-  ' Answers the next modal dialog of type T the job opens: a timer finds it through
-  ' Application.OpenForms and hands it to antwort, which sets its fields and clicks its button.
-  Public Shared Sub Antworte(Of T As Form)(ByVal antwort As Action(Of T))
-    Dim timer As New Timer With {.Interval = 100}
-    AddHandler timer.Tick, Sub()
-                             For Each f As Form In Application.OpenForms
-                               If TypeOf f Is T AndAlso f.Visible Then
-                                 timer.Stop()
-                                 antwort(DirectCast(f, T))
-                                 Return
-                               End If
-                             Next
-                           End Sub
-    timer.Start()
-  End Sub
 End Class

@@ -161,8 +161,9 @@ Partial Public Class CtrlRecipeEditor
             End If
             resizeRecipeGridOPT(Me, True, True)
             fg_programm.aktualisiereAnzeige(m_recipe)
-            ' Runs only after a successful load. The failure paths return before this point.
-            Me.m_Diff.OptimierungIstAbgeschlossenOderErfolgtJetzt()
+            ' Runs only after a successful load. The failure paths return before this point. m_Diff
+            ' is made by the control's Load, which has not run while the editor is still hidden.
+            If Not Me.m_Diff Is Nothing Then Me.m_Diff.OptimierungIstAbgeschlossenOderErfolgtJetzt()
             Return True
 
         Catch ex As Exception

@@ -88,7 +88,7 @@ Public Class AnwDownload
         ' The recipe is written into the MDB with the segment limit of the target unit. This
         ' file is the -P argument of the transfer tool.
         If (Not rezept.exportiereRezeptInMDB(pfad_zu_leerer_recipe_mdb, p_ecs_export.OfenByID(p_program.AnlagenID).MaxNumOfSegments)) Then
-            p_fg_result.addResultRow(False, ecs_sprache.translateText(617, ecs_sprache.translateText(3747, AnwECSRegistry.Sprachkuerzel, "Die Rezeptdaten konnten für den Gerätetransfer nicht aufbereitet werden") & "(MDB)!", ""), rezept.ProgrammBezeichnung)
+            p_fg_result.addResultRow(False, ecs_sprache.translateText(3747, AnwECSRegistry.Sprachkuerzel, "Die Rezeptdaten konnten für den Gerätetransfer nicht aufbereitet werden") & "(MDB)!", rezept.ProgrammBezeichnung)
             MessageBox.Show(ecs_sprache.translateText(3747, AnwECSRegistry.Sprachkuerzel, "Die Rezeptdaten konnten für den Gerätetransfer nicht aufbereitet werden") & "(MDB)!", ecs_sprache.translateText(1813, AnwECSRegistry.Sprachkuerzel, "Fehler"), MessageBoxButtons.OK, MessageBoxIcon.Error)
             parent.setzteAnwendungsstatus(DownloadStatus.Fehler)
             p_download_timer.stopTimer(InfECSTimer.enStatus.Fehler)

@@ -217,7 +217,7 @@ Public Class HlpRecpipeSelection
                         End If
 
                         If (existenzmarkierer = False) Or (existenzmarkierer = True And doReplace = True) Then
-                            If AnwRezeptverwaltung.sichereRezept(rezeptinfo.DateinamePlusPfad, totname) = False Then
+                            If AnwRezeptverwaltung.sichereRezept(rezeptinfo.DateinamePlusPfad, dlg.SelectedPath) = False Then
                                 ' After a failed copy, "Yes" goes on with the next recipe and "No"
                                 ' stops the remaining ones.
                                 Select Case MessageBox.Show(rezeptinfo.RezeptNo & " - " & rezeptinfo.Rezeptname, sprachdienst.translateText(3873, p_ecs_sprachkuerzel, "Das Programm konnte nicht gesichert werden") & "!", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
@@ -242,7 +242,7 @@ Public Class HlpRecpipeSelection
                 dlgSave.FileName = p_rezepte(0).DateinamePlusPfad
                 If dlgSave.ShowDialog() = Windows.Forms.DialogResult.OK Then
 
-                    If AnwRezeptverwaltung.sichereRezept(p_rezepte(0).DateinamePlusPfad, dlgSave.FileName) = False Then
+                    If AnwRezeptverwaltung.sichereRezept(p_rezepte(0).DateinamePlusPfad, System.IO.Path.GetDirectoryName(dlgSave.FileName)) = False Then
                         MessageBox.Show(sprachdienst.translateText(3873, p_ecs_sprachkuerzel, "Das Programm konnte nicht gesichert werden") & "!", sprachdienst.translateText(1705, p_ecs_sprachkuerzel, "Es ist ein unerwarteter Fehler aufgetreten"), MessageBoxButtons.OK, MessageBoxIcon.Error)
                         Exit Sub
                     End If

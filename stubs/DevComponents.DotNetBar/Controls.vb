@@ -73,8 +73,18 @@ Namespace DevComponents.DotNetBar.Controls
         Inherits ComboBox
     End Class
 
+    ''' <summary>A value outside Minimum..Maximum shows as the nearest end; the callers count past it.</summary>
     Public Class ProgressBarX
         Inherits ProgressBar
+
+        Public Shadows Property Value As Integer
+            Get
+                Return MyBase.Value
+            End Get
+            Set(ByVal value As Integer)
+                MyBase.Value = Math.Max(Minimum, Math.Min(Maximum, value))
+            End Set
+        End Property
     End Class
 
     Public Class ListViewEx

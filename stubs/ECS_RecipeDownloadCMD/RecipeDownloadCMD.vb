@@ -75,7 +75,8 @@ Namespace ECS_RecipeDownloadCMD
                 Return enRecipeDownloadStatusCode.OK_Ende
             End If
 
-            If Not aValues.ContainsKey("S") OrElse Not Integer.TryParse(aValues("S"), iSlot) OrElse iSlot < 0 OrElse iSlot > konfig.MaxProgramms Then Return enRecipeDownloadStatusCode.Ungueltige_Programplatznummer
+            ' A 6xx controller is addressed by program number (1 to 9999), the others by slot.
+            If Not aValues.ContainsKey("S") OrElse Not Integer.TryParse(aValues("S"), iSlot) OrElse iSlot < 0 OrElse iSlot > If(konfig.istEinOderVonEldetix6xxerGeraet, 9999, konfig.MaxProgramms) Then Return enRecipeDownloadStatusCode.Ungueltige_Programplatznummer
             Dim sSlot As String = Path.Combine(sUnitFolder, "Slot" & iSlot.ToString("000") & ".mdb")
 
             If sArgs.StartsWith("-GetProgram", StringComparison.OrdinalIgnoreCase) Then
@@ -173,8 +174,9 @@ Namespace ECS_RecipeDownloadCMD
 
             Dim prog As DataRow = ds.Tables("ProgInfo").Rows(0)
             aParts("VIN").Add(p_Row("ProgNo", prog("ProgNumber"), "ProgName", prog("ProgName"), "Remark", "", "Created", p_Date(prog("DateCreate")), "Changed", p_Date(prog("DateChange"))))
-            For iSeg As Integer = 1 To CInt(prog("ActNumOfSeg"))
-                Dim sColumn As String = "Seg" & (iSeg - 1).ToString("00")
+            ' Segments are numbered from 0, as the columns Seg00.. and the editor number them.
+            For iSeg As Integer = 0 To CInt(prog("ActNumOfSeg")) - 1
+                Dim sColumn As String = "Seg" & iSeg.ToString("00")
                 Dim aSetValues As New List(Of Object) From {"SegNo", iSeg}
                 For Each r As DataRow In ds.Tables("SetpVal").Rows
                     Select Case CInt(r("Number"))

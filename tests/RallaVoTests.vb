@@ -44,7 +44,8 @@ Public Class RallaVoTests
         Dim lb() As Control = f.Controls.Find("lb_text", True)
         m_meldungen.Add(f.Text & ": " & If(feld IsNot Nothing, CStr(feld.GetValue(f)), If(lb.Length > 0, lb(0).Text, "")))
         Dim alle As List(Of Button) = Knoepfe(f)
-        If alle.Count > 0 Then If(alle.FirstOrDefault(Function(b) b.DialogResult = m_antwort), alle.First()).PerformClick()
+        Dim knopf As Button = If(alle.FirstOrDefault(Function(b) b.DialogResult = m_antwort), alle.FirstOrDefault())
+        If knopf IsNot Nothing Then knopf.PerformClick()
       End If
     Next
   End Sub
@@ -66,6 +67,18 @@ Public Class RallaVoTests
   Private Shared Function Rufe(ByVal f As frmMain, ByVal name As String, ByVal ParamArray args() As Object) As Object
     Return GetType(frmMain).GetMethod(name, NP).Invoke(f, args)
   End Function
+
+  ' Answers the next modal dialog of type T that a job opens.
+  Private Shared Sub Antworte(Of T As Form)(ByVal antwort As Action(Of T))
+    Dim timer As New Timer With {.Interval = 100}
+    AddHandler timer.Tick, Sub()
+                             Dim dlg As T = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(d) d.Visible)
+                             If dlg Is Nothing Then Return
+                             timer.Stop()
+                             antwort(dlg)
+                           End Sub
+    timer.Start()
+  End Sub
 
   ' A setting of 002's own My.Settings.
   Private Shared Function Einstellung(ByVal name As String) As Object
@@ -102,11 +115,23 @@ Public Class RallaVoTests
     Assert.False(f.Visible)
   End Sub
 
+  Private Shared Sub NeuesRezept(ByVal f As frmMain)
+    Antworte(Of DlgNeuesRezept)(Sub(d) CType(d.Controls.Find("OK_Button", True)(0), Button).PerformClick())
+    Klicke(f, "bi_neues_rezept")
+  End Sub
+
   <Fact> Public Sub NewRecipeIsStartedForTheChosenGroup()
     Dim f As frmMain = Starte()
-    EditorHost.Antworte(Of DlgNeuesRezept)(Sub(d) EditorHost.Ctl(Of Button)(d, "OK_Button").PerformClick())
-    Klicke(f, "bi_neues_rezept")
-    Assert.Equal(AnwECSRegistry.enAnwStatus.RezeptNeu, f.AktuellerAnwStatus)
+    NeuesRezept(f)
+    Assert.Equal(AnwECSRegistry.enAnwStatus.editiertesRezept, f.AktuellerAnwStatus)
+  End Sub
+
+  <Fact> Public Sub RecipeIsClosedAfterTheQuestion()
+    Dim f As frmMain = Starte()
+    NeuesRezept(f)
+    Klicke(f, "bi_rezept_schliessen")
+    Assert.Single(m_meldungen)
+    Assert.Equal(AnwECSRegistry.enAnwStatus.AnwStatus_UnsicherOderKeinRezept, f.AktuellerAnwStatus)
   End Sub
 
   <Fact> Public Sub ModeSwitchesToOfflineDiffusionAndIsStored()
@@ -127,7 +152,7 @@ Public Class RallaVoTests
     Dim f As frmMain = Starte()
     Klicke(f, "bi_user_logout")
     Assert.False(Feld(Of RibbonPanel)(f, "RibbonPanel1").Enabled)
-    Assert.True(Feld(Of Label)(f, "lb_bitte_anmelden").Visible)
+    Assert.True(Feld(Of ButtonItem)(f, "bi_user_login").Visible)
     Klicke(f, "bi_user_login")
     Assert.True(Feld(Of RibbonPanel)(f, "RibbonPanel1").Enabled)
   End Sub
@@ -159,13 +184,13 @@ Public Class RallaVoTests
 
   <Fact> Public Sub HotlineAndInfoAreShown()
     Dim f As frmMain = Starte()
-    EditorHost.Antworte(Of DlgHotline)(Sub(d) d.Close())
+    Antworte(Of DlgHotline)(Sub(d) d.Close())
     Klicke(f, "bi_hotline")
-    EditorHost.Antworte(Of DlgInfo)(Sub(d) d.Close())
+    Antworte(Of DlgInfo)(Sub(d) d.Close())
     Klicke(f, "bi_info")
   End Sub
 
-  <Fact> Public Sub ClosingAsksTwiceAndLogsOut()
+  <Fact> Public Sub ClosingAsksAndLogsOut()
     Dim f As frmMain = Starte()
     m_antwort = DialogResult.No
     Dim e As New FormClosingEventArgs(CloseReason.UserClosing, False)

@@ -1,0 +1,97 @@
+Imports System.IO
+Imports BralaRen.ProgramManager.ProgramManagerCommon
+Imports BralaRen.ProgramManager.CtrlRecipeEditor
+Imports Xunit
+
+' 003 CtrlRecipeEditor on a host form: saving through the control, print and preview, and the
+' exports of a carburising recipe (Excel workbook of the simulation, XML).
+Public Class EditorOutputTests
+
+  Private Shared Function Alle(ByVal c As Control) As IEnumerable(Of Control)
+    Return c.Controls.Cast(Of Control)().SelectMany(Function(k) {k}.Concat(Alle(k)))
+  End Function
+
+  <Fact> Public Sub NewCarburisingRecipeIsSavedThroughTheSaveDialogAndAgainWhenLoaded()
+    Dim dialoge As New List(Of String)
+    Dim host As EditorHost = EditorControlTests.Aufkohlrezept(dialoge)
+    Try
+      Dim name As String = "Aufk " & Guid.NewGuid().ToString("N").Substring(0, 6)
+      host.DialogAntwort = Sub(f)
+                             dialoge.Add(f.GetType().Name)
+                             EditorHost.Ctl(Of TextBox)(f, "tb_rezeptname").Text = name
+                             EditorHost.Klicke(f, "OK_Button")
+                           End Sub
+      host.Editor.rezept_speichern(True)
+      Dim datei As String = EditorHost.Ctl(Of Control)(host.Editor, "tb_rezept_dateiname").Text
+      Assert.Equal("DlgRezeptSpeichern", dialoge.Last())
+      Assert.True(File.Exists(datei))
+      Assert.True(host.Editor.rezept_laden(datei) And host.Editor.rezept_anzeigen(datei))
+      Assert.Equal(name, host.RezeptName)
+      Dim vorher As Date = File.GetLastWriteTime(datei)
+      Threading.Thread.Sleep(1100)
+      host.Editor.rezept_speichern(False)
+      Assert.True(File.GetLastWriteTime(datei) > vorher)
+      Assert.Equal(AnwECSRegistry.enAnwStatus.RezeptGeladen, host.Status)
+      Assert.Empty(host.Meldungen)
+    Finally
+      host.Close()
+    End Try
+  End Sub
+
+  ' Mono prints only to an installed CUPS queue; the print dialog's "Print to file" writes PostScript.
+  <Fact> Public Sub RecipeIsPrintedToAFileAndPreviewed()
+    Dim ps As String = Path.Combine(Path.GetTempPath(), "rezept_druck.ps")
+    File.Delete(ps)
+    Dim vorschau As Boolean = False
+    Dim host As EditorHost = SimulationControlTests.Zeige(SimulationControlTests.Programm("druck.xml"))
+    Try
+      host.DialogAntwort = Sub(f)
+                             Dim knopf As Func(Of String, Button) = Function(t) Alle(f).OfType(Of Button)().First(Function(b) b.Text = t)
+                             If f.Text = "Print" Then
+                               Alle(f).OfType(Of CheckBox)().First(Function(c) c.Text = "Print to fil&e").Checked = True
+                               knopf("OK").PerformClick()
+                             ElseIf f.Text = "Save As" Then
+                               Dim lb As Label = Alle(f).OfType(Of Label)().First(Function(l) l.Text = "File name:")
+                               Alle(f).OfType(Of ComboBox)().OrderBy(Function(c) Math.Abs(c.Top - lb.Top)).First().Text = ps
+                               knopf("Save").PerformClick()
+                             ElseIf TypeOf f Is PrintPreviewDialog Then
+                               vorschau = True
+                               f.Close()
+                             End If
+                           End Sub
+      host.Editor.rezept_drucken(True, True, True)
+      Dim seiten As Integer = SimulationControlTests.Feld(Of HlpRezeptDrucken)(host, "pd_rezept").Seitenanzahl
+      Assert.True(seiten > 2)
+      Assert.Contains("%%Pages: " & seiten, File.ReadAllText(ps))
+      host.Editor.rezept_seitenvorschau_drucken(True, True, True)
+      Assert.True(vorschau)
+      Assert.Empty(host.Meldungen)
+    Finally
+      host.Close()
+    End Try
+  End Sub
+
+  <Fact> Public Sub SimulationIsExportedToAWorkbookAndRecipeToXml()
+    AnwECSRegistry.DiffExcelExportButton = True
+    Dim mappe As String = Path.Combine(AnwECSRegistry.PfadTemporaerteDateien, "diff_result.xls")
+    File.Delete(mappe)
+    Dim host As EditorHost = SimulationControlTests.Zeige(SimulationControlTests.Programm("export.xml"))
+    Try
+      Dim xml As String = host.Editor.rezept_als_XML_exportieren(42, "Export")
+      Assert.Contains("No=""42"" Name=""Export""", xml)
+      host.Reiter("Prog.-Editor")
+      EditorHost.Klicke(host.Editor, "bt_excel_diff_export")
+      ' The workbook is written; opening it needs a program registered for .xls, which xvfb lacks.
+      Using s As FileStream = File.OpenRead(mappe)
+        Dim wb As New NPOI.HSSF.UserModel.HSSFWorkbook(s)
+        Assert.Equal({"C-Profil (%C)", "Härteverlauf (Hrc)", "Prozessverlauf"}, Enumerable.Range(0, 3).Select(Function(i) wb.GetSheetName(i)).ToArray())
+        Dim verlauf As NPOI.SS.UserModel.ISheet = wb.GetSheetAt(2)
+        Assert.Equal("Temperatur", verlauf.GetRow(0).GetCell(3).StringCellValue)
+        Assert.Equal(930.0, verlauf.GetRow(100).GetCell(3).NumericCellValue, 0)
+      End Using
+    Finally
+      host.Close()
+    End Try
+  End Sub
+
+End Class

@@ -1,0 +1,110 @@
+Imports System.Collections.ObjectModel
+Imports System.IO
+Imports System.IO.Compression
+Imports System.Reflection
+Imports BralaRen.ProgramManager.CtrlRecipeEditor
+Imports BralaRen.ProgramManager.ProgramManagerCommon
+Imports Microsoft.VisualBasic.ApplicationServices
+Imports Xunit
+
+' What the tests of the two download wizards (001 LorviRex, 008 SeldaTix) share: their start with a
+' unit on the command line, their own members, their message boxes, and a recipe of unit 1.
+Friend Module WizardHost
+  Private Const JEDE As BindingFlags = BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic
+
+  ' The program's command line, as My.Application of its assembly hands it on.
+  Public Sub Befehlszeile(ByVal programm As Type, ByVal ParamArray args() As String)
+    Dim app As Object = programm.Assembly.GetType(programm.Namespace & ".My.MyProject").GetProperty("Application", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing)
+    GetType(ConsoleApplicationBase).GetProperty("InternalCommandLine", JEDE).SetValue(app, New ReadOnlyCollection(Of String)(args))
+  End Sub
+
+  ' A field, control or property of the form, whatever its access.
+  Public Function Teil(Of T)(ByVal o As Object, ByVal name As String) As T
+    Dim p As PropertyInfo = o.GetType().GetProperty(name, JEDE)
+    Return DirectCast(If(p IsNot Nothing, p.GetValue(o), o.GetType().GetField(name, JEDE).GetValue(o)), T)
+  End Function
+
+  Public Function Rufe(ByVal o As Object, ByVal name As String, ByVal ParamArray args() As Object) As Object
+    Return o.GetType().GetMethod(name, JEDE).Invoke(o, args)
+  End Function
+
+  ' Pumps the messages (timers, the transfer tool's ticks) until done.
+  Public Sub Warte(ByVal done As Func(Of Boolean), Optional ByVal sekunden As Integer = 60)
+    Dim bis As Date = Now.AddSeconds(sekunden)
+    Do Until done()
+      Assert.True(Now < bis, "timed out")
+      Application.DoEvents()
+      Threading.Thread.Sleep(10)
+    Loop
+  End Sub
+
+  ' The wizard's own buttons (Next, Finish, Cancel), found by their text.
+  Public Sub Klicke(ByVal wiz As Control, ByVal text As String)
+    Dim knopf As Button = Alle(Of Button)(wiz).First(Function(b) b.Text = text)
+    Assert.True(knopf.Enabled, text)
+    knopf.PerformClick()
+  End Sub
+
+  Public Function Alle(Of T As Control)(ByVal c As Control) As List(Of T)
+    Dim liste As New List(Of T)
+    For Each k As Control In c.Controls
+      If TypeOf k Is T Then liste.Add(DirectCast(k, T))
+      liste.AddRange(Alle(Of T)(k))
+    Next
+    Return liste
+  End Function
+
+  ' Answers each message box the job shows with antwort (or its first button) and notes its text.
+  Public Function Meldungen(ByVal antwort As DialogResult) As List(Of String)
+    Dim texte As New List(Of String)
+    Dim timer As New Timer With {.Interval = 100}
+    AddHandler timer.Tick, Sub()
+                             For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                               If f.Visible AndAlso (TypeOf f Is MyMsgBox OrElse f.GetType().Name = "MessageBoxForm") Then
+                                 texte.Add(f.Text & ": " & String.Join(" ", Alle(Of Control)(f).Select(Function(c) c.Text)))
+                                 Dim knoepfe As List(Of Button) = Alle(Of Button)(f)
+                                 Call If(knoepfe.FirstOrDefault(Function(b) b.DialogResult = antwort), knoepfe.First()).PerformClick()
+                               End If
+                             Next
+                           End Sub
+    timer.Start()
+    Return texte
+  End Function
+
+  ' Answers the next modal dialog of type T the job opens, from a timer.
+  Public Sub Antworte(Of T As Form)(ByVal antwort As Action(Of T))
+    Dim timer As New Timer With {.Interval = 100}
+    AddHandler timer.Tick, Sub()
+                             Dim dlg As T = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(x) x.Visible)
+                             If dlg IsNot Nothing Then timer.Stop() : antwort(dlg)
+                           End Sub
+    timer.Start()
+  End Sub
+
+  ' A recipe of group "Ofengruppe 1" in the recipe store, imported from an ECS 2000 recipe (a zip
+  ' of ADO-XML record sets) as the program manager imports one; returns its file.
+  Public Function NeuesRezept(ByVal name As String) As String
+    Dim ordner As String = Path.Combine(Path.GetTempPath(), "wiz_" & Guid.NewGuid().ToString("N"))
+    Directory.CreateDirectory(ordner)
+    Dim teile As New Dictionary(Of String, String) From {
+      {"CIN", "<z:row UnitNo='1' UnitLabel='Ofen 1' GroupName='Ofengruppe 1'/>"}, {"CMA", "<z:row MaxSegments='20' MaxPrograms='99'/>"},
+      {"CSW", "<z:row No='1' Name='Temperatur' Format='128' LowRange='0' HighRange='1200'/>"}, {"CDS", "<z:row No='1' Name='Gas ein'/>"},
+      {"CVS", "<z:row No='1' Name='Aufheizen'/>"}, {"CVD", "<z:row ProcstepNo='1' SetValueOn='1'/>"}, {"CPF", ""}, {"CKD", "<z:row No='1' Name='Werkstoff' Type='1' Length='20'/>"},
+      {"UDC", "<z:row No='1' Name='Charge' DataType='IEC_REAL' Format='129' LowRange='0' HighRange='100'/>"},
+      {"VIN", "<z:row ProgNo='1' ProgName='" & name & "' Created='2024-03-01T08:00:00' Changed='2024-03-02T09:30:00'/>"},
+      {"VSW", "<z:row SegNo='1' ProcstepNo='1' Time='3600' S1='930'/>"}, {"VDS", ""}, {"VLO", ""}, {"UDV", "<z:row No='1' Value='7.5'/>"}}
+    Using z As ZipArchive = ZipFile.Open(Path.Combine(ordner, name & ".REZ"), ZipArchiveMode.Create)
+      For Each t As KeyValuePair(Of String, String) In teile
+        Using w As New StreamWriter(z.CreateEntry(name & "." & t.Key).Open())
+          w.Write("<xml xmlns:rs='urn:schemas-microsoft-com:rowset' xmlns:z='#RowsetSchema'><rs:data>" & t.Value & "</rs:data></xml>")
+        End Using
+      Next
+    End Using
+    Dim export As New AnwECSExport
+    Dim ergebnisse As New List(Of HlpBooleanInfo)
+    Dim anzahl As Integer, fertig As Boolean
+    Assert.True(AnwRezeptverwaltung.importiereECS2000Rezepte(ordner, False, anzahl, ergebnisse, "ENG", export, fertig, Nothing))
+    Assert.True(Assert.Single(ergebnisse).Wert)
+    Return Assert.Single(export.Rezepte).Dateiname
+  End Function
+End Module
