@@ -1,7 +1,5 @@
 ' Stand-in for ComponentOne C1Zip (C1.C1Zip), no registry serves it: lists and unpacks a zip archive
 ' through System.IO.Compression. Written from its caller AdoDBAccess.p_UnzipFile.
-Imports System.IO
-Imports System.IO.Compression
 
 Namespace C1.C1Zip
 

@@ -2,8 +2,6 @@
 ' columns and cells with values, data types and styles, fixed rows and columns, selection, merging and
 ' sorting; it paints a plain table, lets a person select, edit, sort and resize, and raises the events and
 ' hooks that the project's code handles. Written from the callers.
-Imports System.ComponentModel
-Imports System.Text.RegularExpressions
 
 Namespace C1.Win.C1FlexGrid
 

@@ -1,6 +1,5 @@
 ' Stand-in for ComponentOne C1FlexGrid (C1.Win.C1FlexGrid), no registry serves it: the rows, columns,
 ' cells, styles, ranges, event arguments and enums that the project's grids use. Written from the callers.
-Imports System.ComponentModel
 
 Namespace C1.Win.C1FlexGrid
 

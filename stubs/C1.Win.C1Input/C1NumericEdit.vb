@@ -1,6 +1,5 @@
 ' Stand-in for ComponentOne C1Input's C1NumericEdit (C1.Win.C1Input), no registry serves it: a text box
 ' for a number with a display format and up/down buttons. Written from its caller MyNumericEdit.
-Imports System.ComponentModel
 
 Namespace C1.Win.C1Input
 

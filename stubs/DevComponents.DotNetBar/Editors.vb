@@ -1,7 +1,6 @@
 ' Stand-in for the DevComponents DotNetBar library: the input editors (DevComponents.Editors):
 ' integer and double inputs on NumericUpDown, the date input on DateTimePicker, combo items.
 
-Imports System.ComponentModel
 Imports DevComponents.DotNetBar
 
 Namespace DevComponents.Editors

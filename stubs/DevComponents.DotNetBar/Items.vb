@@ -3,8 +3,6 @@
 ' button, and a user's click on that button raises the item's Click event. Sub items open as a
 ' context menu.
 
-Imports System.Collections.ObjectModel
-Imports System.ComponentModel
 
 Namespace DevComponents.DotNetBar
 

@@ -1,7 +1,6 @@
 ' Stand-in for the DevComponents DotNetBar library: the rich tooltip component, shown here as a
 ' plain WinForms tooltip with header, body and footer as lines of text.
 
-Imports System.ComponentModel
 
 Namespace DevComponents.DotNetBar
 

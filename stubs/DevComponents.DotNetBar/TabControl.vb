@@ -1,7 +1,6 @@
 ' Stand-in for the DevComponents DotNetBar library: tab control, its tabs and tab panels.
 ' The tabs show as a row of toggle buttons; the selected tab's AttachedControl is shown.
 
-Imports System.ComponentModel
 
 Namespace DevComponents.DotNetBar
 

@@ -4,7 +4,6 @@
 ' states come from the page (eWizardButtonState). Page and wizard events run with their args;
 ' Cancel stops the step and NewPage redirects it.
 
-Imports System.ComponentModel
 
 Namespace DevComponents.DotNetBar
 

@@ -1,8 +1,6 @@
 ' Stand-in for the map file interface of the ECS 2000 host: the shared memory in which the host
 ' keeps each unit's logger data. Here the host set-up (stubs/EcsHost) leaves each unit's process
 ' state as a number in <base folder>\Units\<unit, two digits>\State.txt, which ReadDataStatus reads.
-Imports System.IO
-Imports Microsoft.Win32
 
 Namespace ECS_MapFile
 

@@ -1,8 +1,6 @@
 ' Stand-in for the event archive of the ECS 2000 host (ECS_ProcessEvent, its alarm and event
 ' history). WriteEvent adds the event as one tab-separated line to
 ' <base folder>\olpt_alarmhistory.log of the host installed on this machine (stubs/EcsHost).
-Imports System.IO
-Imports Microsoft.Win32
 
 Namespace ECS_ProcessEvent
 

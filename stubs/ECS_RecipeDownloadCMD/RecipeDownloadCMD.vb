@@ -10,11 +10,6 @@
 '   -GetProgram-N:"name"-I:"unit"-S:"slot"  writes U_<unit>_<slot>.dev into the upload destination:
 '       a zip of ADO-XML record sets with the unit's configuration and the program in the slot
 '   -GetProgDir-N:"name"-I:"unit"  writes U_<unit>_ProgDir.txt there, a line "slot name" a program
-Imports System.Data.OleDb
-Imports System.Globalization
-Imports System.IO
-Imports System.IO.Compression
-Imports System.Text.RegularExpressions
 Imports BralaRen.ProgramManager.ProgramManagerCommon
 Imports BralaRen.ProgramManager.ProgramManagerCommon.AnwECSRegistry
 

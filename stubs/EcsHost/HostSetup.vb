@@ -7,9 +7,6 @@
 ' (stubs/ECS_RecipeDownloadCMD), which keeps the units' program slots. Every address points at this
 ' machine.
 ' Run: mono EcsHost.exe [base folder]
-Imports System.Data.OleDb
-Imports System.IO
-Imports Microsoft.Win32
 
 Namespace EcsHost
 

@@ -1,8 +1,6 @@
 ' Stand-in for Steema TeeChart series (Steema.TeeChart.Styles: Series, FastLine, Points, Area, their
 ' values, pens, marks and pointers). A series keeps the points the code adds and draws itself simply:
 ' a line, pointers for Points, a filled line for Area.
-Imports System.ComponentModel
-Imports System.Drawing.Drawing2D
 
 Namespace Steema.TeeChart.Styles
 

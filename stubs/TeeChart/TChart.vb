@@ -1,7 +1,6 @@
 ' Stand-in for Steema TeeChart (Steema.TeeChart: TChart, Chart, Axes, Axis, Legend, titles, panel and
 ' aspect settings). A plain renderer: each visible series is drawn as a simple line (points, area) over
 ' its axes; the settings the code makes are kept. GetAxisLabel is raised for each axis label drawn.
-Imports System.Drawing.Drawing2D
 Imports Steema.TeeChart.Styles
 Imports Steema.TeeChart.Tools
 

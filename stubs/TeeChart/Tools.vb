@@ -1,6 +1,5 @@
 ' Stand-in for Steema TeeChart tools (Steema.TeeChart.Tools): SeriesRegionTool shades the space under a
 ' series between two x values, behind or over the series.
-Imports System.ComponentModel
 Imports Steema.TeeChart.Styles
 
 Namespace Steema.TeeChart.Tools
