@@ -41,10 +41,15 @@ Public Class CommonTests
   End Sub
 
   <Fact> Public Sub ToleranceInMinutesIsStoredAndReadAsWholeNumber()
-    AnwECSRegistry.AllowedPercentFromCaseDepthDifferenceBetweenPCandDeviceInMinutes = 30UI
-    Assert.Equal(30UI, AnwECSRegistry.AllowedPercentFromCaseDepthDifferenceBetweenPCandDeviceInMinutes)
-    AnwECSRegistry.AllowedPercentFromCaseDepthDifferenceBetweenPCandDeviceInMinutes = 251UI
-    Assert.Equal(0UI, AnwECSRegistry.AllowedPercentFromCaseDepthDifferenceBetweenPCandDeviceInMinutes)
+    Dim alt As UInt32 = AnwECSRegistry.AllowedPercentFromCaseDepthDifferenceBetweenPCandDeviceInMinutes
+    Try
+      AnwECSRegistry.AllowedPercentFromCaseDepthDifferenceBetweenPCandDeviceInMinutes = 30UI
+      Assert.Equal(30UI, AnwECSRegistry.AllowedPercentFromCaseDepthDifferenceBetweenPCandDeviceInMinutes)
+      AnwECSRegistry.AllowedPercentFromCaseDepthDifferenceBetweenPCandDeviceInMinutes = 251UI
+      Assert.Equal(0UI, AnwECSRegistry.AllowedPercentFromCaseDepthDifferenceBetweenPCandDeviceInMinutes)
+    Finally
+      AnwECSRegistry.AllowedPercentFromCaseDepthDifferenceBetweenPCandDeviceInMinutes = alt
+    End Try
   End Sub
 
   <Fact> Public Sub RangeStringBecomesListAndBack()

@@ -133,6 +133,7 @@ Public Class EditorControlTests
       Assert.False(IO.File.Exists(kopie))
       Assert.Equal({"DlgNeuesRezept", "DlgVfsAuswahl", "DlgRezeptKopieren", "DlgGeraetezuordnung"}, dialoge.ToArray())
       Assert.Equal(2, host.Meldungen.Count)
+      IO.File.Delete(datei)
     Finally
       host.Close()
     End Try

@@ -19,7 +19,7 @@ Public Class EditorHost
   Public MeldungsAntwort As DialogResult = DialogResult.Yes
   ' Answers every other dialog a job opens (once each): sets its fields and clicks its button.
   Public DialogAntwort As Action(Of Form)
-  Private ReadOnly m_beantwortet As New HashSet(Of Form)
+  Private ReadOnly m_beantwortet As New HashSet(Of Form), m_gesehen As New HashSet(Of Form)
   Private WithEvents m_wache As New Timer With {.Interval = 100}
 
   Private m_offline As Boolean
@@ -45,6 +45,7 @@ Public Class EditorHost
 
   Private Sub m_wache_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles m_wache.Tick
     For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+      If f.Visible AndAlso f IsNot Me Then m_gesehen.Add(f)
       If f.Visible AndAlso (TypeOf f Is MyMsgBox OrElse f.GetType().Name = "MessageBoxForm") Then
         Dim feld As Reflection.FieldInfo = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
         Dim lb() As Control = f.Controls.Find("lb_text", True)
@@ -59,9 +60,16 @@ Public Class EditorHost
     Next
   End Sub
 
-  Protected Overrides Sub OnFormClosed(ByVal e As FormClosedEventArgs)
-    m_wache.Stop()
-    MyBase.OnFormClosed(e)
+  ' Closed or disposed, the host answers no more boxes (a later test's are its own) and disposes the
+  ' boxes and dialogs it saw, which the finalizer could not take from their owners.
+  Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+    If disposing Then
+      m_wache.Dispose()
+      For Each f As Form In m_gesehen
+        f.Dispose()
+      Next
+    End If
+    MyBase.Dispose(disposing)
   End Sub
 
   Private Shared Function Knoepfe(ByVal c As Control) As List(Of Button)

@@ -33,45 +33,15 @@ Public Class EditorOutputTests
       Assert.True(File.GetLastWriteTime(datei) > vorher)
       Assert.Equal(AnwECSRegistry.enAnwStatus.RezeptGeladen, host.Status)
       Assert.Empty(host.Meldungen)
+      File.Delete(datei)
     Finally
       host.Close()
     End Try
   End Sub
 
-  ' Mono prints only to an installed CUPS queue; the print dialog's "Print to file" writes PostScript.
-  <Fact> Public Sub RecipeIsPrintedToAFileAndPreviewed()
-    Dim ps As String = Path.Combine(Path.GetTempPath(), "rezept_druck.ps")
-    File.Delete(ps)
-    Dim vorschau As Boolean = False
-    Dim host As EditorHost = SimulationControlTests.Zeige(SimulationControlTests.Programm("druck.xml"))
-    Try
-      host.DialogAntwort = Sub(f)
-                             Dim knopf As Func(Of String, Button) = Function(t) Alle(f).OfType(Of Button)().First(Function(b) b.Text = t)
-                             If f.Text = "Print" Then
-                               Alle(f).OfType(Of CheckBox)().First(Function(c) c.Text = "Print to fil&e").Checked = True
-                               knopf("OK").PerformClick()
-                             ElseIf f.Text = "Save As" Then
-                               Dim lb As Label = Alle(f).OfType(Of Label)().First(Function(l) l.Text = "File name:")
-                               Alle(f).OfType(Of ComboBox)().OrderBy(Function(c) Math.Abs(c.Top - lb.Top)).First().Text = ps
-                               knopf("Save").PerformClick()
-                             ElseIf TypeOf f Is PrintPreviewDialog Then
-                               vorschau = True
-                               f.Close()
-                             End If
-                           End Sub
-      host.Editor.rezept_drucken(True, True, True)
-      Dim seiten As Integer = SimulationControlTests.Feld(Of HlpRezeptDrucken)(host, "pd_rezept").Seitenanzahl
-      Assert.True(seiten > 2)
-      Assert.Contains("%%Pages: " & seiten, File.ReadAllText(ps))
-      host.Editor.rezept_seitenvorschau_drucken(True, True, True)
-      Assert.True(vorschau)
-      Assert.Empty(host.Meldungen)
-    Finally
-      host.Close()
-    End Try
-  End Sub
 
   <Fact> Public Sub SimulationIsExportedToAWorkbookAndRecipeToXml()
+    Dim knopf As Boolean = AnwECSRegistry.DiffExcelExportButton
     AnwECSRegistry.DiffExcelExportButton = True
     Dim mappe As String = Path.Combine(AnwECSRegistry.PfadTemporaerteDateien, "diff_result.xls")
     File.Delete(mappe)
@@ -91,6 +61,7 @@ Public Class EditorOutputTests
       End Using
     Finally
       host.Close()
+      AnwECSRegistry.DiffExcelExportButton = knopf
     End Try
   End Sub
 

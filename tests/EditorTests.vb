@@ -22,6 +22,7 @@ Public Class EditorTests
   End Sub
 
   Public Sub Dispose() Implements IDisposable.Dispose
+    m_antwort.Dispose()
     AnwECSRegistry.PfadRezeptverwaltung = m_sAltRezepte
     AnwECSRegistry.PfadDiffSiumulation = m_sAltSimulation
     Directory.Delete(m_sBasis, True)
@@ -200,9 +201,11 @@ Public Class EditorTests
     Assert.False(XMLMaterial.stelleWerkstoffDBWiederher(kopie, m_sRezepte))
   End Sub
 
+  Private ReadOnly m_antwort As New Timer With {.Interval = 200}
+
   ' Answers the next message box with the given button.
-  Private Shared Sub Antworte(ByVal antwort As DialogResult)
-    Dim timer As New Timer With {.Interval = 200}
+  Private Sub Antworte(ByVal antwort As DialogResult)
+    Dim timer As Timer = m_antwort
     AddHandler timer.Tick, Sub()
                              For Each f As Form In Application.OpenForms
                                If f.Modal Then timer.Stop() : f.DialogResult = antwort

@@ -61,6 +61,9 @@ Public Class InfraTests
   End Sub
 
   <Fact> Public Sub SplashScreenOpensOverItsMainFormAndClosesOnItsTimer()
+    ' The shared form serves the one program of a process: a program that an earlier test started has closed it.
+    Dim fSplash As Reflection.FieldInfo = GetType(ECS2000.SplashScreen).GetField("m_frmSplashScreen", Reflection.BindingFlags.Static Or Reflection.BindingFlags.NonPublic)
+    If CType(fSplash.GetValue(Nothing), Form).IsDisposed Then fSplash.SetValue(Nothing, New ECS2000.FRM_SplashScreen)
     Using frmMain As New Form
       frmMain.Show()
       ECS2000.SplashScreen.SplashTime = 300

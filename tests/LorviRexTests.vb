@@ -11,8 +11,14 @@ Imports Xunit
 ' The dongle stand-in refuses the licence on the first page's Next, so each test starts from the
 ' state a granted licence leaves: the rest of that Next handler, then page 2.
 Public Class LorviRexTests
+  Implements IDisposable
   Private ReadOnly m_rezept As String = WizardHost.NeuesRezept("Lx" & Guid.NewGuid().ToString("N").Substring(0, 6))
   Private ReadOnly m_meldungen As List(Of String) = WizardHost.Meldungen(DialogResult.OK)
+
+  Public Sub Dispose() Implements IDisposable.Dispose
+    WizardHost.Beende()
+    File.Delete(m_rezept)
+  End Sub
 
   Private Shared Function Starte() As frmMain
     SampleHost.Install()
@@ -73,7 +79,6 @@ Public Class LorviRexTests
       Assert.Equal(DialogResult.OK, f.DialogResult)
     Finally
       f.Dispose()
-      File.Delete(m_rezept)
     End Try
   End Sub
 
@@ -90,7 +95,6 @@ Public Class LorviRexTests
       Assert.Equal(DialogResult.Cancel, f.DialogResult)
     Finally
       f.Dispose()
-      File.Delete(m_rezept)
     End Try
   End Sub
 
@@ -106,7 +110,6 @@ Public Class LorviRexTests
     Finally
       AnwECSRegistry.AnlagensteuerungDownloadSchliessen = False
       f.Dispose()
-      File.Delete(m_rezept)
     End Try
   End Sub
 
@@ -140,7 +143,6 @@ Public Class LorviRexTests
       config.IntValue(portKey) = alterPort
       manager.Terminate()
       If f IsNot Nothing Then f.Dispose()
-      File.Delete(m_rezept)
     End Try
   End Sub
 End Class

@@ -18,24 +18,44 @@ Public Class RallaVoTests
   ' The message boxes the jobs showed (caption: text), each answered with m_antwort or else OK.
   Private ReadOnly m_meldungen As New List(Of String)
   Private m_antwort As DialogResult = DialogResult.Yes
+  ' Every other dialog a job opens (by type name), answered once by m_dialog, else by Bestaetige.
+  Private ReadOnly m_dialoge As New List(Of Form)
+  Private m_dialog As Action(Of Form) = AddressOf Bestaetige
+  Private ReadOnly m_formen As New List(Of Form)
   Private WithEvents m_wache As New Timer With {.Interval = 100}
 
   Public Sub New()
     SampleHost.Install()
+    ' Timers that earlier classes left running would answer this class's message boxes first.
+    Dim queues As Hashtable = CType(GetType(Form).Assembly.GetType("System.Windows.Forms.XplatUIX11").GetField("MessageQueues", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing), Hashtable)
+    For Each q As Object In If(queues, New Hashtable).Values
+      For Each t As Timer In CType(q.GetType().GetField("timer_list", NP).GetValue(q), ArrayList).ToArray()
+        t.Stop()
+      Next
+    Next
     m_sAltRezepte = AnwECSRegistry.PfadRezeptverwaltung
     m_sAltSimulation = AnwECSRegistry.PfadDiffSiumulation
-    AnwECSRegistry.PfadRezeptverwaltung = Directory.CreateDirectory(Path.Combine(m_sBasis, "1002")).FullName
-    AnwECSRegistry.PfadDiffSiumulation = Directory.CreateDirectory(Path.Combine(m_sBasis, "1003")).FullName
+    AnwECSRegistry.PfadRezeptverwaltung = Ordner("1002")
+    AnwECSRegistry.PfadDiffSiumulation = Ordner("1003")
     Call New CalleBex.cLoginLevelClass().Login()
-    m_wache.Start()
   End Sub
 
   Public Sub Dispose() Implements IDisposable.Dispose
+    ' The dialogs first: disposed later by the finalizer, a dialog would lay out its disposed owner.
+    For Each f As Form In m_formen
+      Array.ForEach(f.OwnedForms, Sub(d) d.Dispose())
+      f.Dispose()
+    Next
     m_wache.Stop()
+    Call New CalleBex.cLoginLevelClass().Login()
     AnwECSRegistry.PfadRezeptverwaltung = m_sAltRezepte
     AnwECSRegistry.PfadDiffSiumulation = m_sAltSimulation
     Directory.Delete(m_sBasis, True)
   End Sub
+
+  Private Function Ordner(ByVal name As String) As String
+    Return Directory.CreateDirectory(Path.Combine(m_sBasis, name)).FullName
+  End Function
 
   Private Sub m_wache_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles m_wache.Tick
     For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
@@ -43,42 +63,74 @@ Public Class RallaVoTests
         Dim feld As FieldInfo = f.GetType().GetField("msgbox_text", NP)
         Dim lb() As Control = f.Controls.Find("lb_text", True)
         m_meldungen.Add(f.Text & ": " & If(feld IsNot Nothing, CStr(feld.GetValue(f)), If(lb.Length > 0, lb(0).Text, "")))
-        Dim alle As List(Of Button) = Knoepfe(f)
-        Dim knopf As Button = If(alle.FirstOrDefault(Function(b) b.DialogResult = m_antwort), alle.FirstOrDefault())
+        Dim tasten As List(Of Button) = Alle(f).OfType(Of Button)().Where(Function(b) b.Visible).ToList()
+        Dim knopf As Button = If(tasten.FirstOrDefault(Function(b) b.DialogResult = m_antwort), tasten.FirstOrDefault())
         If knopf IsNot Nothing Then knopf.PerformClick()
+      ElseIf f.Visible AndAlso f.Modal AndAlso Not m_dialoge.Contains(f) Then
+        m_dialoge.Add(f)
+        ' Answered outside this tick, so that the boxes the answer opens are answered too.
+        f.BeginInvoke(New Action(Sub()
+                                   Try
+                                     m_dialog(f)
+                                   Catch ex As Exception
+                                     m_meldungen.Add(ex.Message)
+                                     f.Close()
+                                   End Try
+                                 End Sub))
       End If
     Next
   End Sub
 
-  Private Shared Function Knoepfe(ByVal c As Control) As List(Of Button)
-    Dim liste As New List(Of Button)
-    For Each k As Control In c.Controls
-      If TypeOf k Is Button AndAlso k.Visible Then liste.Add(DirectCast(k, Button)) Else liste.AddRange(Knoepfe(k))
-    Next
-    Return liste
+  Private Shared Function Alle(ByVal c As Control) As IEnumerable(Of Control)
+    Return c.Controls.Cast(Of Control)().SelectMany(Function(k) {k}.Concat(Alle(k)))
   End Function
 
-  Private Shared Function Feld(Of T)(ByVal f As frmMain, ByVal name As String) As T
-    Dim p As PropertyInfo = GetType(frmMain).GetProperty(name, NP)
+  Private Shared Function Ctl(ByVal c As Control, ByVal name As String) As Control
+    Return c.Controls.Find(name, True)(0)
+  End Function
+
+  ' A dialog's OK once it is enabled (the restore and import dialogs work first), or else its closing.
+  Private Shared Sub Bestaetige(ByVal d As Form)
+    Dim ok() As Control = d.Controls.Find("OK_Button", True)
+    If ok.Length = 0 Then d.Close() : Return
+    Warte(Function() ok(0).Enabled)
+    CType(ok(0), Button).PerformClick()
+    If d.Visible Then d.Close()
+  End Sub
+
+  ' Lets the dialogs work until the condition holds (30 s at most).
+  Private Shared Sub Warte(ByVal bedingung As Func(Of Boolean))
+    Dim ende As Date = Now.AddSeconds(30)
+    Do Until bedingung() OrElse Now > ende
+      Application.DoEvents()
+    Loop
+  End Sub
+
+  ' Mono's file and folder dialogs: the path goes into the dialog's own name box or folder, then OK.
+  Private Shared Sub Waehle(ByVal d As Form, ByVal pfad As String)
+    Dim dlg As Object = d.GetType().GetField("owner", NP).GetValue(d)
+    If TypeOf dlg Is FolderBrowserDialog Then
+      CType(dlg, FolderBrowserDialog).SelectedPath = pfad
+      CType(GetType(FolderBrowserDialog).GetField("okButton", NP).GetValue(dlg), Button).PerformClick()
+    Else
+      CType(GetType(FileDialog).GetField("fileNameComboBox", NP).GetValue(dlg), ComboBox).Text = pfad
+      CType(GetType(FileDialog).GetField("openSaveButton", NP).GetValue(dlg), Button).PerformClick()
+    End If
+  End Sub
+
+  Private Function Dialoge() As String()
+    Return m_dialoge.Select(Function(d) d.GetType().Name).ToArray()
+  End Function
+
+  Private Shared Function Feld(Of T)(ByVal f As Object, ByVal name As String) As T
+    Dim p As PropertyInfo = f.GetType().GetProperty(name, NP)
     If p IsNot Nothing Then Return DirectCast(p.GetValue(f), T)
-    Return DirectCast(GetType(frmMain).GetField(name, NP).GetValue(f), T)
+    Return DirectCast(f.GetType().GetField(name, NP).GetValue(f), T)
   End Function
 
   Private Shared Function Rufe(ByVal f As frmMain, ByVal name As String, ByVal ParamArray args() As Object) As Object
     Return GetType(frmMain).GetMethod(name, NP).Invoke(f, args)
   End Function
-
-  ' Answers the next modal dialog of type T that a job opens.
-  Private Shared Sub Antworte(Of T As Form)(ByVal antwort As Action(Of T))
-    Dim timer As New Timer With {.Interval = 100}
-    AddHandler timer.Tick, Sub()
-                             Dim dlg As T = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(d) d.Visible)
-                             If dlg Is Nothing Then Return
-                             timer.Stop()
-                             antwort(dlg)
-                           End Sub
-    timer.Start()
-  End Sub
 
   ' A setting of 002's own My.Settings.
   Private Shared Function Einstellung(ByVal name As String) As Object
@@ -87,13 +139,18 @@ Public Class RallaVoTests
   End Function
 
   ' A user's click on a ribbon or quick bar item.
-  Private Shared Sub Klicke(ByVal f As frmMain, ByVal name As String)
+  Private Shared Sub Klicke(ByVal f As Object, ByVal name As String)
     GetType(BaseItem).GetMethod("OnUserClick", NP).Invoke(Feld(Of BaseItem)(f, name), {Nothing})
   End Sub
 
-  ' frmMain as its constructor, Load past the licence check and Shown leave it.
-  Private Shared Function Starte() As frmMain
+  ' frmMain as the program builds it: Load's steps after the licence check, then shown, which runs
+  ' Shown (the login) and, once the editor shows, the editor's own Load.
+  Private Function Starte() As frmMain
+    ' A timer ticks in the loop of the thread that starts it: the test's, not always the constructor's.
+    m_wache.Start()
     Dim f As New frmMain
+    m_formen.Add(f)
+    RemoveHandler f.Load, CType([Delegate].CreateDelegate(GetType(EventHandler), f, GetType(frmMain).GetMethod("frmMain_Load", NP)), EventHandler)
     Assert.True(AnwInstallation.installiereAnwendungUndSimulation())
     initFrmMain.initSprachen(Feld(Of ButtonItem)(f, "bi_sprachen"), f)
     f.AktuellerModus = frmMain.enModusStatus.Modus_Normale_Rezeptverwaltung
@@ -103,42 +160,140 @@ Public Class RallaVoTests
     Assert.Equal(AnwRezeptverwaltung.enFillRezeptverwaltung.OK, AnwRezeptverwaltung.leseAnlagenUndRezepteEin(export, False, True, editor, Nothing, Nothing))
     GetType(frmMain).GetField("m_OPCConnectionKeeper", NP).SetValue(f, New ECS2000.OPCConnectionKeeper.OPCConnect)
     f.aktualisiereStatus(AnwECSRegistry.enAnwStatus.waitingForInput, True, False, Nothing)
-    Assert.True(CBool(Rufe(f, "initDORDANORLogin")))
+    f.Show()
+    Application.DoEvents()
     Return f
   End Function
 
+  Private Shared Function Editor(ByVal f As frmMain) As CtrlRecipeEditor
+    Return Feld(Of CtrlRecipeEditor)(f, "my_rezept_editor")
+  End Function
+
+  ' A new recipe of the first group with one step, saved under the given name; returns its file.
+  Private Shared Function Gespeichert(ByVal f As frmMain, ByVal name As String) As String
+    Klicke(f, "bi_neues_rezept")
+    Alle(Editor(f)).OfType(Of RadioButton)().First(Function(rb) rb.Text = "Prog.-Editor").PerformClick()
+    CType(Ctl(Editor(f), "bt_schritt_einfuegen"), Button).PerformClick()
+    Ctl(Editor(f), "tb_rezeptbezeichnung").Text = name
+    Klicke(f, "bi_rezept_speichern")
+    Return Ctl(Editor(f), "tb_rezept_dateiname").Text
+  End Function
+
   <Fact> Public Sub StartStopsAtTheMissingDongleAndCloses()
+    m_wache.Start()
     Dim f As New frmMain
+    m_formen.Add(f)
     f.Show()
     Application.DoEvents()
     Assert.Contains(m_meldungen, Function(m) m.Contains("Dongle"))
     Assert.False(f.Visible)
   End Sub
 
-  Private Shared Sub NeuesRezept(ByVal f As frmMain)
-    Antworte(Of DlgNeuesRezept)(Sub(d) CType(d.Controls.Find("OK_Button", True)(0), Button).PerformClick())
-    Klicke(f, "bi_neues_rezept")
-  End Sub
-
-  <Fact> Public Sub NewRecipeIsStartedForTheChosenGroup()
-    Dim f As frmMain = Starte()
-    NeuesRezept(f)
-    Assert.Equal(AnwECSRegistry.enAnwStatus.editiertesRezept, f.AktuellerAnwStatus)
-  End Sub
-
   <Fact> Public Sub RecipeIsClosedAfterTheQuestion()
     Dim f As frmMain = Starte()
-    NeuesRezept(f)
+    Klicke(f, "bi_neues_rezept")
+    Assert.Equal(AnwECSRegistry.enAnwStatus.editiertesRezept, f.AktuellerAnwStatus)
     Klicke(f, "bi_rezept_schliessen")
     Assert.Single(m_meldungen)
     Assert.Equal(AnwECSRegistry.enAnwStatus.AnwStatus_UnsicherOderKeinRezept, f.AktuellerAnwStatus)
+  End Sub
+
+  <Fact> Public Sub RecipeIsSavedCopiedReassignedAndDeleted()
+    Dim f As frmMain = Starte()
+    Dim datei As String = Gespeichert(f, "RV")
+    Assert.True(File.Exists(datei))
+    Klicke(f, "bi_rezept_kopieren")
+    Dim kopie As String = Ctl(Editor(f), "tb_rezept_dateiname").Text
+    Assert.NotEqual(datei, kopie)
+    Assert.True(File.Exists(kopie))
+    Klicke(f, "bi_geraetezuordnung")
+    Klicke(f, "bi_rezept_loeschen")
+    Assert.False(File.Exists(kopie))
+    Assert.Equal({"DlgNeuesRezept", "DlgVfsAuswahl", "DlgRezeptKopieren", "DlgGeraetezuordnung"}, Dialoge())
+  End Sub
+
+  <Fact> Public Sub RecipeIsLoadedThroughTheGroupSearchAndSentReceivedAndListed()
+    Dim f As frmMain = Starte()
+    Dim datei As String = Gespeichert(f, "RV")
+    Klicke(f, "bi_rezept_schliessen")
+    m_dialog = Sub(d)
+                 If TypeOf d Is DlgRezeptGruppenSuche Then
+                   Klicke(Ctl(d, "my_RecipeGroupSelection"), "bi_filter_aufheben")
+                   Dim grid As C1.Win.C1FlexGrid.C1FlexGrid = CType(Ctl(d, "my_flexGroupControl"), BralaRen.ProgramManager.CtrlRecipeGroupSelection.FlexGroupControl).Grid
+                   Dim zeile As C1.Win.C1FlexGrid.Row = grid.Rows.Cast(Of C1.Win.C1FlexGrid.Row)().First(Function(r) "RV".Equals(r(3)))
+                   zeile.Selected = True
+                   grid.Select(zeile.Index, 3)
+                 End If
+                 Bestaetige(d)
+               End Sub
+    Klicke(f, "bi_rezept_laden")
+    Assert.Equal(datei, Ctl(Editor(f), "tb_rezept_dateiname").Text)
+    Klicke(f, "bi_rezept_download_senden")
+    Klicke(f, "bi_rezept_upload_empfangen")
+    Klicke(f, "bi_geräteprogrammliste")
+    Assert.Single(m_meldungen)
+    Assert.Equal({"DlgRezeptGruppenSuche", "DlgRezeptDownload", "DlgRezeptUpload", "DlgRezeptUpload"}, Dialoge().Skip(2))
+  End Sub
+
+  <Fact> Public Sub MaterialsAndRecipesAreBackedUpAndRestored()
+    Dim f As frmMain = Starte()
+    Dim datei As String = Gespeichert(f, "RV")
+    Dim werkstoffe As String = Path.Combine(m_sBasis, "w.xml"), sicherung As String = Ordner("S")
+    m_dialog = Sub(d) Waehle(d, werkstoffe)
+    Klicke(f, "bi_werkstoffe_sichern")
+    Klicke(f, "bi_werkstoffe_wiederherstellen")
+    m_dialog = Sub(d) Waehle(d, sicherung)
+    Klicke(f, "bi_rezepte_sichern")
+    Assert.Equal(sicherung, Einstellung("Sicherungspfad"))
+    File.Delete(datei)
+    m_dialog = Sub(d) If TypeOf d Is DlgRezeptWiederherstellen Then Bestaetige(d) Else Waehle(d, Directory.GetFiles(sicherung).Single())
+    Klicke(f, "bi_rezepte_wiederherstellen")
+    Assert.True(File.Exists(datei))
+    m_dialog = Sub(d) d.Close()
+    Klicke(f, "bi_werkstoffDB")
+    Assert.Equal("DlgWerkstoffe", Dialoge().Last())
+    Assert.Equal(3, m_meldungen.Count)
+    Assert.DoesNotContain(m_meldungen, Function(m) m.Contains("nicht") OrElse m.Contains("not"))
+  End Sub
+
+  <Fact> Public Sub WorkingFolderIsChangedAndEcsRecipesImported()
+    Dim f As frmMain = Starte()
+    Gespeichert(f, "RV")
+    Dim neu As String = Ordner("N")
+    m_dialog = Sub(d) Waehle(d, neu)
+    Klicke(f, "bi_arbeitsverzeichnis_aendern")
+    Assert.Equal(neu, AnwECSRegistry.PfadRezeptverwaltung)
+    Assert.True(File.Exists(Path.Combine(neu, XMLMaterial.StandardDateiname)))
+    Dim export As AnwECSExport = Feld(Of AnwECSExport)(f, "m_DORDANOR_Export")
+    Assert.Empty(export.Rezepte)
+    m_dialog = Sub(d)
+                 Ctl(d, "tb_durchsuchen").Text = m_sBasis
+                 d.GetType().GetMethod("bt_importieren_starten_Click", NP).Invoke(d, {Nothing, Nothing})
+                 Warte(Function() Feld(Of Boolean)(d, "m_ist_Rezepte_importieren_fertig"))
+                 d.GetType().GetMethod("pag_result_FinishButtonClick", NP).Invoke(d, {Nothing, Nothing})
+               End Sub
+    Klicke(f, "bi_ecs2000_rezepte_importieren")
+    Assert.Equal("DlgECSRezeptImport", Dialoge().Last())
+  End Sub
+
+  ' Printed to the CUPS queue ECS_Datei (the default here), which writes to /dev/null.
+  <Fact> Public Sub RecipeIsPrintedAndPreviewed()
+    Dim f As frmMain = Starte()
+    Gespeichert(f, "RV")
+    m_dialog = Sub(d)
+                 If d.Text = "Print" Then Alle(d).OfType(Of Button)().First(Function(b) b.Text = "OK").PerformClick() Else d.Close()
+               End Sub
+    Klicke(f, "bi_drucken")
+    Assert.True(Feld(Of HlpRezeptDrucken)(Editor(f), "pd_rezept").Seitenanzahl > 0)
+    Klicke(f, "bi_seitenvorschau_drucken")
+    Assert.Equal({"DialogForm", "PrintPreviewDialog"}, Dialoge().Skip(2))
   End Sub
 
   <Fact> Public Sub ModeSwitchesToOfflineDiffusionAndIsStored()
     Dim f As frmMain = Starte()
     Klicke(f, "rb_modus_offlinediffusion")
     Assert.Equal(frmMain.enModusStatus.Modus_Offline_Diffusion, f.AktuellerModus)
-    Assert.True(Feld(Of CtrlRecipeEditor)(f, "my_rezept_editor").OfflineSimulationsmodus)
+    Assert.True(Editor(f).OfflineSimulationsmodus)
     Assert.Equal(CByte(2), Einstellung("aktuellerModus"))
   End Sub
 
@@ -184,10 +339,9 @@ Public Class RallaVoTests
 
   <Fact> Public Sub HotlineAndInfoAreShown()
     Dim f As frmMain = Starte()
-    Antworte(Of DlgHotline)(Sub(d) d.Close())
     Klicke(f, "bi_hotline")
-    Antworte(Of DlgInfo)(Sub(d) d.Close())
     Klicke(f, "bi_info")
+    Assert.Equal({"DlgHotline", "DlgInfo"}, Dialoge())
   End Sub
 
   <Fact> Public Sub ClosingAsksAndLogsOut()

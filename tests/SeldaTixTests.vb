@@ -10,7 +10,12 @@ Imports Xunit
 ' dongle stand-in refuses the licence on "Upload starten", so the upload test starts from the state
 ' a granted licence leaves: the rest of that handler, which starts the upload.
 Public Class SeldaTixTests
+  Implements IDisposable
   Private ReadOnly m_meldungen As List(Of String) = WizardHost.Meldungen(DialogResult.Yes)
+
+  Public Sub Dispose() Implements IDisposable.Dispose
+    WizardHost.Beende()
+  End Sub
 
   Private Shared Function Starte() As frmMain
     SampleHost.Install()

@@ -51,6 +51,10 @@ Public Class SelectionTests
   Public Sub Dispose() Implements IDisposable.Dispose
     m_wache.Dispose()
     m_formen.ForEach(Sub(f) f.Close())
+    ' The recipes of this test leave the shared recipe folder with it.
+    For Each datei As String In Directory.GetFiles(AnwECSRegistry.PfadRezeptverwaltung, "*.xml").Where(Function(d) File.ReadAllText(d).Contains("Name=""" & m_p))
+      File.Delete(datei)
+    Next
   End Sub
 
   Public Sub RezeptSelektiert() Implements InfRezepteSuchenEvents.RezeptSelektiert
@@ -171,6 +175,8 @@ Public Class SelectionTests
     Assert.Equal(m_p & "B", Assert.Single(uc.Rezepte).Rezeptname)
     Assert.Equal(1, m_ok)
     Assert.True(m_selektiert > 0)
+    Klicke(uc, "bi_filter_aufheben")
+    uc.speichereAktuelleFilterRow()
   End Sub
 
   Private Function ZeigeSuche() As CtrlRezepteSuchenLaden

@@ -11,6 +11,13 @@ Imports Xunit
 ' unit on the command line, their own members, their message boxes, and a recipe of unit 1.
 Friend Module WizardHost
   Private Const JEDE As BindingFlags = BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic
+  ' The timers of Meldungen and Antworte, until Beende stops them at the end of the test.
+  Private ReadOnly s_timer As New List(Of Timer)
+
+  Public Sub Beende()
+    s_timer.ForEach(Sub(t) t.Dispose())
+    s_timer.Clear()
+  End Sub
 
   ' The program's command line, as My.Application of its assembly hands it on.
   Public Sub Befehlszeile(ByVal programm As Type, ByVal ParamArray args() As String)
@@ -58,6 +65,7 @@ Friend Module WizardHost
   Public Function Meldungen(ByVal antwort As DialogResult) As List(Of String)
     Dim texte As New List(Of String)
     Dim timer As New Timer With {.Interval = 100}
+    s_timer.Add(timer)
     AddHandler timer.Tick, Sub()
                              For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
                                If f.Visible AndAlso (TypeOf f Is MyMsgBox OrElse f.GetType().Name = "MessageBoxForm") Then
@@ -74,6 +82,7 @@ Friend Module WizardHost
   ' Answers the next modal dialog of type T the job opens, from a timer.
   Public Sub Antworte(Of T As Form)(ByVal antwort As Action(Of T))
     Dim timer As New Timer With {.Interval = 100}
+    s_timer.Add(timer)
     AddHandler timer.Tick, Sub()
                              Dim dlg As T = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(x) x.Visible)
                              If dlg IsNot Nothing Then timer.Stop() : antwort(dlg)

@@ -346,10 +346,10 @@ Partial Public Class CtrlRecipeEditor
     ''' <remarks>fixed 14.06.2010</remarks>
     Public ReadOnly Property RezeptInfo() As HlpRezeptInfo
         Get
-            ' Information is only returned in the AbschnittEinfuegen and WerkstoffAendern
-            ' states. In every other state the result is Nothing, and callers must check for
-            ' it.
-            If m_aktueller_Status = AnwECSRegistry.enAnwStatus.AbschnittEinfuegen Or _
+            ' Information is only returned for a loaded recipe (the state in which it can be
+            ' sent) and in the AbschnittEinfuegen and WerkstoffAendern states. In every other
+            ' state the result is Nothing, and callers must check for it.
+            If m_aktueller_Status = AnwECSRegistry.enAnwStatus.RezeptGeladen Or m_aktueller_Status = AnwECSRegistry.enAnwStatus.AbschnittEinfuegen Or _
                m_aktueller_Status = AnwECSRegistry.enAnwStatus.WerkstoffAendern Then
 
                 ' CInt throws on an empty or non-numeric recipe number text. There is no Try

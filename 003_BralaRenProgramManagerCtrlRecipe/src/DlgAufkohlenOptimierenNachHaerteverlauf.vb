@@ -17,7 +17,7 @@ Public Class DlgAufkohlenOptimierenNachHaerteverlauf
 
     ''' <summary>
     ''' -1 means no segment has been recorded yet. The tick shows the segment only once it differs,
-    ''' and Cancel passes this value and m_PvAt_before_result to the undo call.
+    ''' and Cancel passes it, counted from 1 as the undo call counts, with m_PvAt_before_result.
     ''' </summary>
     Private m_PvAt_abschnitt As Integer = -1
     Private m_PvAt_before_result As Double = -1
@@ -124,7 +124,7 @@ ByVal ecs_sprachkuerzel As String)
             Me.m_Timer.Stop()
             ' Abort comes first so the worker is asked to stop before its changes to recipe and
             ' process are reverted.
-            Me.fg_programm.macheHaerteverlaufOptimierungRueckgaengig(Me.m_recipe, Me.m_PvAt_abschnitt, Me.m_PvAt_before_result, Me.m_Prozess, Me.m_DiffSim)
+            Me.fg_programm.macheHaerteverlaufOptimierungRueckgaengig(Me.m_recipe, Me.m_PvAt_abschnitt + 1, Me.m_PvAt_before_result, Me.m_Prozess, Me.m_DiffSim)
 
             ' The references are cleared only after the undo, because the undo call needs
             ' m_recipe, m_Prozess and m_DiffSim.
@@ -208,7 +208,7 @@ ByVal ecs_sprachkuerzel As String)
             Try
                 Me.m_Thread.Abort()
                 Me.m_Timer.Stop()
-                Me.fg_programm.macheHaerteverlaufOptimierungRueckgaengig(Me.m_recipe, Me.m_PvAt_abschnitt, Me.m_PvAt_before_result, Me.m_Prozess, Me.m_DiffSim)
+                Me.fg_programm.macheHaerteverlaufOptimierungRueckgaengig(Me.m_recipe, Me.m_PvAt_abschnitt + 1, Me.m_PvAt_before_result, Me.m_Prozess, Me.m_DiffSim)
             Catch ex2 As Exception
                 System.Diagnostics.Debug.WriteLine(ex2.ToString)
                 Write(ex2)

@@ -261,6 +261,9 @@ Partial Public Class ImpAufkohlungProgrammEingabe
         ' agree.
         pvat_sollwert = AnwKonfiguration.korrigiereDisplayFormat(p_recipe.KonfigDeprecatedDontUseIt(C_Csteuerung_Sollwert_no).Format, akt_end_csteuerung_result)
         CType(fg_program.Cols(abschnitts_nr + Me.FixedColumns).Item(0), HlpProgrammabschnitt).Sollwert(C_Csteuerung_Sollwert_no - 1) = pvat_sollwert
+        ' The section time comes from a run with the chosen value, not from the last one scanned.
+        p_Prozess.ProzessSchrittBySegIndex(abschnitts_nr).Ende = pvat_sollwert
+        berechneSimulation(l_DiffSim, p_Werkstoff, p_Werkstueck, p_Prozess, fg_kopfdaten, fg_werkstueck, p_recipe, False, cb_legierungsfaktor_Checked, cb_carbidgrenze_Checked, fg_program)
         CType(fg_program.Cols(abschnitts_nr + Me.FixedColumns).Item(0), HlpProgrammabschnitt).AbschnittszeitSekunden = p_Prozess.ProzessSchrittBySegIndex(abschnitts_nr).DauerInMinuten * 60
         fg_program.Cols(abschnitts_nr + Me.FixedColumns)(getRowIndexFromSollwertNo(C_Csteuerung_Sollwert_no, p_recipe, fg_program)) = pvat_sollwert
         p_Prozess.ProzessSchrittBySegIndex(abschnitts_nr).Ende = pvat_sollwert
