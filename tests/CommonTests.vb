@@ -94,10 +94,14 @@ Public Class CommonTests
       {"VDS", "<z:row SegNo='2' T1='1'/>"},
       {"VLO", "<z:row No='1' FromSeg='1' ToSeg='2' Repeats='3'/>"},
       {"UDV", "<z:row No='1' Value='0.8'/>"}}
-    Dim rez As String = Path.Combine(ordner, ohne & ".REZ")
+    Return PackeRez(Path.Combine(ordner, ohne & ".REZ"), ohne, teile)
+  End Function
+
+  ' Zips the parts as the ADO-XML record sets "<name>.<part>".
+  Friend Shared Function PackeRez(ByVal rez As String, ByVal name As String, ByVal teile As Dictionary(Of String, String)) As String
     Using z As ZipArchive = ZipFile.Open(rez, ZipArchiveMode.Create)
       For Each t As KeyValuePair(Of String, String) In teile
-        Using w As New StreamWriter(z.CreateEntry(ohne & "." & t.Key).Open())
+        Using w As New StreamWriter(z.CreateEntry(name & "." & t.Key).Open())
           w.Write("<xml xmlns:rs='urn:schemas-microsoft-com:rowset' xmlns:z='#RowsetSchema'><rs:data>" & t.Value & "</rs:data></xml>")
         End Using
       Next

@@ -72,7 +72,7 @@ Public Class EditorHost
     MyBase.Dispose(disposing)
   End Sub
 
-  Private Shared Function Knoepfe(ByVal c As Control) As List(Of Button)
+  Friend Shared Function Knoepfe(ByVal c As Control) As List(Of Button)
     Dim liste As New List(Of Button)
     For Each k As Control In c.Controls
       If TypeOf k Is Button AndAlso k.Visible Then liste.Add(DirectCast(k, Button)) Else liste.AddRange(Knoepfe(k))

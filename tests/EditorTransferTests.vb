@@ -27,15 +27,7 @@ Public Class EditorTransferTests
       {"UDC", "<z:row No='1' Name='Charge' DataType='IEC_REAL' Format='129' LowRange='0' HighRange='100'/>"},
       {"VIN", "<z:row ProgNo='12' ProgName='" & sName & "' Created='2024-03-01T08:00:00' Changed='2024-03-02T09:30:00' D1='16MnCr5'/>"},
       {"VSW", sVSW}, {"VDS", "<z:row SegNo='2' T1='1'/>"}, {"VLO", "<z:row No='1' FromSeg='1' ToSeg='2' Repeats='3'/>"}, {"UDV", "<z:row No='1' Value='7.5'/>"}}
-    Dim rez As String = Path.Combine(m_sOrdner, sName & ".REZ")
-    Using z As ZipArchive = ZipFile.Open(rez, ZipArchiveMode.Create)
-      For Each t As KeyValuePair(Of String, String) In teile
-        Using w As New StreamWriter(z.CreateEntry(sName & "." & t.Key).Open())
-          w.Write("<xml xmlns:rs='urn:schemas-microsoft-com:rowset' xmlns:z='#RowsetSchema'><rs:data>" & t.Value & "</rs:data></xml>")
-        End Using
-      Next
-    End Using
-    Return rez
+    Return CommonTests.PackeRez(Path.Combine(m_sOrdner, sName & ".REZ"), sName, teile)
   End Function
 
   Private Const SEGMENTE As String = "<z:row SegNo='1' ProcstepNo='1' Time='3600' S1='930' S2='0'/><z:row SegNo='2' ProcstepNo='2' Time='7200' S1='930' S2='1.15'/>"

@@ -20,7 +20,7 @@ Public Class SelectionTests
   Private Sub m_wache_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles m_wache.Tick
     For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
       If f.Visible AndAlso f.GetType().Name = "MessageBoxForm" Then
-        Dim tasten As List(Of Button) = Knoepfe(f)
+        Dim tasten As List(Of Button) = EditorHost.Knoepfe(f)
         Call If(tasten.FirstOrDefault(Function(b) b.Text = "Yes"), tasten.First()).PerformClick()
       End If
     Next
@@ -28,14 +28,6 @@ Public Class SelectionTests
 
   Private Shared Function Alle(ByVal c As Control) As IEnumerable(Of Control)
     Return c.Controls.Cast(Of Control)().SelectMany(Function(k) {k}.Concat(Alle(k)))
-  End Function
-
-  Private Shared Function Knoepfe(ByVal c As Control) As List(Of Button)
-    Dim liste As New List(Of Button)
-    For Each k As Control In c.Controls
-      If TypeOf k Is Button AndAlso k.Visible Then liste.Add(DirectCast(k, Button)) Else liste.AddRange(Knoepfe(k))
-    Next
-    Return liste
   End Function
 
   Private m_selektiert, m_ok As Integer
@@ -231,7 +223,7 @@ Public Class SelectionTests
     Dim ergebnis As String = Nothing
     Bediene(Of DlgRezeptDownload)(Function(dlg)
                                     If Ctl(Of Control)(dlg, "pag_resultat").Visible Then Return True
-                                    Knoepfe(dlg).First(Function(b) b.Text = "Weiter").PerformClick()
+                                    EditorHost.Knoepfe(dlg).First(Function(b) b.Text = "Weiter").PerformClick()
                                     Return False
                                   End Function,
                                   Function(dlg)
@@ -320,7 +312,7 @@ Public Class SelectionTests
                                     lbo.ClearSelected()
                                     lbo.SetSelected(lbo.Items.Cast(Of Object)().ToList().FindIndex(Function(i) i.ToString().Contains(m_p & "A")), True)
                                   End If
-                                  Knoepfe(dlg).First(Function(b) b.Text = "Weiter").PerformClick()
+                                  EditorHost.Knoepfe(dlg).First(Function(b) b.Text = "Weiter").PerformClick()
                                   Return False
                                 End Function,
                                 Function(dlg)
@@ -363,7 +355,7 @@ Public Class SelectionTests
     Bediene(Of Form)(Function(dlg)
                        If dlg.GetType().Name <> "DialogForm" Then Return False
                        Alle(dlg).OfType(Of ComboBox)().First(Function(c) c.Text.EndsWith(".xml")).Text = Path.Combine(sicherung, "Sicherung.xml")
-                       Knoepfe(dlg).First(Function(b) b.Text.Replace("&", "") = "Save").PerformClick()
+                       EditorHost.Knoepfe(dlg).First(Function(b) b.Text.Replace("&", "") = "Save").PerformClick()
                        Return True
                      End Function)
     Klicke(uc, "bi_rezept_sichern")
@@ -380,7 +372,7 @@ Public Class SelectionTests
                        liste = CType(GetType(HlpUebersichtDrucken).GetField("_rezept_liste", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(druck), IList)
                        seite = New Drawing.Printing.PrintPageEventArgs(Graphics.FromImage(New Bitmap(1200, 850)), Rectangle.Empty, New Rectangle(0, 0, 1200, 850), Nothing)
                        druck.DoPrintPage(seite)
-                       Knoepfe(dlg).First(Function(b) b.Text = "Cancel").PerformClick()
+                       EditorHost.Knoepfe(dlg).First(Function(b) b.Text = "Cancel").PerformClick()
                        Return True
                      End Function)
     Klicke(uc, "bi_drucken")
