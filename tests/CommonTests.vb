@@ -85,7 +85,7 @@ Public Class CommonTests
       {"CSW", "<z:row No='1' Name='Temperatur' Format='128' LowRange='0' HighRange='1200'/><z:row No='2' Name='C-Pegel' Format='130' LowRange='0' HighRange='2'/>"},
       {"CDS", "<z:row No='1' Name='Gas ein'/>"},
       {"CVS", "<z:row No='1' Name='Aufheizen'/><z:row No='2' Name='Aufkohlen'/>"},
-      {"CVD", "<z:row ProcstepNo='2' SetValueOn='1-2' EnableOn='1' StateOn='1'/>"},
+      {"CVD", "<z:row ProcstepNo='2' SetValueOn='1-2' StateOn='1'/>"},
       {"CPF", "<z:row ProcstepNo='1' ProcStepType='1' Followers='2'/>"},
       {"CKD", "<z:row No='1' Name='Werkstoff' Type='1' Length='20'/>"},
       {"UDC", "<z:row No='1' Name='Aufkohlungstiefe' ValueTypeID='30023' DataType='IEC_REAL' Format='130' LowRange='0.3' HighRange='8'/>"},
@@ -130,6 +130,8 @@ Public Class CommonTests
     Assert.Equal("16MnCr5", Assert.Single(rez.DatenfelderValues).Bezeichnung)
     Assert.True(rez.ProcstepFollowers(1).darfProcstepFolgen(2))
     Assert.Equal("Aufkohlen", rez.Procstep(2).Name)
+    ' A track that the step only switches on is kept, as on.
+    Assert.True(Assert.Single(rez.Procstep(2).Tracks).State)
   End Sub
 
   <Fact> Public Sub EcsRecipeWithoutAPartIsRefused()

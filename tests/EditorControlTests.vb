@@ -11,6 +11,15 @@ Public Class EditorControlTests
     Return If(EditorHost.Ctl(Of ProgrammFlexGrid)(host.Editor, "fg_programm").Rows(r)(c), "").ToString()
   End Function
 
+  ' Types text into a cell of a grid and ends the entry with Enter, as a user does.
+  Private Shared Sub Tippe(ByVal fg As C1.Win.C1FlexGrid.C1FlexGrid, ByVal r As Integer, ByVal c As Integer, ByVal text As String)
+    fg.Select(r, c)
+    WizardHost.Rufe(fg, "OnKeyPress", New KeyPressEventArgs("0"c))
+    Dim zelle As TextBox = WizardHost.Alle(Of TextBox)(fg).Single()
+    zelle.Text = text
+    WizardHost.Rufe(zelle, "OnKeyDown", New KeyEventArgs(Keys.Enter))
+  End Sub
+
   Private Shared Sub Waehle(ByVal f As Form, ByVal text As String)
     Dim lb As ListBox = EditorHost.Ctl(Of ListBox)(f, "lbo_verfahrensschritte")
     lb.SelectedIndex = lb.Items.Cast(Of Object)().ToList().FindIndex(Function(o) o.ToString() = text)
@@ -105,6 +114,48 @@ Public Class EditorControlTests
     End Try
   End Sub
 
+  ' Ofengruppe 2 has flow charts for its process steps in the catalog, so a new recipe of it starts
+  ' the grid with the TMS input: each step is chosen in DlgTMSVerfahrensschrittAuswahl and runs its
+  ' chart, a branch on the track state into the track interlock (on) or the end (off); "Zurück"
+  ' goes back a dialog, and a double click on the step row replaces the step. The track chart
+  ' follows the grid.
+  <Fact> Public Sub TmsProgramRunsTheFlowChartOfItsProcessStep()
+    Dim host As New EditorHost()
+    Dim dialoge As New List(Of String)
+    Dim zustand As New Queue(Of String)({"rb_EIN", "rb_AUS", "rb_EIN", "rb_EIN"})
+    Dim verriegelung As New Queue(Of String)({"Cancel_Button", "OK_Button", "OK_Button"})
+    host.DialogAntwort = Sub(f)
+                           dialoge.Add(f.GetType().Name)
+                           If TypeOf f Is DlgNeuesRezept Then EditorHost.Ctl(Of ComboBox)(f, "cob_gruppen").SelectedIndex = 1
+                           If TypeOf f Is DlgVfsSpurzustandsVerzweigung Then EditorHost.Ctl(Of CheckBox)(f, zustand.Dequeue()).Checked = True
+                           EditorHost.Klicke(f, If(TypeOf f Is DlgVfsSpurVerriegelung, verriegelung.Dequeue(), "OK_Button"))
+                         End Sub
+    Try
+      host.Editor.rezept_neu()
+      host.Reiter("Prog.-Editor")
+      EditorHost.Klicke(host.Editor, "bt_schritt_einfuegen")
+      EditorHost.Klicke(host.Editor, "bt_schritt_einfuegen")
+      Assert.Equal({"0", "1"}, {Zelle(host, 8, 2), Zelle(host, 8, 3)})
+      host.Reiter("Graph")
+      EditorHost.Ctl(Of ComboBox)(host.Editor, "cob_graph").SelectedIndex = 1
+      Dim spur As Steema.TeeChart.Styles.Series = EditorHost.Ctl(Of Steema.TeeChart.TChart)(host.Editor, "ch_steuerspur_graph").Series(1)
+      Assert.Equal({0.0, 1.0, 1.0}, Enumerable.Range(0, spur.Count).Select(Function(i) spur.YValues.Value(i)).ToArray())
+      host.Reiter("Prog.-Editor")
+      Dim fg As ProgrammFlexGrid = EditorHost.Ctl(Of ProgrammFlexGrid)(host.Editor, "fg_programm")
+      fg.Select(1, 2)
+      Dim maus As New MouseEventArgs(MouseButtons.Left, 2, fg.GetCellRect(1, 2).X + 2, fg.GetCellRect(1, 2).Y + 2, 0)
+      WizardHost.Rufe(fg, "OnMouseMove", maus)
+      WizardHost.Rufe(fg, "OnMouseDoubleClick", maus)
+      Assert.Equal({"DlgNeuesRezept", "DlgTMSVerfahrensschrittAuswahl", "DlgVfsSpurzustandsVerzweigung", "DlgVfsSpurVerriegelung", "DlgVfsSpurzustandsVerzweigung", _
+                    "DlgTMSVerfahrensschrittAuswahl", "DlgVfsSpurzustandsVerzweigung", "DlgVfsSpurVerriegelung", _
+                    "DlgTMSVerfahrensschrittAuswahl", "DlgVfsSpurzustandsVerzweigung", "DlgVfsSpurVerriegelung"}, dialoge.ToArray())
+      Assert.Equal({"Aufheizen", "1", "1"}, {Zelle(host, 2, 2), Zelle(host, 8, 2), Zelle(host, 8, 3)})
+      Assert.Empty(host.Meldungen)
+    Finally
+      host.Close()
+    End Try
+  End Sub
+
   <Fact> Public Sub RecipeIsSavedLoadedCopiedReassignedAndDeleted()
     Dim host As New EditorHost()
     Dim dialoge As New List(Of String)
@@ -124,18 +175,70 @@ Public Class EditorControlTests
       Assert.True(host.Editor.rezept_laden(datei) And host.Editor.rezept_anzeigen(datei))
       Assert.Equal(name, host.RezeptName)
       Assert.Equal("Aufheizen", Zelle(host, 2, 2))
+      host.Editor.rezept_geraetezuordnung_aendern()
       host.Editor.rezept_kopieren()
       Dim kopie As String = EditorHost.Ctl(Of Control)(host.Editor, "tb_rezept_dateiname").Text
       Assert.NotEqual(datei, kopie)
       Assert.True(IO.File.Exists(kopie))
-      host.Editor.rezept_geraetezuordnung_aendern()
       host.Editor.rezept_loeschen()
       Assert.False(IO.File.Exists(kopie))
-      Assert.Equal({"DlgNeuesRezept", "DlgVfsAuswahl", "DlgRezeptKopieren", "DlgGeraetezuordnung"}, dialoge.ToArray())
+      Assert.Equal({"DlgNeuesRezept", "DlgVfsAuswahl", "DlgGeraetezuordnung", "DlgRezeptKopieren"}, dialoge.ToArray())
       Assert.Equal(2, host.Meldungen.Count)
+      IO.File.Delete(datei)
+      ' An ECS 2000 recipe brings a data field and user data; both are edited and saved with it, a
+      ' user data value beyond its range held at the limit.
+      name = name.Replace("Editor", "Import")
+      Dim rez As String = CStr(WizardHost.Rufe(New EditorTransferTests(), "SchreibeRez", name, "<z:row SegNo='1' ProcstepNo='1' Time='3600' S1='930' S2='0'/>" & _
+        "<z:row SegNo='2' ProcstepNo='2' Time='7200' S1='930' S2='1.15'/><z:row SegNo='3' ProcstepNo='2' Time='600' S1='930' S2='1.15'/>"))
+      Assert.True(AnwRezeptverwaltung.importiereECS2000Rezepte(IO.Path.GetDirectoryName(rez), False, 0, New List(Of HlpBooleanInfo), "ENG", host.Export, False, Nothing))
+      datei = host.Export.Rezepte.Single(Function(r) r.Rezeptname = name).Dateiname
+      Assert.True(host.Editor.rezept_laden(datei) And host.Editor.rezept_anzeigen(datei))
+      Dim feld As TextBox = WizardHost.Alle(Of TextBox)(EditorHost.Ctl(Of Control)(host.Editor, "gp_datenfelder")).Single()
+      Assert.Equal("16MnCr5", feld.Text)
+      feld.Text = "20MnCr5"
+      Tippe(EditorHost.Ctl(Of FGUserdaten)(host.Editor, "fg_Userdaten"), 1, 4, "150")
+      host.Editor.rezept_speichern(False)
+      Assert.True(host.Editor.rezept_laden(datei) And host.Editor.rezept_anzeigen(datei))
+      Assert.Equal({"20MnCr5", "100.0"}, {feld.Text, CStr(EditorHost.Ctl(Of FGUserdaten)(host.Editor, "fg_Userdaten").Rows(1)(4))})
       IO.File.Delete(datei)
     Finally
       host.Close()
     End Try
+  End Sub
+
+  ' The step dialogs take no empty or out-of-range entry: the setpoint table keeps the value before
+  ' for an empty cell and holds one beyond the range at its limit; the temperature goes back to its
+  ' last value and a section time of zero becomes a minute; a setpoint in exponent form beyond its
+  ' range is put back, and the first OK after that is refused.
+  <Fact> Public Sub StepDialogsRefuseEmptyAndOutOfRangeValues()
+    SampleHost.Install()
+    Dim export As New AnwECSExport
+    AnwRezeptverwaltung.leseAnlagenUndRezepteEin(export, False, True, Nothing)
+    Dim fehler As AnwRezept.enNewRecipe
+    Dim rezept As New AnwRezept(export.getGruppeByReferenzofenID(1).ConfigXML, "ENG", Nothing, False, fehler)
+    Dim abschnitt As New HlpProgrammabschnitt(1, "Aufkohlen", rezept, 2)
+    Using d As New DlgVfsSollwertUnd(3, "", New List(Of Short)({1, 2}), rezept, abschnitt, "ENG", False, New List(Of HlpDoubleInfo)({New HlpDoubleInfo(1, 850), New HlpDoubleInfo(2, 0.8)}))
+      d.Show()
+      Tippe(EditorHost.Ctl(Of C1.Win.C1FlexGrid.C1FlexGrid)(d, "fg_sollwerte"), 1, 2, "")
+      Tippe(EditorHost.Ctl(Of C1.Win.C1FlexGrid.C1FlexGrid)(d, "fg_sollwerte"), 2, 2, "5")
+      EditorHost.Klicke(d, "OK_Button")
+    End Using
+    Assert.Equal({850.0, 2.0}, {abschnitt.Sollwert(0), abschnitt.Sollwert(1)})
+    Using d As New DlgVfsGradientenOderTemperatur(3, "", abschnitt, rezept, "ENG", False, 1, 850, 0)
+      d.Show()
+      EditorHost.Ctl(Of MyNumericEdit)(d, "ii_temperatur_abschnittszeit").ValueDbl = 5000
+      EditorHost.Klicke(d, "OK_Button")
+    End Using
+    Assert.Equal({850.0, 60.0}, {abschnitt.Sollwert(0), CDbl(abschnitt.AbschnittszeitSekunden)})
+    Using d As New DlgVfsSollwert(3, "", 1, rezept, AnwECSRecipeAndConfig.enDisplayFormate.TN_EN, abschnitt, "ENG", False, False, 700)
+      d.Show()
+      Dim tb As TextBox = EditorHost.Ctl(Of TextBox)(d, "tb_sollwert_exponent")
+      tb.Text = "5000"
+      WizardHost.Rufe(tb, "OnLeave", EventArgs.Empty)
+      EditorHost.Klicke(d, "OK_Button")
+      Assert.Equal(DialogResult.None, d.DialogResult)
+      EditorHost.Klicke(d, "OK_Button")
+    End Using
+    Assert.Equal(700.0, abschnitt.Sollwert(0))
   End Sub
 End Class

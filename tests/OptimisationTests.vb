@@ -107,6 +107,7 @@ Public Class OptimisationTests
       Dim ergebnis As ImpFGResult = WizardHost.Teil(Of ImpFGResult)(d, "fg_result")
       Assert.EndsWith(rez, CStr(ergebnis.Rows(0)(1)))
       Assert.Equal("Job erledigt.", ergebnis.Rows(1)(1))
+      Assert.Equal(1, WizardHost.Teil(Of DevComponents.DotNetBar.Controls.ProgressBarX)(d, "pgb_upload").Value)
       WizardHost.Klicke(wiz, wiz.FinishButtonText)
       Assert.Equal(DialogResult.OK, d.DialogResult)
     End Using

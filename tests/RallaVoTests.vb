@@ -41,7 +41,8 @@ Public Class RallaVoTests
   End Sub
 
   Public Sub Dispose() Implements IDisposable.Dispose
-    ' The dialogs first: disposed later by the finalizer, a dialog would lay out its disposed owner.
+    ' The dialogs and boxes first (the tick puts them in front): left to the finalizer at exit, a
+    ' dialog would lay out its finalized owner, and the runner's exit from that error hangs the process.
     For Each f As Form In m_formen
       Array.ForEach(f.OwnedForms, Sub(d) d.Dispose())
       f.Dispose()
@@ -59,6 +60,7 @@ Public Class RallaVoTests
 
   Private Sub m_wache_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles m_wache.Tick
     For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+      If f.Modal AndAlso Not m_formen.Contains(f) Then m_formen.Insert(0, f)
       If f.Visible AndAlso (TypeOf f Is MyMsgBox OrElse f.GetType().Name = "MessageBoxForm") Then
         Dim feld As FieldInfo = f.GetType().GetField("msgbox_text", NP)
         Dim lb() As Control = f.Controls.Find("lb_text", True)
@@ -198,18 +200,23 @@ Public Class RallaVoTests
     Assert.Equal(AnwECSRegistry.enAnwStatus.AnwStatus_UnsicherOderKeinRezept, f.AktuellerAnwStatus)
   End Sub
 
+  ' Saved, saved as (right after the first save of the new recipe), reassigned and saved again,
+  ' then copied and the copy deleted, each command in a status in which the ribbon offers it.
   <Fact> Public Sub RecipeIsSavedCopiedReassignedAndDeleted()
     Dim f As frmMain = Starte()
     Dim datei As String = Gespeichert(f, "RV")
-    Assert.True(File.Exists(datei))
+    Klicke(f, "bi_rezept_speichern_unter")
+    Dim unter As String = Ctl(Editor(f), "tb_rezept_dateiname").Text
+    Assert.True(File.Exists(datei) AndAlso File.Exists(unter) AndAlso unter <> datei)
+    Klicke(f, "bi_geraetezuordnung")
+    Klicke(f, "bi_rezept_speichern")
     Klicke(f, "bi_rezept_kopieren")
     Dim kopie As String = Ctl(Editor(f), "tb_rezept_dateiname").Text
-    Assert.NotEqual(datei, kopie)
+    Assert.NotEqual(unter, kopie)
     Assert.True(File.Exists(kopie))
-    Klicke(f, "bi_geraetezuordnung")
     Klicke(f, "bi_rezept_loeschen")
     Assert.False(File.Exists(kopie))
-    Assert.Equal({"DlgNeuesRezept", "DlgVfsAuswahl", "DlgRezeptKopieren", "DlgGeraetezuordnung"}, Dialoge())
+    Assert.Equal({"DlgNeuesRezept", "DlgVfsAuswahl", "DlgRezeptSpeichern", "DlgGeraetezuordnung", "DlgRezeptKopieren"}, Dialoge())
   End Sub
 
   <Fact> Public Sub RecipeIsLoadedThroughTheGroupSearchAndSentReceivedAndListed()
@@ -335,6 +342,26 @@ Public Class RallaVoTests
     Dim vorher As Boolean = CBool(Einstellung("Drucken_Graph"))
     Klicke(f, "cb_drucken_graphen")
     Assert.Equal(Not vorher, CBool(Einstellung("Drucken_Graph")))
+  End Sub
+
+  ' Mono runs a document only when it is executable itself (it does not reach xdg-open), so the help
+  ' folder points at the test's folder, where the English help document records that it was opened.
+  <Fact> Public Sub HelpDocumentIsOpened()
+    Dim f As frmMain = Starte()
+    Dim config As New ECS2000.Config.CLS_File
+    Dim alt As String = config.StrValue("system.path.help", "")
+    Dim dokument As String = Path.Combine(m_sBasis, "ECS Programm-Manager_eng.xps"), geoeffnet As String = dokument & ".log"
+    config.StrValue("system.path.help", "") = m_sBasis
+    Try
+      File.WriteAllText(dokument, "#!/bin/sh" & vbLf & "echo ""$0"" >""$0.log""" & vbLf)
+      Process.Start("chmod", "+x """ & dokument & """").WaitForExit()
+      Klicke(f, "bi_hilfe_sub")
+      Warte(Function() File.Exists(geoeffnet) AndAlso New FileInfo(geoeffnet).Length > 0)
+    Finally
+      config.StrValue("system.path.help", "") = alt
+      config.Clear()
+    End Try
+    Assert.Equal(dokument, File.ReadAllText(geoeffnet).TrimEnd())
   End Sub
 
   <Fact> Public Sub HotlineAndInfoAreShown()

@@ -80,6 +80,8 @@ Public Class SeldaTixTests
     Dim f As frmMain = Starte()
     Try
       Klicke(Teil(Of Wizard)(f, "wiz_betriebprogramm"), "Cancel")
+      ' The operator is asked first (answered Yes), under Mono as well.
+      Assert.Single(m_meldungen)
       Assert.True(f.IsDisposed)
       Assert.Equal(DialogResult.Cancel, f.DialogResult)
     Finally

@@ -43,8 +43,8 @@ Public Class SelectionTests
   Public Sub Dispose() Implements IDisposable.Dispose
     m_wache.Dispose()
     m_formen.ForEach(Sub(f) f.Close())
-    ' The recipes of this test leave the shared recipe folder with it.
-    For Each datei As String In Directory.GetFiles(AnwECSRegistry.PfadRezeptverwaltung, "*.xml").Where(Function(d) File.ReadAllText(d).Contains("Name=""" & m_p))
+    ' The recipes of this test (m_p in their name or remark) leave the shared recipe folder with it.
+    For Each datei As String In Directory.GetFiles(AnwECSRegistry.PfadRezeptverwaltung, "*.xml").Where(Function(d) File.ReadAllText(d).Contains(m_p))
       File.Delete(datei)
     Next
   End Sub
@@ -142,7 +142,7 @@ Public Class SelectionTests
   End Function
 
   <Fact> Public Sub GroupSelectionFiltersGroupsAndHandsThePickedRecipeToTheHost()
-    NeuesRezept("Ofengruppe 1", m_p & "A", "x") : NeuesRezept("Ofengruppe 1", m_p & "B", "") : NeuesRezept("Ofengruppe 2", m_p & "C", "")
+    NeuesRezept("Ofengruppe 1", m_p & "A", "x") : NeuesRezept("Ofengruppe 1", m_p & "B", "") : NeuesRezept("Ofengruppe 2", m_p & "C", "") : NeuesRezept("Ofengruppe 2", "D", m_p)
     Dim uc As UCRecipeGroupSelection = ZeigeGruppensuche()
     Dim fgc As FlexGroupControl = Ctl(Of FlexGroupControl)(uc, "my_flexGroupControl")
     Dim grid As C1.Win.C1FlexGrid.C1FlexGrid = fgc.Grid
@@ -296,6 +296,10 @@ Public Class SelectionTests
     m_status.Clear()
     Sende(datei & ".fehlt", a.ProgrammNr, m_p & "A", 1, a.ProgrammNr)
     Assert.Equal(New AnwDownload.DownloadStatus() {AnwDownload.DownloadStatus.DownloadFehlgeschlagen}, m_status.ToArray())
+    ' Closing the wizard ends a transfer that still runs.
+    Dim laeuft As Process = Process.Start("sleep", "30")
+    AnwDownload.beendeAnwendung(laeuft, Nothing, New HlpTimer(New ComponentModel.Container), New HlpTimer(New ComponentModel.Container), New List(Of String), Nothing)
+    Assert.True(laeuft.WaitForExit(5000))
   End Sub
 
   <Fact> Public Sub ReadsTheUnitsProgramListAndSavesAReceivedProgramAsNewRecipe()

@@ -95,6 +95,8 @@ Public Class SimulationControlTests
 
   <Fact> Public Sub SimulationRunsPausesStepsAndWritesSectionTimesIntoTheGrid()
     Using host As EditorHost = Zeige(Programm("sim_lauf.xml"))
+      ' Loading took the carburising time from its own run of the simulation.
+      Dim geladen As Long = Abschnittsminuten(host, 3)
       Dim diff As SEDiffusion = Feld(Of SEDiffusion)(host, "m_Diff")
       Dim timer As Timer = Feld(Of Timer)(host, "timer_diffsimulation")
       Klicke(host, "bt_start")
@@ -114,6 +116,7 @@ Public Class SimulationControlTests
       Dim aufkohlen As Long = Feld(Of SEProzess)(host, "m_Prozess").ProzessSchrittBySegIndex(2).DauerInMinuten
       Assert.InRange(aufkohlen, 30, 179)
       Assert.Equal(aufkohlen, Abschnittsminuten(host, 3))
+      Assert.Equal(geladen, aufkohlen)
       Assert.Equal("7", EditorHost.Ctl(Of TextBox)(host.Editor, "tb_rezept_no").Text)
       Klicke(host, "bt_abschnitt_zurueck")
       Assert.Equal(5, diff.AktuellerSegmentIndex)

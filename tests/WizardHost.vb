@@ -113,6 +113,7 @@ Friend Module WizardHost
     Dim ergebnisse As New List(Of HlpBooleanInfo)
     Dim anzahl As Integer, fertig As Boolean
     Assert.True(AnwRezeptverwaltung.importiereECS2000Rezepte(ordner, False, anzahl, ergebnisse, "ENG", export, fertig, Nothing))
+    Directory.Delete(ordner, True)
     Assert.True(Assert.Single(ergebnisse).Wert)
     Return Assert.Single(export.Rezepte).Dateiname
   End Function

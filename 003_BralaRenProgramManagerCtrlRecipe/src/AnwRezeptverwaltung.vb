@@ -982,6 +982,7 @@ Public Class AnwRezeptverwaltung
                                 End If
                             End If
                             System.Diagnostics.Debug.WriteLine("Status: " & status.ToString)
+                            counter_rezepte_importiert += 1
 
                         Else
                             System.Diagnostics.Debug.WriteLine("AnwECSRecipeAndConfig.importiereECS2000Rezepte -> kein ECS-Rezept (OK): " & dateiname)

@@ -2217,11 +2217,10 @@ Public Class AnwVerfahrensschritt
 
             'Abträege normalerweise löschen
             If Typ = enVElementTyp.Spur_Oder Or Typ = enVElementTyp.Spur_Verriegelung Or Typ = enVElementTyp.Spur_Und Then
-                ' Restores every track of the element to its before value.
-                ' before_segment_or_default_steuerspur is indexed by track number, while
-                ' prog_abschnitt.Steuerspur is indexed from 0.
+                ' Restores every track of the element to its before value. Both lists are
+                ' indexed from 0, in track order.
                 For Each s As Integer In SteuerspurenNo
-                    prog_abschnitt.Steuerspur(s - 1) = before_segment_or_default_steuerspur(s).Wert
+                    prog_abschnitt.Steuerspur(s - 1) = before_segment_or_default_steuerspur(s - 1).Wert
                 Next
             End If
             ' For Gradient types in AK programs, the temperature setpoint entry is removed instead

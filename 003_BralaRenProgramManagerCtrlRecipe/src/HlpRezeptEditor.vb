@@ -140,9 +140,10 @@ Public Class HlpRezeptEditor
                 End If
 
                 If akt_status = enAnwStatus.RezeptEditiert Then
-                    ' Only a new recipe, which has no file yet, starts from reset grids and
-                    ' empty fields; a loaded one keeps its data when it is edited.
-                    If istAufkohlungsrezept And .tb_rezept_dateiname.Text = "" Then
+                    If istAufkohlungsrezept Then
+                        ' The grids are reset from the recipe before
+                        ' uebernehmeWerteAusGridFuerDiffBerechnung copies their values, so the
+                        ' calculation sees the recipe's values.
                         .fg_werkstoff.resetData(p_recipe)
                         .fg_kopfdaten.resetData(p_recipe)
                         .uebernehmeWerteAusGridFuerDiffBerechnung()
@@ -154,7 +155,9 @@ Public Class HlpRezeptEditor
                     .Visible = istEditorSichtbar(akt_status)
                     .Enabled = True
 
-                    If .tb_rezept_dateiname.Text = "" Then initOberflaecheFuerNeuesProgramm(p_frmMain)
+                    ' This clears number, name, file name, dates and remark, and resets the loops.
+                    ' It runs after the grids were reset from the recipe.
+                    initOberflaecheFuerNeuesProgramm(p_frmMain)
 
                     .tb_rezept_no.ReadOnly = .NurLesemodus
                     .tb_rezeptbezeichnung.ReadOnly = .NurLesemodus

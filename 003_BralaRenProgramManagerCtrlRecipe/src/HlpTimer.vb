@@ -82,9 +82,8 @@ Public Class HlpTimer
             ' With Nothing, both the timer and the status stay unchanged.
             If p_prozess IsNot Nothing Then
                 If Not p_prozess.HasExited Then
+                    p_prozess.Kill()
                 End If
-                ' The process itself is not ended here. Only the timer stops and the status is
-                ' set.
                 Me.Stop()
                 _status = InfECSTimer.enStatus.terminated
             End If

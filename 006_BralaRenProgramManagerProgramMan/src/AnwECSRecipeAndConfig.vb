@@ -475,7 +475,7 @@ Public Class AnwECSRecipeAndConfig
             HlpBereichString.verarbeiteBereichStringZuListe(wert(r, "StateOn", ""), zu_liste)
             Dim sws As New Dictionary(Of Integer, Boolean), sps As New Dictionary(Of Integer, Integer)
             For Each no As Short In sw_liste : sws(no) = False : Next
-            For Each no As Short In sp_liste : sps(no) = If(zu_liste.Contains(no), 1, 0) : Next
+            For Each no As Short In sp_liste.Union(zu_liste) : sps(no) = If(zu_liste.Contains(no), 1, 0) : Next
             ps.SetSetvalues(sws)
             ps.SetTracks(sps)
         Next

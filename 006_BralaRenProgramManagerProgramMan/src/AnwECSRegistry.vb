@@ -445,8 +445,11 @@ Public Class AnwECSRegistry
     End Function
 
     ''' <summary>
-    ''' Der Editor (003) und das Hauptfenster (002) kennen je nur diese Zustände; die weiteren Namen
-    ''' der Aufrufer sind gleichwertig. Nur verglichene, nie gesetzte Namen haben eigene Werte.
+    ''' The editor (003, HlpRezeptEditor.aktualisiereStatus) and the main window (002,
+    ''' initFrmMain.aktualisiereStatus) each know only the six states 0-5, and the editor hands every
+    ''' status on to the window, so each further name equals one of them. A new recipe (4) stays
+    ''' new while it is edited (3) in both, and entering 4 clears the editor's fields. Names that are
+    ''' only compared, or are Case labels of their own, have values of their own.
     ''' </summary>
     Public Enum enAnwStatus As Byte
         Fehler = 0
@@ -457,7 +460,6 @@ Public Class AnwECSRegistry
         keinRezeptVorhanden = 1
         ohneRezeptOderKeinRezeptAusgesucht = 1
         AnwStatus_UnsicherOderKeinRezept = 1
-        BetriebsprogrammLoeschen = 1
         KeinRezeptGeladen = 1
         leer = 1
         Uninitialisiert = 1
@@ -468,6 +470,7 @@ Public Class AnwECSRegistry
         Rezeptschliessen_Daten_verwerfen = 1
         waitingForInput = 1
         ProgrammVerwaltung = 1
+        geladeneKonfig = 1
         RezeptUnverändert = 2
         RezeptGeladen = 2
         AnwStatusUnveraendert = 2
@@ -475,9 +478,8 @@ Public Class AnwECSRegistry
         geladenesRezept = 2
         Manuell_gesperrt = 2
         RezeptGeaendert = 3
-        RezeptEditiert = 3
+        RezeptAbgespeichert = 3
         AnwStatusGeaendert = 3
-        editiertesRezept = 3
         Geaendert = 3
         Modified = 3
         modified_by_user = 3
@@ -491,15 +493,16 @@ Public Class AnwECSRegistry
         waitingForEditRecipe = 3
         formatfehler = 3
         RezeptNeu = 4
-        neues_Rezept_Initialzustand = 4
+        RezeptEditiert = 4
+        editiertesRezept = 4
         AnwStatusGeaendertKopiert = 4
         NeuesRezept = 4
         Neues_Rezept_manuell_angelegt = 4
-        geladeneKonfig = 4
         waitingForCreateRecipe = 4
         Init = 5
+        neues_Rezept_Initialzustand = 5
         AnwStatusDrucken = 6
-        RezeptAbgespeichert = 7
+        BetriebsprogrammLoeschen = 7
         Rezeptverwaltung_Editor = 8
         Rezeptverwaltung_ReadOnlyEditor = 9
         Stopp = 10

@@ -65,7 +65,7 @@ Public Class SEProzess
 
         Dim letzter As ProzessSchritt = m_schritte.Last()
         Dim vorher As Double = If(letzter.Temp_Typ = ProzessSchritt.Temperatursteuerung.HALTEN, letzter.Temp_Strg, letzter.Ende)
-        Dim rate As Double = If(dauerMin = 0, 3.0, Math.Abs(temp - vorher) / dauerMin)
+        Dim rate As Double = If(dauerMin = 0, 3.0, Math.Round(Math.Abs(temp - vorher) / dauerMin, 5))
         If temp > vorher Then
             s.initTemperaturSteuerung(ProzessSchritt.Temperatursteuerung.HEIZEN, rate)
         ElseIf temp < vorher Then

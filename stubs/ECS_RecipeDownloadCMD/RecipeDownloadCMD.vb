@@ -41,8 +41,32 @@ Namespace ECS_RecipeDownloadCMD
                 Console.Error.WriteLine(ex.ToString())
                 eStatus = enRecipeDownloadStatusCode.Ursache_unbekannt
             End Try
-            AnwECSRegistry.RecipeDownloadProgress = 100
-            AnwECSRegistry.RecipeDownloadStatus = eStatus
+            p_Report(100, eStatus)
+        End Sub
+
+        ' Progress and status go into the host settings as a whole new file that takes the place of
+        ' the old one: the waiting program reads them every 100 ms from its own process, and under
+        ' Mono the settings' named mutex does not reach across processes, so a save in place could be
+        ' read half written (and the reader would then put the older backup in its place).
+        Private Shared Sub p_Report(ByVal iProgress As Integer, ByVal eStatus As enRecipeDownloadStatusCode?)
+            Dim cfile As New ECS2000.Config.CLS_File()
+            Dim sFile As String = Path.Combine(cfile.GetConfigFolder.Replace("\"c, Path.DirectorySeparatorChar), "BralaRen.ECS2000.System.Config")
+            cfile.Clear()
+            Dim doc As XDocument = XDocument.Load(sFile)
+            Dim tool As XElement = doc.Root.Element("ecs_recipedownloadcmd")
+            If tool Is Nothing Then
+                tool = New XElement("ecs_recipedownloadcmd")
+                doc.Root.Add(tool)
+            End If
+            Dim aValues As New Dictionary(Of String, Integer) From {{"recipedownloadprogress", iProgress}}
+            If eStatus.HasValue Then aValues("recipedownloadstatus") = CInt(eStatus.Value)
+            For Each kv As KeyValuePair(Of String, Integer) In aValues
+                tool.SetElementValue(kv.Key, kv.Value)
+                tool.Element(kv.Key).SetAttributeValue("Type", "int32")
+            Next
+            doc.Save(sFile & ".tmp")
+            File.Copy(sFile, sFile & ".BAK", True)
+            File.Replace(sFile & ".tmp", sFile, Nothing)
         End Sub
 
         Private Shared Function p_Run(ByVal sArgs As String) As enRecipeDownloadStatusCode
@@ -58,7 +82,7 @@ Namespace ECS_RecipeDownloadCMD
             If konfig Is Nothing Then Return enRecipeDownloadStatusCode.ECS_Anlage_nicht_gefunden
             Dim sUnitFolder As String = Path.Combine(AnwECSRegistry.PfadECSBasis, "Units", iUnit.ToString("00"))
             Dim sDestination As String = AnwECSRegistry.PfadRecipeUploadDestination
-            AnwECSRegistry.RecipeDownloadProgress = 50
+            p_Report(50, Nothing)
 
             If sArgs.StartsWith("-GetProgDir", StringComparison.OrdinalIgnoreCase) Then
                 Dim aLines As New List(Of String)
