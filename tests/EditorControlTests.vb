@@ -12,7 +12,7 @@ Public Class EditorControlTests
   End Function
 
   ' Types text into a cell of a grid and ends the entry with Enter, as a user does.
-  Private Shared Sub Tippe(ByVal fg As C1.Win.C1FlexGrid.C1FlexGrid, ByVal r As Integer, ByVal c As Integer, ByVal text As String)
+  Friend Shared Sub Tippe(ByVal fg As C1.Win.C1FlexGrid.C1FlexGrid, ByVal r As Integer, ByVal c As Integer, ByVal text As String)
     fg.Select(r, c)
     WizardHost.Rufe(fg, "OnKeyPress", New KeyPressEventArgs("0"c))
     Dim zelle As TextBox = WizardHost.Alle(Of TextBox)(fg).Single()

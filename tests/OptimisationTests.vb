@@ -113,8 +113,8 @@ Public Class OptimisationTests
     End Using
   End Sub
 
-  ' Copying a step is for standard programs; a carburising program hides the button.
-  <Fact> Public Sub StepIsCopiedInStandardProgramsOnly()
+  ' Copying and moving a step are for standard programs; a carburising program hides the buttons.
+  <Fact> Public Sub StepIsCopiedAndMovedInStandardProgramsOnly()
     Dim host As New EditorHost()
     host.DialogAntwort = Sub(f) EditorHost.Klicke(f, "OK_Button")
     Try
@@ -127,12 +127,22 @@ Public Class OptimisationTests
       Assert.Equal(4, fg.Cols.Count)
       Assert.Equal(DirectCast(fg.Rows(2)(2), HlpIntInfo).Index, DirectCast(fg.Rows(2)(3), HlpIntInfo).Index)
       Assert.Equal("01:00:00", fg.Rows(3)(3))
+      EditorHost.Klicke(host.Editor, "bt_schritt_kopieren")
+      fg.Focus()
+      EditorControlTests.Tippe(fg, 3, 4, "00:30:00")
+      fg.Select(3, 4)
+      EditorHost.Klicke(host.Editor, "bt_schritt_links_verschieben")
+      Assert.Equal({"00:30:00", "01:00:00"}, {fg.Rows(3)(3), fg.Rows(3)(4)})
+      fg.Select(3, 3)
+      EditorHost.Klicke(host.Editor, "bt_schritt_rechts_verschieben")
+      Assert.Equal({"01:00:00", "00:30:00"}, {fg.Rows(3)(3), fg.Rows(3)(4)})
     Finally
       host.Close()
     End Try
     Using aufkohlen As EditorHost = SimulationControlTests.Zeige(SimulationControlTests.Programm("kopie.xml"))
       aufkohlen.Reiter("Prog.-Editor")
       Assert.False(EditorHost.Ctl(Of Control)(aufkohlen.Editor, "bt_schritt_kopieren").Visible)
+      Assert.False(EditorHost.Ctl(Of Control)(aufkohlen.Editor, "bt_schritt_links_verschieben").Visible)
     End Using
   End Sub
 End Class
