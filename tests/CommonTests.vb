@@ -1,7 +1,4 @@
-Imports System.IO
-Imports System.IO.Compression
 Imports BralaRen.ProgramManager.ProgramManagerCommon
-Imports Xunit
 
 ' 006 ProgramManagerCommon: texts, recipe store, settings, ranges, encryption, unit configuration
 ' and ECS 2000 recipes, on the sample plant of the ECS 2000 host set-up.

@@ -1,6 +1,4 @@
 Imports System.Data.OleDb
-Imports System.IO
-Imports Xunit
 
 ' The Jet databases through the OleDb stand-in, the ECS 2000 host set-up (sample plant), 015
 ' MdbAccess and 010 OPCConnectionKeeper.

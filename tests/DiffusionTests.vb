@@ -1,4 +1,3 @@
-Imports Xunit
 Imports BralaRen.ProgramManager.Diffusion
 Imports Schritt = BralaRen.ProgramManager.Diffusion.SEProzess.ProzessSchritt
 

@@ -1,6 +1,5 @@
 Imports BralaRen.ProgramManager.ProgramManagerCommon
 Imports BralaRen.ProgramManager.CtrlRecipeEditor
-Imports Xunit
 
 ' 003 CtrlRecipeEditor on a host form as the programs join it: texts, new recipes, program
 ' editing through the step dialogs, and the recipe jobs on the sample plant (standard recipes)

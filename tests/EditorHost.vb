@@ -92,14 +92,10 @@ Public Class EditorHost
 
   ' Opens a tab of the editor as a user does, through its tab strip.
   Public Sub Reiter(ByVal text As String)
-    Dim reiter As RadioButton = Alle(Editor).OfType(Of RadioButton)().First(Function(rb) rb.Text = text)
+    Dim reiter As RadioButton = Alle(Of RadioButton)(Editor).First(Function(rb) rb.Text = text)
     reiter.PerformClick()
     Application.DoEvents()
   End Sub
-
-  Private Shared Function Alle(ByVal c As Control) As IEnumerable(Of Control)
-    Return c.Controls.Cast(Of Control)().SelectMany(Function(k) {k}.Concat(Alle(k)))
-  End Function
 
   Public Sub aktualisiereStatus(ByVal status As AnwECSRegistry.enAnwStatus, ByVal RezeptDatenWurdenGeaendert As Boolean, ByRef p_recipe As AnwRezept) Implements InfRezeptEditorEvents.aktualisiereStatus
     Me.Status = status

@@ -1,15 +1,9 @@
-Imports System.IO
 Imports BralaRen.ProgramManager.ProgramManagerCommon
 Imports BralaRen.ProgramManager.CtrlRecipeEditor
-Imports Xunit
 
 ' 003 CtrlRecipeEditor on a host form: saving through the control, print and preview, and the
 ' exports of a carburising recipe (Excel workbook of the simulation, XML).
 Public Class EditorOutputTests
-
-  Private Shared Function Alle(ByVal c As Control) As IEnumerable(Of Control)
-    Return c.Controls.Cast(Of Control)().SelectMany(Function(k) {k}.Concat(Alle(k)))
-  End Function
 
   <Fact> Public Sub NewCarburisingRecipeIsSavedThroughTheSaveDialogAndAgainWhenLoaded()
     Dim dialoge As New List(Of String)

@@ -1,7 +1,5 @@
-Imports System.IO
 Imports BralaRen.ProgramManager.ProgramManagerCommon
 Imports BralaRen.ProgramManager.CtrlRecipeEditor
-Imports Xunit
 
 ' 003 recipe management on the sample plant: installation, units and recipes, recipe files with
 ' their checksum, copies, backup and restore, the material database, the loop rules. Each test

@@ -1,9 +1,6 @@
 Imports System.Data.OleDb
-Imports System.IO
-Imports System.IO.Compression
 Imports BralaRen.ProgramManager.CtrlRecipeEditor
 Imports BralaRen.ProgramManager.ProgramManagerCommon
-Imports Xunit
 
 ' 003 recipe transfer: an ECS 2000 recipe imported as a new recipe, a recipe exported into the
 ' empty-recipe database and as OCSS XML, a unit's state through the map file; on the sample plant.

@@ -1,5 +1,3 @@
-Imports Xunit
-
 ' Infrastructure parts: 012 configuration store, 016 monitor, 009/007 resources and splash screen.
 Public Class InfraTests
 

@@ -1,11 +1,9 @@
-Imports System.IO
 Imports BralaRen.ProgramManager.CtrlRecipeEditor
 Imports BralaRen.ProgramManager.ProgramManagerCommon
 Imports C1.Win.C1FlexGrid
 Imports BralaRen.ProgramManager.CtrlRecipeSelection
 Imports DevComponents.DotNetBar
 Imports LorviRex
-Imports Xunit
 
 ' LorviRex (001), the wizard that sends one recipe to a program slot of unit 1 of the sample plant.
 ' The dongle stand-in refuses the licence on the first page's Next, so each test starts from the

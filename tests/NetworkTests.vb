@@ -1,10 +1,6 @@
-Imports System.Collections.Concurrent
-Imports System.Net
-Imports System.Net.Sockets
 Imports System.Threading
 Imports Eldetix.Network.TcpTransfer
 Imports ECS2000.CrossSiteECSInfo
-Imports Xunit
 
 Public Class NetworkSample
   Public Name As String

@@ -1,8 +1,6 @@
-Imports System.IO
 Imports BralaRen.ProgramManager.ProgramManagerCommon
 Imports BralaRen.ProgramManager.CtrlRecipeEditor
 Imports BralaRen.ProgramManager.Diffusion
-Imports Xunit
 
 ' 003 recipe editor: optimising a carburising program by its share of carburising time or by the
 ' hardness profile, and undoing it, in the control on a host form; the ECS 2000 recipe import wizard.

@@ -1,10 +1,7 @@
-Imports System.IO
-Imports System.Reflection
 Imports BralaRen.ProgramManager.ProgramManagerCommon
 Imports BralaRen.ProgramManager.CtrlRecipeEditor
 Imports DevComponents.DotNetBar
 Imports RallaVo
-Imports Xunit
 
 ' 002 RallaVo, the program manager: its start up to the licence check, then its ribbon commands on
 ' frmMain as the program builds it, from the state a granted licence leaves (mode chosen, editor
@@ -65,7 +62,7 @@ Public Class RallaVoTests
         Dim feld As FieldInfo = f.GetType().GetField("msgbox_text", NP)
         Dim lb() As Control = f.Controls.Find("lb_text", True)
         m_meldungen.Add(f.Text & ": " & If(feld IsNot Nothing, CStr(feld.GetValue(f)), If(lb.Length > 0, lb(0).Text, "")))
-        Dim tasten As List(Of Button) = Alle(f).OfType(Of Button)().Where(Function(b) b.Visible).ToList()
+        Dim tasten As List(Of Button) = Alle(Of Button)(f).Where(Function(b) b.Visible).ToList()
         Dim knopf As Button = If(tasten.FirstOrDefault(Function(b) b.DialogResult = m_antwort), tasten.FirstOrDefault())
         If knopf IsNot Nothing Then knopf.PerformClick()
       ElseIf f.Visible AndAlso f.Modal AndAlso Not m_dialoge.Contains(f) Then
@@ -82,14 +79,6 @@ Public Class RallaVoTests
       End If
     Next
   End Sub
-
-  Private Shared Function Alle(ByVal c As Control) As IEnumerable(Of Control)
-    Return c.Controls.Cast(Of Control)().SelectMany(Function(k) {k}.Concat(Alle(k)))
-  End Function
-
-  Private Shared Function Ctl(ByVal c As Control, ByVal name As String) As Control
-    Return c.Controls.Find(name, True)(0)
-  End Function
 
   ' A dialog's OK once it is enabled (the restore and import dialogs work first), or else its closing.
   Private Shared Sub Bestaetige(ByVal d As Form)
@@ -174,11 +163,11 @@ Public Class RallaVoTests
   ' A new recipe of the first group with one step, saved under the given name; returns its file.
   Private Shared Function Gespeichert(ByVal f As frmMain, ByVal name As String) As String
     Klicke(f, "bi_neues_rezept")
-    Alle(Editor(f)).OfType(Of RadioButton)().First(Function(rb) rb.Text = "Prog.-Editor").PerformClick()
-    CType(Ctl(Editor(f), "bt_schritt_einfuegen"), Button).PerformClick()
-    Ctl(Editor(f), "tb_rezeptbezeichnung").Text = name
+    Alle(Of RadioButton)(Editor(f)).First(Function(rb) rb.Text = "Prog.-Editor").PerformClick()
+    CType(EditorHost.Ctl(Of Control)(Editor(f), "bt_schritt_einfuegen"), Button).PerformClick()
+    EditorHost.Ctl(Of Control)(Editor(f), "tb_rezeptbezeichnung").Text = name
     Klicke(f, "bi_rezept_speichern")
-    Return Ctl(Editor(f), "tb_rezept_dateiname").Text
+    Return EditorHost.Ctl(Of Control)(Editor(f), "tb_rezept_dateiname").Text
   End Function
 
   <Fact> Public Sub StartStopsAtTheMissingDongleAndCloses()
@@ -206,12 +195,12 @@ Public Class RallaVoTests
     Dim f As frmMain = Starte()
     Dim datei As String = Gespeichert(f, "RV")
     Klicke(f, "bi_rezept_speichern_unter")
-    Dim unter As String = Ctl(Editor(f), "tb_rezept_dateiname").Text
+    Dim unter As String = EditorHost.Ctl(Of Control)(Editor(f), "tb_rezept_dateiname").Text
     Assert.True(File.Exists(datei) AndAlso File.Exists(unter) AndAlso unter <> datei)
     Klicke(f, "bi_geraetezuordnung")
     Klicke(f, "bi_rezept_speichern")
     Klicke(f, "bi_rezept_kopieren")
-    Dim kopie As String = Ctl(Editor(f), "tb_rezept_dateiname").Text
+    Dim kopie As String = EditorHost.Ctl(Of Control)(Editor(f), "tb_rezept_dateiname").Text
     Assert.NotEqual(unter, kopie)
     Assert.True(File.Exists(kopie))
     Klicke(f, "bi_rezept_loeschen")
@@ -225,8 +214,8 @@ Public Class RallaVoTests
     Klicke(f, "bi_rezept_schliessen")
     m_dialog = Sub(d)
                  If TypeOf d Is DlgRezeptGruppenSuche Then
-                   Klicke(Ctl(d, "my_RecipeGroupSelection"), "bi_filter_aufheben")
-                   Dim grid As C1.Win.C1FlexGrid.C1FlexGrid = CType(Ctl(d, "my_flexGroupControl"), BralaRen.ProgramManager.CtrlRecipeGroupSelection.FlexGroupControl).Grid
+                   Klicke(EditorHost.Ctl(Of Control)(d, "my_RecipeGroupSelection"), "bi_filter_aufheben")
+                   Dim grid As C1.Win.C1FlexGrid.C1FlexGrid = CType(EditorHost.Ctl(Of Control)(d, "my_flexGroupControl"), BralaRen.ProgramManager.CtrlRecipeGroupSelection.FlexGroupControl).Grid
                    Dim zeile As C1.Win.C1FlexGrid.Row = grid.Rows.Cast(Of C1.Win.C1FlexGrid.Row)().First(Function(r) "RV".Equals(r(3)))
                    zeile.Selected = True
                    grid.Select(zeile.Index, 3)
@@ -234,7 +223,7 @@ Public Class RallaVoTests
                  Bestaetige(d)
                End Sub
     Klicke(f, "bi_rezept_laden")
-    Assert.Equal(datei, Ctl(Editor(f), "tb_rezept_dateiname").Text)
+    Assert.Equal(datei, EditorHost.Ctl(Of Control)(Editor(f), "tb_rezept_dateiname").Text)
     Klicke(f, "bi_rezept_download_senden")
     Klicke(f, "bi_rezept_upload_empfangen")
     Klicke(f, "bi_geräteprogrammliste")
@@ -274,7 +263,7 @@ Public Class RallaVoTests
     Dim export As AnwECSExport = Feld(Of AnwECSExport)(f, "m_DORDANOR_Export")
     Assert.Empty(export.Rezepte)
     m_dialog = Sub(d)
-                 Ctl(d, "tb_durchsuchen").Text = m_sBasis
+                 EditorHost.Ctl(Of Control)(d, "tb_durchsuchen").Text = m_sBasis
                  d.GetType().GetMethod("bt_importieren_starten_Click", NP).Invoke(d, {Nothing, Nothing})
                  Warte(Function() Feld(Of Boolean)(d, "m_ist_Rezepte_importieren_fertig"))
                  d.GetType().GetMethod("pag_result_FinishButtonClick", NP).Invoke(d, {Nothing, Nothing})
@@ -288,7 +277,7 @@ Public Class RallaVoTests
     Dim f As frmMain = Starte()
     Gespeichert(f, "RV")
     m_dialog = Sub(d)
-                 If d.Text = "Print" Then Alle(d).OfType(Of Button)().First(Function(b) b.Text = "OK").PerformClick() Else d.Close()
+                 If d.Text = "Print" Then Alle(Of Button)(d).First(Function(b) b.Text = "OK").PerformClick() Else d.Close()
                End Sub
     Klicke(f, "bi_drucken")
     Assert.True(Feld(Of HlpRezeptDrucken)(Editor(f), "pd_rezept").Seitenanzahl > 0)

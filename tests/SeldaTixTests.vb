@@ -1,10 +1,8 @@
-Imports System.IO
 Imports BralaRen.ProgramManager.CtrlRecipeEditor
 Imports BralaRen.ProgramManager.CtrlRecipeSelection
 Imports BralaRen.ProgramManager.ProgramManagerCommon
 Imports DevComponents.DotNetBar
 Imports SeldaTix
-Imports Xunit
 
 ' SeldaTix (008), the wizard that changes the operating program of unit 1 of the sample plant. The
 ' dongle stand-in refuses the licence on "Upload starten", so the upload test starts from the state

@@ -1,10 +1,7 @@
-Imports System.IO
-Imports System.Reflection
 Imports BralaRen.ProgramManager.ProgramManagerCommon
 Imports BralaRen.ProgramManager.CtrlRecipeEditor
 Imports BralaRen.ProgramManager.CtrlRecipeSelection
 Imports BralaRen.ProgramManager.CtrlRecipeGroupSelection
-Imports Xunit
 
 ' 004/005 recipe selection: group selection, search, sending to and receiving from the units (the
 ' transfer tool stand-in keeps their slots), delete, regroup, copy, back up and print, from the
@@ -25,10 +22,6 @@ Public Class SelectionTests
       End If
     Next
   End Sub
-
-  Private Shared Function Alle(ByVal c As Control) As IEnumerable(Of Control)
-    Return c.Controls.Cast(Of Control)().SelectMany(Function(k) {k}.Concat(Alle(k)))
-  End Function
 
   Private m_selektiert, m_ok As Integer
   Private ReadOnly m_status As New List(Of AnwDownload.DownloadStatus)
@@ -81,10 +74,6 @@ Public Class SelectionTests
     ziel.GetType().GetMethod(name & "_Click", BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).Invoke(ziel, {Nothing, EventArgs.Empty})
   End Sub
 
-  Private Shared Function Ctl(Of T As Control)(ByVal parent As Control, ByVal name As String) As T
-    Return DirectCast(parent.Controls.Find(name, True)(0), T)
-  End Function
-
   ' Works through the next dialog of type T that a job opens: each tick runs the current step until it
   ' reports True, then the next one.
   Private Shared Sub Bediene(Of T As Form)(ByVal ParamArray schritte() As Func(Of T, Boolean))
@@ -114,7 +103,7 @@ Public Class SelectionTests
   End Function
 
   Private Shared Function Gitter(ByVal uc As UCRecipeGroupSelection) As C1.Win.C1FlexGrid.C1FlexGrid
-    Return Ctl(Of FlexGroupControl)(uc, "my_flexGroupControl").Grid
+    Return EditorHost.Ctl(Of FlexGroupControl)(uc, "my_flexGroupControl").Grid
   End Function
 
   ' Marks the rows of the given recipes as selected, as a click with Ctrl does.
@@ -144,7 +133,7 @@ Public Class SelectionTests
   <Fact> Public Sub GroupSelectionFiltersGroupsAndHandsThePickedRecipeToTheHost()
     NeuesRezept("Ofengruppe 1", m_p & "A", "x") : NeuesRezept("Ofengruppe 1", m_p & "B", "") : NeuesRezept("Ofengruppe 2", m_p & "C", "") : NeuesRezept("Ofengruppe 2", "D", m_p)
     Dim uc As UCRecipeGroupSelection = ZeigeGruppensuche()
-    Dim fgc As FlexGroupControl = Ctl(Of FlexGroupControl)(uc, "my_flexGroupControl")
+    Dim fgc As FlexGroupControl = EditorHost.Ctl(Of FlexGroupControl)(uc, "my_flexGroupControl")
     Dim grid As C1.Win.C1FlexGrid.C1FlexGrid = fgc.Grid
     fgc.setFilterValueAndUpdate(3, m_p)
     Assert.Equal(3, grid.Rows.Count - grid.Rows.Fixed)
@@ -180,21 +169,21 @@ Public Class SelectionTests
     suche.setECSExport(m_export)
     Assert.True(suche.initCtrlParameter(Me, "ENG", True, False, "tester", New ECS2000.OPCConnectionKeeper.OPCConnect(), Nothing, 100))
     Klicke(suche, "bi_filter_aufheben")
-    Ctl(Of CheckBox)(suche, "cb_name").Checked = True
-    Ctl(Of TextBox)(suche, "tb_rezeptname").Text = m_p
+    EditorHost.Ctl(Of CheckBox)(suche, "cb_name").Checked = True
+    EditorHost.Ctl(Of TextBox)(suche, "tb_rezeptname").Text = m_p
     Return suche
   End Function
 
   <Fact> Public Sub SearchFindsRecipesByGroupNameAndRemark()
     NeuesRezept("Ofengruppe 1", m_p & "A", "gasnitriert") : NeuesRezept("Ofengruppe 1", m_p & "B", "") : NeuesRezept("Ofengruppe 2", m_p & "C", "Gas")
     Dim suche As CtrlRezepteSuchenLaden = ZeigeSuche()
-    Dim grid As RezeptverwaltungFlexGrid = Ctl(Of RezeptverwaltungFlexGrid)(suche, "fg_rezeptverwaltung")
+    Dim grid As RezeptverwaltungFlexGrid = EditorHost.Ctl(Of RezeptverwaltungFlexGrid)(suche, "fg_rezeptverwaltung")
     Assert.Equal("A,B,C", Namen(grid))
-    Ctl(Of CheckBox)(suche, "cb_bemerkung").Checked = True
-    Ctl(Of TextBox)(suche, "tb_bemerkung").Text = "gas"
+    EditorHost.Ctl(Of CheckBox)(suche, "cb_bemerkung").Checked = True
+    EditorHost.Ctl(Of TextBox)(suche, "tb_bemerkung").Text = "gas"
     Assert.Equal("A,C", Namen(grid))
-    Ctl(Of CheckBox)(suche, "cb_ofengruppen").Checked = True
-    Ctl(Of ComboBox)(suche, "cob_gruppen").SelectedIndex = 1
+    EditorHost.Ctl(Of CheckBox)(suche, "cb_ofengruppen").Checked = True
+    EditorHost.Ctl(Of ComboBox)(suche, "cob_gruppen").SelectedIndex = 1
     Assert.Equal("C", Namen(grid))
     Maus(grid, Zeile(grid, "C"), "OnMouseDown")
     Maus(grid, Zeile(grid, "C"), "OnDoubleClick")
@@ -205,15 +194,15 @@ Public Class SelectionTests
   <Fact> Public Sub SearchFiltersOnFurnaceOrGroupNeverBothAndOnDates()
     NeuesRezept("Ofengruppe 1", m_p & "A", "") : NeuesRezept("Ofengruppe 2", m_p & "C", "")
     Dim suche As CtrlRezepteSuchenLaden = ZeigeSuche()
-    Dim grid As RezeptverwaltungFlexGrid = Ctl(Of RezeptverwaltungFlexGrid)(suche, "fg_rezeptverwaltung")
-    Ctl(Of CheckBox)(suche, "cb_ofengruppen").Checked = True
-    Ctl(Of ComboBox)(suche, "cob_gruppen").SelectedIndex = 0
+    Dim grid As RezeptverwaltungFlexGrid = EditorHost.Ctl(Of RezeptverwaltungFlexGrid)(suche, "fg_rezeptverwaltung")
+    EditorHost.Ctl(Of CheckBox)(suche, "cb_ofengruppen").Checked = True
+    EditorHost.Ctl(Of ComboBox)(suche, "cob_gruppen").SelectedIndex = 0
     Assert.Equal("A", Namen(grid))
-    Ctl(Of CheckBox)(suche, "cb_oefen").Checked = True
-    Ctl(Of ComboBox)(suche, "cob_oefen").SelectedIndex = 1
-    Assert.False(Ctl(Of CheckBox)(suche, "cb_ofengruppen").Checked)
+    EditorHost.Ctl(Of CheckBox)(suche, "cb_oefen").Checked = True
+    EditorHost.Ctl(Of ComboBox)(suche, "cob_oefen").SelectedIndex = 1
+    Assert.False(EditorHost.Ctl(Of CheckBox)(suche, "cb_ofengruppen").Checked)
     Assert.Equal("C", Namen(grid))
-    Ctl(Of DevComponents.Editors.DateTimeAdv.DateTimeInput)(suche, "dtp_erstellt_bis").Value = Date.Now.AddDays(-1)
+    EditorHost.Ctl(Of DevComponents.Editors.DateTimeAdv.DateTimeInput)(suche, "dtp_erstellt_bis").Value = Date.Now.AddDays(-1)
     Assert.Equal("", Namen(grid))
   End Sub
 
@@ -222,7 +211,7 @@ Public Class SelectionTests
   Private Function Herunterladen(ByVal uc As UCRecipeGroupSelection) As String
     Dim ergebnis As String = Nothing
     Bediene(Of DlgRezeptDownload)(Function(dlg)
-                                    If Ctl(Of Control)(dlg, "pag_resultat").Visible Then Return True
+                                    If EditorHost.Ctl(Of Control)(dlg, "pag_resultat").Visible Then Return True
                                     EditorHost.Knoepfe(dlg).First(Function(b) b.Text = "Weiter").PerformClick()
                                     Return False
                                   End Function,
@@ -232,7 +221,7 @@ Public Class SelectionTests
                                   End Function,
                                   Function(dlg)
                                     If dlg.GetType().GetProperties(BindingFlags.Instance Or BindingFlags.NonPublic).Where(Function(t) t.PropertyType Is GetType(HlpTimer)).Any(Function(t) CType(t.GetValue(dlg), HlpTimer).Status = InfECSTimer.enStatus.running) Then Return False
-                                    ergebnis = String.Join(vbLf, Zeilen(Ctl(Of ImpFGResult)(dlg, "fg_result")))
+                                    ergebnis = String.Join(vbLf, Zeilen(EditorHost.Ctl(Of ImpFGResult)(dlg, "fg_result")))
                                     dlg.Close()
                                     Return True
                                   End Function)
@@ -308,8 +297,8 @@ Public Class SelectionTests
     Dim uc As UCRecipeGroupSelection = ZeigeGruppensuche()
     Dim liste As String = Nothing, ergebnis As String = Nothing
     Bediene(Of DlgRezeptUpload)(Function(dlg)
-                                  Dim lbo As ListBox = Ctl(Of ListBox)(dlg, "lbo_programmliste")
-                                  If Ctl(Of Control)(dlg, "pag_resultat").Visible Then Return True
+                                  Dim lbo As ListBox = EditorHost.Ctl(Of ListBox)(dlg, "lbo_programmliste")
+                                  If EditorHost.Ctl(Of Control)(dlg, "pag_resultat").Visible Then Return True
                                   If lbo.Visible And liste Is Nothing Then
                                     If lbo.Items.Count = 0 Then Return False
                                     liste = String.Join(vbLf, lbo.Items.Cast(Of Object)())
@@ -320,7 +309,7 @@ Public Class SelectionTests
                                   Return False
                                 End Function,
                                 Function(dlg)
-                                  ergebnis = String.Join(vbLf, Zeilen(Ctl(Of ImpFGResult)(dlg, "fg_result")))
+                                  ergebnis = String.Join(vbLf, Zeilen(EditorHost.Ctl(Of ImpFGResult)(dlg, "fg_result")))
                                   If Not ergebnis.Contains("erledigt") And Not ergebnis.Contains("nicht") Then Return False
                                   dlg.GetType().GetMethod("wiz_download_FinishButtonClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(dlg, {Nothing, Nothing})
                                   Return True
@@ -334,9 +323,9 @@ Public Class SelectionTests
   ' Chooses the second furnace group in the group dialog and confirms it.
   Private Shared Sub WaehleGruppe2()
     Bediene(Of DlgGeraetezuordnungMehrfach)(Function(dlg)
-                                              Dim lv As ListView = Ctl(Of ListView)(dlg, "lv_gruppen")
+                                              Dim lv As ListView = EditorHost.Ctl(Of ListView)(dlg, "lv_gruppen")
                                               lv.Items(0).Selected = False : lv.Items(1).Selected = True
-                                              Ctl(Of Button)(dlg, "OK_Button").PerformClick()
+                                              EditorHost.Ctl(Of Button)(dlg, "OK_Button").PerformClick()
                                               Return True
                                             End Function)
   End Sub
@@ -358,7 +347,7 @@ Public Class SelectionTests
     Dim datei As String = m_export.Rezepte.First(Function(r) r.Rezeptname = m_p & "A").Dateiname
     Bediene(Of Form)(Function(dlg)
                        If dlg.GetType().Name <> "DialogForm" Then Return False
-                       Alle(dlg).OfType(Of ComboBox)().First(Function(c) c.Text.EndsWith(".xml")).Text = Path.Combine(sicherung, "Sicherung.xml")
+                       Alle(Of ComboBox)(dlg).First(Function(c) c.Text.EndsWith(".xml")).Text = Path.Combine(sicherung, "Sicherung.xml")
                        EditorHost.Knoepfe(dlg).First(Function(b) b.Text.Replace("&", "") = "Save").PerformClick()
                        Return True
                      End Function)
@@ -368,7 +357,7 @@ Public Class SelectionTests
     Assert.Equal("", rezept("A"))
     Assert.False(File.Exists(datei))
     ' There is no printer here: the print dialog is cancelled after the overview's page is drawn.
-    Ctl(Of FlexGroupControl)(uc, "my_flexGroupControl").setFilterValueAndUpdate(3, m_p)
+    EditorHost.Ctl(Of FlexGroupControl)(uc, "my_flexGroupControl").setFilterValueAndUpdate(3, m_p)
     Dim druck As HlpUebersichtDrucken = CType(uc.GetType().GetProperty("pd_uebersicht", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(uc), HlpUebersichtDrucken)
     Dim liste As IList = Nothing, seite As Drawing.Printing.PrintPageEventArgs = Nothing
     Bediene(Of Form)(Function(dlg)

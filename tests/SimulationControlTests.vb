@@ -1,9 +1,6 @@
-Imports System.IO
-Imports System.Reflection
 Imports BralaRen.ProgramManager.ProgramManagerCommon
 Imports BralaRen.ProgramManager.CtrlRecipeEditor
 Imports BralaRen.ProgramManager.Diffusion
-Imports Xunit
 
 ' 003 recipe editor, the carburising jobs: offline simulation on the Diffusion tab and the comparison
 ' of section times, in the control on a host form (offline simulation mode, the built-in carburising furnace).

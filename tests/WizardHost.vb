@@ -1,11 +1,5 @@
-Imports System.Collections.ObjectModel
-Imports System.IO
-Imports System.IO.Compression
-Imports System.Reflection
 Imports BralaRen.ProgramManager.CtrlRecipeEditor
 Imports BralaRen.ProgramManager.ProgramManagerCommon
-Imports Microsoft.VisualBasic.ApplicationServices
-Imports Xunit
 
 ' What the tests of the two download wizards (001 LorviRex, 008 SeldaTix) share: their start with a
 ' unit on the command line, their own members, their message boxes, and a recipe of unit 1.
@@ -102,13 +96,7 @@ Friend Module WizardHost
       {"UDC", "<z:row No='1' Name='Charge' DataType='IEC_REAL' Format='129' LowRange='0' HighRange='100'/>"},
       {"VIN", "<z:row ProgNo='1' ProgName='" & name & "' Created='2024-03-01T08:00:00' Changed='2024-03-02T09:30:00'/>"},
       {"VSW", "<z:row SegNo='1' ProcstepNo='1' Time='3600' S1='930'/>"}, {"VDS", ""}, {"VLO", ""}, {"UDV", "<z:row No='1' Value='7.5'/>"}}
-    Using z As ZipArchive = ZipFile.Open(Path.Combine(ordner, name & ".REZ"), ZipArchiveMode.Create)
-      For Each t As KeyValuePair(Of String, String) In teile
-        Using w As New StreamWriter(z.CreateEntry(name & "." & t.Key).Open())
-          w.Write("<xml xmlns:rs='urn:schemas-microsoft-com:rowset' xmlns:z='#RowsetSchema'><rs:data>" & t.Value & "</rs:data></xml>")
-        End Using
-      Next
-    End Using
+    CommonTests.PackeRez(Path.Combine(ordner, name & ".REZ"), name, teile)
     Dim export As New AnwECSExport
     Dim ergebnisse As New List(Of HlpBooleanInfo)
     Dim anzahl As Integer, fertig As Boolean
