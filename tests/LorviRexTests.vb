@@ -19,10 +19,7 @@ Public Class LorviRexTests
   End Sub
 
   Private Shared Function Starte() As frmMain
-    SampleHost.Install()
-    WizardHost.Befehlszeile(GetType(frmMain), "-unitno=1", "-unitname=Ofen 1")
-    Dim f As New frmMain
-    f.Show()
+    Dim f As frmMain = WizardHost.Starte(Of frmMain)()
     Dim export As AnwECSExport = Teil(Of AnwECSExport)(f, "m_ECS_Export")
     Assert.Equal(AnwRezeptverwaltung.enFillRezeptverwaltung.OK, AnwRezeptverwaltung.leseAnlagenUndRezepteEin(export, False, True, Nothing, Nothing, Nothing))
     Dim katalog As XMLProcstepCatalog = Teil(Of XMLProcstepCatalog)(f, "m_sdt_procstep_catalog")

@@ -15,14 +15,6 @@ Public Class SeldaTixTests
     WizardHost.Beende()
   End Sub
 
-  Private Shared Function Starte() As frmMain
-    SampleHost.Install()
-    WizardHost.Befehlszeile(GetType(frmMain), "-unitno=1", "-unitname=Ofen 1")
-    Dim f As New frmMain
-    f.Show()
-    Return f
-  End Function
-
   Private Shared Function Status(ByVal f As frmMain) As AnwDownload.DownloadStatus
     Return Teil(Of AnwDownload.DownloadStatus)(f, "m_status")
   End Function
@@ -35,7 +27,7 @@ Public Class SeldaTixTests
     Dim mdb As String = Path.GetTempFileName()
     Assert.True(rezept.laden(datei) AndAlso rezept.exportiereRezeptInMDB(mdb, 20))
     File.Delete(datei)
-    Dim f As frmMain = Starte()
+    Dim f As frmMain = WizardHost.Starte(Of frmMain)()
     Try
       Process.Start(AnwECSRegistry.Pfad_ECS_RecipeDownloadCMDMitDateiname, "-N:""Ofen 1""-I:""1""-S:""0""-P:""" & mdb & """").WaitForExit()
       Dim export As AnwECSExport = Teil(Of AnwECSExport)(f, "m_DORDANOR_Export")
@@ -75,7 +67,7 @@ Public Class SeldaTixTests
   End Sub
 
   <Fact> Public Sub CancelCloses()
-    Dim f As frmMain = Starte()
+    Dim f As frmMain = WizardHost.Starte(Of frmMain)()
     Try
       Klicke(Teil(Of Wizard)(f, "wiz_betriebprogramm"), "Cancel")
       ' The operator is asked first (answered Yes), under Mono as well.
@@ -90,7 +82,7 @@ Public Class SeldaTixTests
   ' The plant operation asks the wizard to close through the host setting; the remote-close timer
   ' takes the request back and closes it without asking.
   <Fact> Public Sub RemoteCloseRequestEndsTheWizard()
-    Dim f As frmMain = Starte()
+    Dim f As frmMain = WizardHost.Starte(Of frmMain)()
     Try
       AnwECSRegistry.BetriebsprogrammAendernSchliessen = True
       Warte(Function() f.IsDisposed, 10)

@@ -13,11 +13,16 @@ Friend Module WizardHost
     s_timer.Clear()
   End Sub
 
-  ' The program's command line, as My.Application of its assembly hands it on.
-  Public Sub Befehlszeile(ByVal programm As Type, ByVal ParamArray args() As String)
-    Dim app As Object = programm.Assembly.GetType(programm.Namespace & ".My.MyProject").GetProperty("Application", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing)
-    GetType(ConsoleApplicationBase).GetProperty("InternalCommandLine", JEDE).SetValue(app, New ReadOnlyCollection(Of String)(args))
-  End Sub
+  ' The program's main form, shown after its command line (unit 1) is set as My.Application of its
+  ' assembly hands it on.
+  Public Function Starte(Of T As {Form, New})() As T
+    SampleHost.Install()
+    Dim app As Object = GetType(T).Assembly.GetType(GetType(T).Namespace & ".My.MyProject").GetProperty("Application", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing)
+    GetType(ConsoleApplicationBase).GetProperty("InternalCommandLine", JEDE).SetValue(app, New ReadOnlyCollection(Of String)({"-unitno=1", "-unitname=Ofen 1"}))
+    Dim f As New T
+    f.Show()
+    Return f
+  End Function
 
   ' A field, control or property of the form, whatever its access.
   Public Function Teil(Of T)(ByVal o As Object, ByVal name As String) As T
