@@ -712,8 +712,7 @@ Public Class AnwRezeptverwaltung
             ' The match is case-sensitive here, so "5.XML" does not count, while importiereRezepte
             ' matches any case.
             If dateiname.EndsWith(".xml") Then
-                Dim Nummerstr As String = dateiname.Remove(dateiname.LastIndexOf("."), dateiname.Length - dateiname.LastIndexOf("."))
-                Nummerstr = Nummerstr.Remove(0, Nummerstr.LastIndexOfAny("\/".ToCharArray()) + 1)
+                Dim Nummerstr As String = getDateinameOnlyFromPfad(dateiname)
                 Dim RezeptNummer As Integer = 0
                 If (Integer.TryParse(Nummerstr, RezeptNummer)) Then
                     If (RezeptNummer > aktuellGroessteRezeptNr) Then aktuellGroessteRezeptNr = RezeptNummer

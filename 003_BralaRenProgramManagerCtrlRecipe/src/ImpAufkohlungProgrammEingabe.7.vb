@@ -266,7 +266,6 @@ Partial Public Class ImpAufkohlungProgrammEingabe
         berechneSimulation(l_DiffSim, p_Werkstoff, p_Werkstueck, p_Prozess, fg_kopfdaten, fg_werkstueck, p_recipe, False, cb_legierungsfaktor_Checked, cb_carbidgrenze_Checked, fg_program)
         CType(fg_program.Cols(abschnitts_nr + Me.FixedColumns).Item(0), HlpProgrammabschnitt).AbschnittszeitSekunden = p_Prozess.ProzessSchrittBySegIndex(abschnitts_nr).DauerInMinuten * 60
         fg_program.Cols(abschnitts_nr + Me.FixedColumns)(getRowIndexFromSollwertNo(C_Csteuerung_Sollwert_no, p_recipe, fg_program)) = pvat_sollwert
-        p_Prozess.ProzessSchrittBySegIndex(abschnitts_nr).Ende = pvat_sollwert
         Call korrigiereGesamteSollwertUebernahmeInDisabledteAbschnitte(fg_program, p_recipe)
 
         Debug.WriteLine("**** diff[sec]: " & (Date.Now - startzeit).ToString & ", pivotPvAt: " & akt_end_csteuerung_result & _
