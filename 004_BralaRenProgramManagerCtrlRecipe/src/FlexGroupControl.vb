@@ -22,7 +22,6 @@ Public Class FlexGroupControl
     Private WithEvents m_filter_editor As New TextBox
 
     Private m_parent As CtrlRecipeSelection.InfRezepteSuchenEvents
-    Private m_ecs_sprachkuerzel As String
     Private m_group_message As String = ""
     Private m_show_group_area As Boolean = True
     ''' <summary>
@@ -42,7 +41,6 @@ Public Class FlexGroupControl
     Public Sub New(ByVal p_MainFrm As CtrlRecipeSelection.InfRezepteSuchenEvents, ByVal p_ecs_sprachkuerzel As String)
         MyBase.New()
         m_parent = p_MainFrm
-        m_ecs_sprachkuerzel = p_ecs_sprachkuerzel
 
         m_gruppenbereich.Dock = DockStyle.Top
         m_gruppenbereich.Height = 38
@@ -130,7 +128,7 @@ Public Class FlexGroupControl
     Public Property mustFilterStringBeExcacltyEqual() As Boolean
 
     Public Sub doTranslation(ByVal p_ecs_sprachkuerzel As String)
-        m_ecs_sprachkuerzel = p_ecs_sprachkuerzel
+        ' No texts of its own: the owner sets GroupMessage and the column headings.
     End Sub
 
     Public Sub setFilterValueAndUpdate(ByVal p_spalte As Integer, ByVal p_wert As String)
