@@ -754,11 +754,10 @@ Namespace C1.Win.C1FlexGrid
             End If
             If _ownEditor Then _editor.Text = If(value, DisplayText(r, c)).ToString()
             _editRow = r : _editCol = c
-            Dim xs() As Integer = Nothing, ws() As Integer = Nothing, ys() As Integer = Nothing, hs() As Integer = Nothing
-            ComputeLayout(xs, ws, ys, hs)
+            Dim rect As Rectangle = GetCellRect(r, c)
             _editor.Font = Look(r, c).Font
-            _editor.Bounds = New Rectangle(xs(c), ys(r), ws(c), hs(r))
-            _editor.Top = ys(r) + (hs(r) - _editor.Height) \ 2
+            _editor.Bounds = rect
+            _editor.Top = rect.Y + (rect.Height - _editor.Height) \ 2
             Controls.Add(_editor)
             _editor.BringToFront()
             _editor.Show()

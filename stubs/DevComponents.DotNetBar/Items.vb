@@ -233,41 +233,25 @@ Namespace DevComponents.DotNetBar
         End Sub
     End Class
 
-    ''' <summary>A ribbon tab: selecting it shows its Panel.</summary>
-    Public Class RibbonTabItem
-        Inherits ButtonItem
+    ''' <summary>A tab of a TabControl or RibbonControl, shown as a toggle button: while it is selected its
+    ''' control (a tab's AttachedControl, a ribbon tab's Panel) shows in front.</summary>
+    Public MustInherit Class TabItemBase
+        Inherits BaseItem
 
-        Private m_Checked As Boolean
-        Private m_Panel As RibbonPanel
+        Private m_Selected As Boolean
+        Protected m_Shown As Control
 
-        Public Property Checked As Boolean
+        Friend ReadOnly Property Selected As Boolean
             Get
-                Return m_Checked
+                Return m_Selected
             End Get
-            Set(ByVal value As Boolean)
-                If value AndAlso TypeOf Owner Is RibbonControl Then
-                    CType(Owner, RibbonControl).SelectedRibbonTabItem = Me
-                Else
-                    SetChecked(value)
-                End If
-            End Set
         End Property
 
-        Public Property Panel As RibbonPanel
-            Get
-                Return m_Panel
-            End Get
-            Set(ByVal value As RibbonPanel)
-                m_Panel = value
-                If m_Panel IsNot Nothing AndAlso m_Checked Then m_Panel.Visible = True
-            End Set
-        End Property
-
-        Friend Sub SetChecked(ByVal value As Boolean)
-            m_Checked = value
-            If m_Panel IsNot Nothing Then
-                m_Panel.Visible = value
-                If value Then m_Panel.BringToFront()
+        Friend Sub SetSelected(ByVal value As Boolean)
+            m_Selected = value
+            If m_Shown IsNot Nothing Then
+                m_Shown.Visible = value
+                If value Then m_Shown.BringToFront()
             End If
             UpdateViews()
         End Sub
@@ -278,8 +262,36 @@ Namespace DevComponents.DotNetBar
 
         Protected Overrides Sub UpdateView(ByVal view As ButtonBase)
             MyBase.UpdateView(view)
-            CType(view, RadioButton).Checked = m_Checked
+            CType(view, RadioButton).Checked = m_Selected
         End Sub
+    End Class
+
+    ''' <summary>A ribbon tab: selecting it shows its Panel.</summary>
+    Public Class RibbonTabItem
+        Inherits TabItemBase
+
+        Public Property Checked As Boolean
+            Get
+                Return Selected
+            End Get
+            Set(ByVal value As Boolean)
+                If value AndAlso TypeOf Owner Is RibbonControl Then
+                    CType(Owner, RibbonControl).SelectedRibbonTabItem = Me
+                Else
+                    SetSelected(value)
+                End If
+            End Set
+        End Property
+
+        Public Property Panel As RibbonPanel
+            Get
+                Return CType(m_Shown, RibbonPanel)
+            End Get
+            Set(ByVal value As RibbonPanel)
+                m_Shown = value
+                If m_Shown IsNot Nothing AndAlso Selected Then m_Shown.Visible = True
+            End Set
+        End Property
 
         Protected Friend Overrides Sub OnUserClick(ByVal view As Control)
             Checked = True

@@ -47,9 +47,9 @@ Namespace DevComponents.DotNetBar
             Set(ByVal value As RibbonTabItem)
                 m_SelectedTab = value
                 For Each item As BaseItem In Items
-                    If TypeOf item Is RibbonTabItem AndAlso item IsNot value Then CType(item, RibbonTabItem).SetChecked(False)
+                    If TypeOf item Is RibbonTabItem AndAlso item IsNot value Then CType(item, RibbonTabItem).SetSelected(False)
                 Next
-                If value IsNot Nothing Then value.SetChecked(True)
+                If value IsNot Nothing Then value.SetSelected(True)
             End Set
         End Property
 

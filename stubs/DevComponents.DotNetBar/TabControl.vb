@@ -76,10 +76,7 @@ Namespace DevComponents.DotNetBar
     End Class
 
     Public Class TabItem
-        Inherits BaseItem
-
-        Private m_AttachedControl As Control
-        Private m_Selected As Boolean
+        Inherits TabItemBase
 
         Public Sub New(ByVal container As IContainer)
             container.Add(Me)
@@ -87,31 +84,13 @@ Namespace DevComponents.DotNetBar
 
         Public Property AttachedControl As Control
             Get
-                Return m_AttachedControl
+                Return m_Shown
             End Get
             Set(ByVal value As Control)
-                m_AttachedControl = value
+                m_Shown = value
                 If TypeOf Owner Is TabControl Then CType(Owner, TabControl).UpdateTabs()
             End Set
         End Property
-
-        Friend Sub SetSelected(ByVal value As Boolean)
-            m_Selected = value
-            If m_AttachedControl IsNot Nothing Then
-                m_AttachedControl.Visible = value
-                If value Then m_AttachedControl.BringToFront()
-            End If
-            UpdateViews()
-        End Sub
-
-        Protected Overrides Function NewView() As ButtonBase
-            Return New RadioButton With {.AutoCheck = False, .Appearance = Appearance.Button}
-        End Function
-
-        Protected Overrides Sub UpdateView(ByVal view As ButtonBase)
-            MyBase.UpdateView(view)
-            CType(view, RadioButton).Checked = m_Selected
-        End Sub
 
         Protected Friend Overrides Sub OnUserClick(ByVal view As Control)
             If TypeOf Owner Is TabControl Then CType(Owner, TabControl).SelectedTab = Me
