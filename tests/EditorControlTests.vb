@@ -80,13 +80,6 @@ Public Class EditorControlTests
     Finally
       host.Close()
     End Try
-    Dim offline As EditorHost = Aufkohlrezept(New List(Of String))
-    Try
-      Assert.True(EditorHost.Ctl(Of ProgrammFlexGrid)(offline.Editor, "fg_programm").IstAufkohlungsprogramm)
-      Assert.Equal(" Temperatur ", Zelle(offline, 5, 1))
-    Finally
-      offline.Close()
-    End Try
   End Sub
 
   <Fact> Public Sub CarburisingProgramIsEditedThroughTheStepDialogs()
@@ -95,6 +88,9 @@ Public Class EditorControlTests
     Try
       Assert.Equal({"DlgNeuesRezept", "DlgWerkstoffe", "DlgVfsSollwertUnd", "DlgVfsSpurUnd", "DlgTMSVerfahrensschrittAuswahl", "DlgVfsGradientenOderTemperatur", "DlgVfsSpurOder", "DlgVfsSollwert", _
                     "DlgTMSVerfahrensschrittAuswahl", "DlgVfsSpurOder", "DlgVfsSollwert", "DlgVfsSpurOder", "DlgVfsAbschnittszeit"}, dialoge.ToArray())
+      ' The new recipe of the offline simulation mode starts the carburising grid.
+      Assert.True(EditorHost.Ctl(Of ProgrammFlexGrid)(host.Editor, "fg_programm").IstAufkohlungsprogramm)
+      Assert.Equal(" Temperatur ", Zelle(host, 5, 1))
       Assert.Equal({"Init", "Heizen - Aufkohlen", "Aufkohlen"}, {Zelle(host, 2, 2), Zelle(host, 2, 3), Zelle(host, 2, 4)})
       Assert.Equal("930", Zelle(host, 5, 3))
       Assert.Equal("02:00:00", Zelle(host, 3, 4))
@@ -187,8 +183,8 @@ Public Class EditorControlTests
       ' An ECS 2000 recipe brings a data field and user data; both are edited and saved with it, a
       ' user data value beyond its range held at the limit.
       name = name.Replace("Editor", "Import")
-      Dim rez As String = CStr(WizardHost.Rufe(New EditorTransferTests(), "SchreibeRez", name, "<z:row SegNo='1' ProcstepNo='1' Time='3600' S1='930' S2='0'/>" & _
-        "<z:row SegNo='2' ProcstepNo='2' Time='7200' S1='930' S2='1.15'/><z:row SegNo='3' ProcstepNo='2' Time='600' S1='930' S2='1.15'/>"))
+      Dim rez As String = New EditorTransferTests().SchreibeRez(name, "<z:row SegNo='1' ProcstepNo='1' Time='3600' S1='930' S2='0'/>" & _
+        "<z:row SegNo='2' ProcstepNo='2' Time='7200' S1='930' S2='1.15'/><z:row SegNo='3' ProcstepNo='2' Time='600' S1='930' S2='1.15'/>")
       Assert.True(AnwRezeptverwaltung.importiereECS2000Rezepte(IO.Path.GetDirectoryName(rez), False, 0, New List(Of HlpBooleanInfo), "ENG", host.Export, False, Nothing))
       datei = host.Export.Rezepte.Single(Function(r) r.Rezeptname = name).Dateiname
       Assert.True(host.Editor.rezept_laden(datei) And host.Editor.rezept_anzeigen(datei))

@@ -46,14 +46,7 @@ Public Class EditorHost
   Private Sub m_wache_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles m_wache.Tick
     For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
       If f.Visible AndAlso f IsNot Me Then m_gesehen.Add(f)
-      If f.Visible AndAlso (TypeOf f Is MyMsgBox OrElse f.GetType().Name = "MessageBoxForm") Then
-        Dim feld As Reflection.FieldInfo = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
-        Dim lb() As Control = f.Controls.Find("lb_text", True)
-        Meldungen.Add(f.Text & ": " & If(feld IsNot Nothing, CStr(feld.GetValue(f)), If(lb.Length > 0, lb(0).Text, "")))
-        Dim liste As List(Of Button) = Knoepfe(f)
-        Dim knopf As Button = If(liste.FirstOrDefault(Function(b) b.DialogResult = MeldungsAntwort OrElse b.Text = MeldungsAntwort.ToString), liste.First())
-        knopf.PerformClick()
-      ElseIf f.Visible AndAlso f IsNot Me AndAlso DialogAntwort IsNot Nothing AndAlso m_beantwortet.Add(f) Then
+      If Not Beantworte(f, MeldungsAntwort, Meldungen) AndAlso f.Visible AndAlso f IsNot Me AndAlso DialogAntwort IsNot Nothing AndAlso m_beantwortet.Add(f) Then
         ' Answered outside this tick, so that the boxes the answer opens are answered too.
         BeginInvoke(New Action(Sub() DialogAntwort(f)))
       End If
@@ -78,6 +71,19 @@ Public Class EditorHost
       If TypeOf k Is Button AndAlso k.Visible Then liste.Add(DirectCast(k, Button)) Else liste.AddRange(Knoepfe(k))
     Next
     Return liste
+  End Function
+
+  ' A message box that f shows: its caption and text are noted in texte, and it is answered with
+  ' antwort, or with its first button where it has no such button.
+  Friend Shared Function Beantworte(ByVal f As Form, ByVal antwort As DialogResult, ByVal texte As List(Of String)) As Boolean
+    If Not f.Visible OrElse Not (TypeOf f Is MyMsgBox OrElse f.GetType().Name = "MessageBoxForm") Then Return False
+    Dim feld As Reflection.FieldInfo = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+    Dim lb() As Control = f.Controls.Find("lb_text", True)
+    texte.Add(f.Text & ": " & If(feld IsNot Nothing, CStr(feld.GetValue(f)), If(lb.Length > 0, lb(0).Text, "")))
+    Dim liste As List(Of Button) = Knoepfe(f)
+    Dim knopf As Button = If(liste.FirstOrDefault(Function(b) b.DialogResult = antwort OrElse b.Text = antwort.ToString), liste.FirstOrDefault())
+    If knopf IsNot Nothing Then knopf.PerformClick()
+    Return True
   End Function
 
   ' A control of the editor (or of a dialog) by its designer name.

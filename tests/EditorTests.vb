@@ -20,7 +20,7 @@ Public Class EditorTests
   End Sub
 
   Public Sub Dispose() Implements IDisposable.Dispose
-    m_antwort.Dispose()
+    WizardHost.Beende()
     AnwECSRegistry.PfadRezeptverwaltung = m_sAltRezepte
     AnwECSRegistry.PfadDiffSiumulation = m_sAltSimulation
     Directory.Delete(m_sBasis, True)
@@ -199,26 +199,13 @@ Public Class EditorTests
     Assert.False(XMLMaterial.stelleWerkstoffDBWiederher(kopie, m_sRezepte))
   End Sub
 
-  Private ReadOnly m_antwort As New Timer With {.Interval = 200}
-
-  ' Answers the next message box with the given button.
-  Private Sub Antworte(ByVal antwort As DialogResult)
-    Dim timer As Timer = m_antwort
-    AddHandler timer.Tick, Sub()
-                             For Each f As Form In Application.OpenForms
-                               If f.Modal Then timer.Stop() : f.DialogResult = antwort
-                             Next
-                           End Sub
-    timer.Start()
-  End Sub
-
   <Fact> Public Sub RecipeNumberMustBeUniqueInItsGroup()
     Dim export As AnwECSExport = LeseEin()
     Dim datei As String = Gespeichert(export, "Einsatz")
     Dim ergebnis As AnwECSExport.enRezeptEindeutigkeit
     Dim dateiname As String = "", id As Guid = Guid.NewGuid()
     Assert.True(AnwRezeptverwaltung.sollRezeptWennNichtEindeutigUeberschriebenWerden(export, "ENG", 1, "Anders", "Ofengruppe 2", id, dateiname, True, ergebnis))
-    Antworte(DialogResult.No)
+    WizardHost.Meldungen(DialogResult.No)
     Assert.False(AnwRezeptverwaltung.sollRezeptWennNichtEindeutigUeberschriebenWerden(export, "ENG", 1, "Anders", "Ofengruppe 1", id, dateiname, True, ergebnis))
     Assert.Equal(AnwECSExport.enRezeptEindeutigkeit.Nr_ist_vorhanden, ergebnis)
     Assert.Equal(datei, dateiname)

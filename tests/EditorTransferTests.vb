@@ -14,7 +14,7 @@ Public Class EditorTransferTests
 
   ' An ECS 2000 recipe with the configuration of unit 1 of the sample plant, in the documented
   ' form (a zip of ADO-XML record sets); sVSW holds its segments.
-  Private Function SchreibeRez(ByVal sName As String, ByVal sVSW As String) As String
+  Friend Function SchreibeRez(ByVal sName As String, ByVal sVSW As String) As String
     Dim teile As New Dictionary(Of String, String) From {
       {"CIN", "<z:row UnitNo='1' UnitLabel='Ofen 1' GroupName='Ofengruppe 1'/>"}, {"CMA", "<z:row MaxSegments='20' MaxPrograms='99'/>"},
       {"CSW", "<z:row No='1' Name='Temperatur' Format='128' LowRange='0' HighRange='1200'/><z:row No='2' Name='C-Pegel' Format='130' LowRange='0' HighRange='2'/>"},

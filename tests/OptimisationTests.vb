@@ -41,7 +41,7 @@ Public Class OptimisationTests
   End Function
 
   Private Shared Function Abschnitt(ByVal host As EditorHost, ByVal no As Integer) As HlpProgrammabschnitt
-    Return DirectCast(SimulationControlTests.Feld(Of ProgrammFlexGrid)(host, "fg_programm").Cols(no + 1)(0), HlpProgrammabschnitt)
+    Return DirectCast(WizardHost.Teil(Of ProgrammFlexGrid)(host.Editor, "fg_programm").Cols(no + 1)(0), HlpProgrammabschnitt)
   End Function
 
   ' % of case depth is set value 4.
@@ -79,7 +79,7 @@ Public Class OptimisationTests
     Using host As EditorHost = Optimiert(SP_HAERTEVERLAUF, "OK_Button", ergebnis)
       Dim pvat_optimiert As Double = PvAT(host, 3)
       Assert.Equal(CDbl(ergebnis(1)), pvat_optimiert)
-      Dim diff As SEDiffusion = SimulationControlTests.Feld(Of SEDiffusion)(host, "m_Diff")
+      Dim diff As SEDiffusion = WizardHost.Teil(Of SEDiffusion)(host.Editor, "m_Diff")
       For i As Integer = 1 To 3
         SimulationControlTests.Klicke(host, "bt_abschnitt_vor")
       Next
@@ -90,7 +90,7 @@ Public Class OptimisationTests
   End Sub
 
   <Fact> Public Sub Ecs2000RecipesAreImportedThroughTheWizard()
-    Dim rez As String = CStr(WizardHost.Rufe(New EditorTransferTests(), "SchreibeRez", "Assistent", "<z:row SegNo='1' ProcstepNo='1' Time='3600' S1='930' S2='0'/>"))
+    Dim rez As String = New EditorTransferTests().SchreibeRez("Assistent", "<z:row SegNo='1' ProcstepNo='1' Time='3600' S1='930' S2='0'/>")
     Dim export As New AnwECSExport
     Using d As New DlgECSRezeptImport(AnwECSRegistry.Sprachkuerzel, export, Nothing)
       d.Show()

@@ -58,14 +58,7 @@ Public Class RallaVoTests
   Private Sub m_wache_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles m_wache.Tick
     For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
       If f.Modal AndAlso Not m_formen.Contains(f) Then m_formen.Insert(0, f)
-      If f.Visible AndAlso (TypeOf f Is MyMsgBox OrElse f.GetType().Name = "MessageBoxForm") Then
-        Dim feld As FieldInfo = f.GetType().GetField("msgbox_text", NP)
-        Dim lb() As Control = f.Controls.Find("lb_text", True)
-        m_meldungen.Add(f.Text & ": " & If(feld IsNot Nothing, CStr(feld.GetValue(f)), If(lb.Length > 0, lb(0).Text, "")))
-        Dim tasten As List(Of Button) = Alle(Of Button)(f).Where(Function(b) b.Visible).ToList()
-        Dim knopf As Button = If(tasten.FirstOrDefault(Function(b) b.DialogResult = m_antwort), tasten.FirstOrDefault())
-        If knopf IsNot Nothing Then knopf.PerformClick()
-      ElseIf f.Visible AndAlso f.Modal AndAlso Not m_dialoge.Contains(f) Then
+      If Not EditorHost.Beantworte(f, m_antwort, m_meldungen) AndAlso f.Visible AndAlso f.Modal AndAlso Not m_dialoge.Contains(f) Then
         m_dialoge.Add(f)
         ' Answered outside this tick, so that the boxes the answer opens are answered too.
         f.BeginInvoke(New Action(Sub()
@@ -84,17 +77,9 @@ Public Class RallaVoTests
   Private Shared Sub Bestaetige(ByVal d As Form)
     Dim ok() As Control = d.Controls.Find("OK_Button", True)
     If ok.Length = 0 Then d.Close() : Return
-    Warte(Function() ok(0).Enabled)
+    Warte(Function() ok(0).Enabled, 30)
     CType(ok(0), Button).PerformClick()
     If d.Visible Then d.Close()
-  End Sub
-
-  ' Lets the dialogs work until the condition holds (30 s at most).
-  Private Shared Sub Warte(ByVal bedingung As Func(Of Boolean))
-    Dim ende As Date = Now.AddSeconds(30)
-    Do Until bedingung() OrElse Now > ende
-      Application.DoEvents()
-    Loop
   End Sub
 
   ' Mono's file and folder dialogs: the path goes into the dialog's own name box or folder, then OK.
@@ -113,16 +98,6 @@ Public Class RallaVoTests
     Return m_dialoge.Select(Function(d) d.GetType().Name).ToArray()
   End Function
 
-  Private Shared Function Feld(Of T)(ByVal f As Object, ByVal name As String) As T
-    Dim p As PropertyInfo = f.GetType().GetProperty(name, NP)
-    If p IsNot Nothing Then Return DirectCast(p.GetValue(f), T)
-    Return DirectCast(f.GetType().GetField(name, NP).GetValue(f), T)
-  End Function
-
-  Private Shared Function Rufe(ByVal f As frmMain, ByVal name As String, ByVal ParamArray args() As Object) As Object
-    Return GetType(frmMain).GetMethod(name, NP).Invoke(f, args)
-  End Function
-
   ' A setting of 002's own My.Settings.
   Private Shared Function Einstellung(ByVal name As String) As Object
     Dim t As Type = GetType(frmMain).Assembly.GetType("RallaVo.My.MySettings")
@@ -131,7 +106,7 @@ Public Class RallaVoTests
 
   ' A user's click on a ribbon or quick bar item.
   Private Shared Sub Klicke(ByVal f As Object, ByVal name As String)
-    GetType(BaseItem).GetMethod("OnUserClick", NP).Invoke(Feld(Of BaseItem)(f, name), {Nothing})
+    GetType(BaseItem).GetMethod("OnUserClick", NP).Invoke(Teil(Of BaseItem)(f, name), {Nothing})
   End Sub
 
   ' frmMain as the program builds it: Load's steps after the licence check, then shown, which runs
@@ -143,10 +118,10 @@ Public Class RallaVoTests
     m_formen.Add(f)
     RemoveHandler f.Load, CType([Delegate].CreateDelegate(GetType(EventHandler), f, GetType(frmMain).GetMethod("frmMain_Load", NP)), EventHandler)
     Assert.True(AnwInstallation.installiereAnwendungUndSimulation())
-    initFrmMain.initSprachen(Feld(Of ButtonItem)(f, "bi_sprachen"), f)
+    initFrmMain.initSprachen(Teil(Of ButtonItem)(f, "bi_sprachen"), f)
     f.AktuellerModus = frmMain.enModusStatus.Modus_Normale_Rezeptverwaltung
-    Dim editor As CtrlRecipeEditor = Feld(Of CtrlRecipeEditor)(f, "my_rezept_editor")
-    Dim export As AnwECSExport = Feld(Of AnwECSExport)(f, "m_DORDANOR_Export")
+    Dim editor As CtrlRecipeEditor = Teil(Of CtrlRecipeEditor)(f, "my_rezept_editor")
+    Dim export As AnwECSExport = Teil(Of AnwECSExport)(f, "m_DORDANOR_Export")
     editor.initControl(AnwECSRegistry.Sprachkuerzel, export, f, False)
     Assert.Equal(AnwRezeptverwaltung.enFillRezeptverwaltung.OK, AnwRezeptverwaltung.leseAnlagenUndRezepteEin(export, False, True, editor, Nothing, Nothing))
     GetType(frmMain).GetField("m_OPCConnectionKeeper", NP).SetValue(f, New ECS2000.OPCConnectionKeeper.OPCConnect)
@@ -157,14 +132,14 @@ Public Class RallaVoTests
   End Function
 
   Private Shared Function Editor(ByVal f As frmMain) As CtrlRecipeEditor
-    Return Feld(Of CtrlRecipeEditor)(f, "my_rezept_editor")
+    Return Teil(Of CtrlRecipeEditor)(f, "my_rezept_editor")
   End Function
 
   ' A new recipe of the first group with one step, saved under the given name; returns its file.
   Private Shared Function Gespeichert(ByVal f As frmMain, ByVal name As String) As String
     Klicke(f, "bi_neues_rezept")
     Alle(Of RadioButton)(Editor(f)).First(Function(rb) rb.Text = "Prog.-Editor").PerformClick()
-    CType(EditorHost.Ctl(Of Control)(Editor(f), "bt_schritt_einfuegen"), Button).PerformClick()
+    EditorHost.Ctl(Of Button)(Editor(f), "bt_schritt_einfuegen").PerformClick()
     EditorHost.Ctl(Of Control)(Editor(f), "tb_rezeptbezeichnung").Text = name
     Klicke(f, "bi_rezept_speichern")
     Return EditorHost.Ctl(Of Control)(Editor(f), "tb_rezept_dateiname").Text
@@ -260,13 +235,13 @@ Public Class RallaVoTests
     Klicke(f, "bi_arbeitsverzeichnis_aendern")
     Assert.Equal(neu, AnwECSRegistry.PfadRezeptverwaltung)
     Assert.True(File.Exists(Path.Combine(neu, XMLMaterial.StandardDateiname)))
-    Dim export As AnwECSExport = Feld(Of AnwECSExport)(f, "m_DORDANOR_Export")
+    Dim export As AnwECSExport = Teil(Of AnwECSExport)(f, "m_DORDANOR_Export")
     Assert.Empty(export.Rezepte)
     m_dialog = Sub(d)
                  EditorHost.Ctl(Of Control)(d, "tb_durchsuchen").Text = m_sBasis
-                 d.GetType().GetMethod("bt_importieren_starten_Click", NP).Invoke(d, {Nothing, Nothing})
-                 Warte(Function() Feld(Of Boolean)(d, "m_ist_Rezepte_importieren_fertig"))
-                 d.GetType().GetMethod("pag_result_FinishButtonClick", NP).Invoke(d, {Nothing, Nothing})
+                 Rufe(d, "bt_importieren_starten_Click", Nothing, Nothing)
+                 Warte(Function() Teil(Of Boolean)(d, "m_ist_Rezepte_importieren_fertig"), 30)
+                 Rufe(d, "pag_result_FinishButtonClick", Nothing, Nothing)
                End Sub
     Klicke(f, "bi_ecs2000_rezepte_importieren")
     Assert.Equal("DlgECSRezeptImport", Dialoge().Last())
@@ -280,7 +255,7 @@ Public Class RallaVoTests
                  If d.Text = "Print" Then Alle(Of Button)(d).First(Function(b) b.Text = "OK").PerformClick() Else d.Close()
                End Sub
     Klicke(f, "bi_drucken")
-    Assert.True(Feld(Of HlpRezeptDrucken)(Editor(f), "pd_rezept").Seitenanzahl > 0)
+    Assert.True(Teil(Of HlpRezeptDrucken)(Editor(f), "pd_rezept").Seitenanzahl > 0)
     Klicke(f, "bi_seitenvorschau_drucken")
     Assert.Equal({"DialogForm", "PrintPreviewDialog"}, Dialoge().Skip(2))
   End Sub
@@ -302,22 +277,22 @@ Public Class RallaVoTests
   <Fact> Public Sub LogoutLocksTheRibbonAndLoginOpensIt()
     Dim f As frmMain = Starte()
     Klicke(f, "bi_user_logout")
-    Assert.False(Feld(Of RibbonPanel)(f, "RibbonPanel1").Enabled)
-    Assert.True(Feld(Of ButtonItem)(f, "bi_user_login").Visible)
+    Assert.False(Teil(Of RibbonPanel)(f, "RibbonPanel1").Enabled)
+    Assert.True(Teil(Of ButtonItem)(f, "bi_user_login").Visible)
     Klicke(f, "bi_user_login")
-    Assert.True(Feld(Of RibbonPanel)(f, "RibbonPanel1").Enabled)
+    Assert.True(Teil(Of RibbonPanel)(f, "RibbonPanel1").Enabled)
   End Sub
 
   <Fact> Public Sub ColourSchemeIsSetAndStored()
     Dim f As frmMain = Starte()
     Klicke(f, "bi_farbschema_silber")
-    Assert.Equal(Rendering.eOffice2007ColorScheme.Silver, Feld(Of RibbonControl)(f, "rib_ctrl").Office2007ColorTable)
+    Assert.Equal(Rendering.eOffice2007ColorScheme.Silver, Teil(Of RibbonControl)(f, "rib_ctrl").Office2007ColorTable)
     Assert.Equal(CByte(Rendering.eOffice2007ColorScheme.Silver), Einstellung("Farbschema"))
   End Sub
 
   <Fact> Public Sub LanguageIsSwitched()
     Dim f As frmMain = Starte()
-    Dim sprachen As ItemCollection(Of BaseItem) = Feld(Of ButtonItem)(f, "bi_sprachen").SubItems
+    Dim sprachen As ItemCollection(Of BaseItem) = Teil(Of ButtonItem)(f, "bi_sprachen").SubItems
     Dim alt As BaseItem = sprachen.First(Function(i) CType(i.Tag, XMLLanguages.ICSprache).ECSKuerzel = AnwECSRegistry.Sprachkuerzel)
     Dim onUserClick As MethodInfo = GetType(BaseItem).GetMethod("OnUserClick", NP)
     onUserClick.Invoke(sprachen.First(Function(i) i IsNot alt), {Nothing})
@@ -345,7 +320,7 @@ Public Class RallaVoTests
       File.WriteAllText(dokument, "#!/bin/sh" & vbLf & "echo ""$0"" >""$0.log""" & vbLf)
       Process.Start("chmod", "+x """ & dokument & """").WaitForExit()
       Klicke(f, "bi_hilfe_sub")
-      Warte(Function() File.Exists(geoeffnet) AndAlso New FileInfo(geoeffnet).Length > 0)
+      Warte(Function() File.Exists(geoeffnet) AndAlso New FileInfo(geoeffnet).Length > 0, 30)
     Finally
       config.StrValue("system.path.help", "") = alt
       config.Clear()

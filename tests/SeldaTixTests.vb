@@ -43,11 +43,7 @@ Public Class SeldaTixTests
       Klicke(wiz, "Weiter")
       Dim fg As ProgrammFlexGrid = Alle(Of ProgrammFlexGrid)(f).Single()
       fg.Focus()
-      fg.Select(5, 2)
-      Rufe(fg, "OnKeyPress", New KeyPressEventArgs("9"c))
-      Dim zelle As TextBox = Alle(Of TextBox)(fg).Single()
-      zelle.Text = "950"
-      Rufe(zelle, "OnKeyDown", New KeyEventArgs(Keys.Enter))
+      EditorControlTests.Tippe(fg, 5, 2, "950")
       Klicke(wiz, "Weiter")
       Assert.Throws(Of Xunit.Sdk.TrueException)(Sub() Klicke(wiz, "Weiter"))
       Teil(Of ButtonX)(f, "bt_freigabe").PerformClick()

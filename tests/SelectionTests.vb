@@ -16,10 +16,7 @@ Public Class SelectionTests
 
   Private Sub m_wache_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles m_wache.Tick
     For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
-      If f.Visible AndAlso f.GetType().Name = "MessageBoxForm" Then
-        Dim tasten As List(Of Button) = EditorHost.Knoepfe(f)
-        Call If(tasten.FirstOrDefault(Function(b) b.Text = "Yes"), tasten.First()).PerformClick()
-      End If
+      EditorHost.Beantworte(f, DialogResult.Yes, New List(Of String))
     Next
   End Sub
 
@@ -71,7 +68,7 @@ Public Class SelectionTests
   End Function
 
   Private Shared Sub Klicke(ByVal ziel As Object, ByVal name As String)
-    ziel.GetType().GetMethod(name & "_Click", BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).Invoke(ziel, {Nothing, EventArgs.Empty})
+    Rufe(ziel, name & "_Click", Nothing, EventArgs.Empty)
   End Sub
 
   ' Works through the next dialog of type T that a job opens: each tick runs the current step until it
@@ -92,12 +89,18 @@ Public Class SelectionTests
     Return grid.Rows.Cast(Of C1.Win.C1FlexGrid.Row)().Select(Function(r) String.Join("|", Enumerable.Range(0, grid.Cols.Count).Select(Function(c) If(r(c), "").ToString()))).ToList()
   End Function
 
-  Private Function ZeigeGruppensuche() As UCRecipeGroupSelection
+  ' A control of type T on a form of its own, shown; the form is closed at the test's end.
+  Private Function AufFormular(Of T As {Control, New})() As T
     Dim f As New Form With {.Width = 1200, .Height = 700}
-    Dim uc As New UCRecipeGroupSelection With {.Dock = DockStyle.Fill}
+    Dim c As New T With {.Dock = DockStyle.Fill}
     m_formen.Add(f)
-    f.Controls.Add(uc)
+    f.Controls.Add(c)
     f.Show()
+    Return c
+  End Function
+
+  Private Function ZeigeGruppensuche() As UCRecipeGroupSelection
+    Dim uc As UCRecipeGroupSelection = AufFormular(Of UCRecipeGroupSelection)()
     Assert.True(uc.initCtrlOpt(m_export, Me, "ENG", False, "tester", New ECS2000.OPCConnectionKeeper.OPCConnect(), Nothing, 100))
     Return uc
   End Function
@@ -118,8 +121,8 @@ Public Class SelectionTests
   ' Moves the mouse onto a recipe's row in the grid, then presses the left button or double-clicks there.
   Private Shared Sub Maus(ByVal grid As C1.Win.C1FlexGrid.C1FlexGrid, ByVal zeile As Integer, ByVal methode As String)
     Dim zelle As Rectangle = grid.GetCellRect(zeile, 3)
-    GetType(Control).GetMethod("OnMouseMove", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(grid, {New MouseEventArgs(MouseButtons.None, 0, zelle.X + 2, zelle.Y + 2, 0)})
-    GetType(Control).GetMethod(methode, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(grid, {If(methode = "OnDoubleClick", CObj(EventArgs.Empty), New MouseEventArgs(MouseButtons.Left, 1, zelle.X + 2, zelle.Y + 2, 0))})
+    Rufe(grid, "OnMouseMove", New MouseEventArgs(MouseButtons.None, 0, zelle.X + 2, zelle.Y + 2, 0))
+    Rufe(grid, methode, If(methode = "OnDoubleClick", EventArgs.Empty, New MouseEventArgs(MouseButtons.Left, 1, zelle.X + 2, zelle.Y + 2, 0)))
   End Sub
 
   Private Function Zeile(ByVal grid As C1.Win.C1FlexGrid.C1FlexGrid, ByVal name As String) As Integer
@@ -161,11 +164,7 @@ Public Class SelectionTests
   End Sub
 
   Private Function ZeigeSuche() As CtrlRezepteSuchenLaden
-    Dim f As New Form With {.Width = 1200, .Height = 700}
-    Dim suche As New CtrlRezepteSuchenLaden With {.Dock = DockStyle.Fill}
-    m_formen.Add(f)
-    f.Controls.Add(suche)
-    f.Show()
+    Dim suche As CtrlRezepteSuchenLaden = AufFormular(Of CtrlRezepteSuchenLaden)()
     suche.setECSExport(m_export)
     Assert.True(suche.initCtrlParameter(Me, "ENG", True, False, "tester", New ECS2000.OPCConnectionKeeper.OPCConnect(), Nothing, 100))
     Klicke(suche, "bi_filter_aufheben")
@@ -311,7 +310,7 @@ Public Class SelectionTests
                                 Function(dlg)
                                   ergebnis = String.Join(vbLf, Zeilen(EditorHost.Ctl(Of ImpFGResult)(dlg, "fg_result")))
                                   If Not ergebnis.Contains("erledigt") And Not ergebnis.Contains("nicht") Then Return False
-                                  dlg.GetType().GetMethod("wiz_download_FinishButtonClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(dlg, {Nothing, Nothing})
+                                  Rufe(dlg, "wiz_download_FinishButtonClick", Nothing, Nothing)
                                   Return True
                                 End Function)
     Klicke(uc, "bi_geraete_programmliste")
@@ -358,11 +357,11 @@ Public Class SelectionTests
     Assert.False(File.Exists(datei))
     ' There is no printer here: the print dialog is cancelled after the overview's page is drawn.
     EditorHost.Ctl(Of FlexGroupControl)(uc, "my_flexGroupControl").setFilterValueAndUpdate(3, m_p)
-    Dim druck As HlpUebersichtDrucken = CType(uc.GetType().GetProperty("pd_uebersicht", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(uc), HlpUebersichtDrucken)
+    Dim druck As HlpUebersichtDrucken = Teil(Of HlpUebersichtDrucken)(uc, "pd_uebersicht")
     Dim liste As IList = Nothing, seite As Drawing.Printing.PrintPageEventArgs = Nothing
     Bediene(Of Form)(Function(dlg)
                        If dlg.GetType().Name <> "DialogForm" Then Return False
-                       liste = CType(GetType(HlpUebersichtDrucken).GetField("_rezept_liste", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(druck), IList)
+                       liste = Teil(Of IList)(druck, "_rezept_liste")
                        seite = New Drawing.Printing.PrintPageEventArgs(Graphics.FromImage(New Bitmap(1200, 850)), Rectangle.Empty, New Rectangle(0, 0, 1200, 850), Nothing)
                        druck.DoPrintPage(seite)
                        EditorHost.Knoepfe(dlg).First(Function(b) b.Text = "Cancel").PerformClick()

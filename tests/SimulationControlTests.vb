@@ -41,24 +41,8 @@ Public Class SimulationControlTests
     Return rezept
   End Function
 
-  Friend Shared Function Feld(Of TFeld)(ByVal host As EditorHost, ByVal name As String) As TFeld
-    Dim p As PropertyInfo = host.Editor.GetType().GetProperty(name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public)
-    If p IsNot Nothing Then Return DirectCast(p.GetValue(host.Editor), TFeld)
-    Return DirectCast(host.Editor.GetType().GetField(name, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(host.Editor), TFeld)
-  End Function
-
   Friend Shared Sub Klicke(ByVal host As EditorHost, ByVal knopf As String)
-    host.Editor.GetType().GetMethod(knopf & "_Click", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(host.Editor, {Nothing, EventArgs.Empty})
-  End Sub
-
-  ' Pumps messages until the simulation timer has stopped.
-  Friend Shared Sub WarteAufSimulation(ByVal host As EditorHost)
-    Dim timer As Timer = Feld(Of Timer)(host, "timer_diffsimulation")
-    Dim bis As Date = Date.Now.AddSeconds(60)
-    Do
-      Application.DoEvents()
-      Threading.Thread.Sleep(20)
-    Loop While timer.Enabled And Date.Now < bis
+    Rufe(host.Editor, knopf & "_Click", Nothing, EventArgs.Empty)
   End Sub
 
   ' Shows the recipe in the control; the comparison of section times that loading may raise is
@@ -67,7 +51,7 @@ Public Class SimulationControlTests
     Dim host As New EditorHost(True)
     Dim gezeigt As HlpRecipeSegmentComparison = Nothing
     host.DialogAntwort = Sub(d)
-                           gezeigt = DirectCast(d.GetType().GetField("_segment_comparer", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(d), HlpRecipeSegmentComparison)
+                           gezeigt = Teil(Of HlpRecipeSegmentComparison)(d, "_segment_comparer")
                            EditorHost.Klicke(d, antwort)
                          End Sub
     Assert.True(host.Editor.rezept_laden(pfad))
@@ -79,7 +63,7 @@ Public Class SimulationControlTests
 
   ' The section time of the grid column of segment no (1-based), in minutes.
   Private Shared Function Abschnittsminuten(ByVal host As EditorHost, ByVal no As Integer) As Long
-    Return DirectCast(Feld(Of ProgrammFlexGrid)(host, "fg_programm").Cols(no + 1)(0), HlpProgrammabschnitt).AbschnittszeitSekunden \ 60
+    Return DirectCast(Teil(Of ProgrammFlexGrid)(host.Editor, "fg_programm").Cols(no + 1)(0), HlpProgrammabschnitt).AbschnittszeitSekunden \ 60
   End Function
 
   ' Carburising ends at 80 % of the case depth: its time comes from the simulation, not the 180 minutes stored.
@@ -94,23 +78,21 @@ Public Class SimulationControlTests
     Using host As EditorHost = Zeige(Programm("sim_lauf.xml"))
       ' Loading took the carburising time from its own run of the simulation.
       Dim geladen As Long = Abschnittsminuten(host, 3)
-      Dim diff As SEDiffusion = Feld(Of SEDiffusion)(host, "m_Diff")
-      Dim timer As Timer = Feld(Of Timer)(host, "timer_diffsimulation")
+      Dim diff As SEDiffusion = Teil(Of SEDiffusion)(host.Editor, "m_Diff")
+      Dim timer As Timer = Teil(Of Timer)(host.Editor, "timer_diffsimulation")
       Klicke(host, "bt_start")
-      Do
-        Application.DoEvents()
-      Loop Until diff.AktuelleSimulationsMinute > 0
+      Warte(Function() diff.AktuelleSimulationsMinute > 0)
       Klicke(host, "bt_pause")
       Assert.False(timer.Enabled)
       Klicke(host, "bt_start")
-      WarteAufSimulation(host)
+      Warte(Function() Not timer.Enabled)
       Assert.Equal(SEDiffusion.enSimulationsStatus.Fertig, diff.SimulationsStatus)
       Assert.InRange(diff.AktuellerATWert, 0.64, 0.8)
-      Assert.True(Feld(Of Steema.TeeChart.Styles.Series)(host, "s_temperatur").Count >= diff.AktuelleSimulationsMinute)
-      Dim haerte As Steema.TeeChart.Styles.Series = Feld(Of Steema.TeeChart.Styles.Series)(host, "s_haerteverlauf")
+      Assert.True(Teil(Of Steema.TeeChart.Styles.Series)(host.Editor, "s_temperatur").Count >= diff.AktuelleSimulationsMinute)
+      Dim haerte As Steema.TeeChart.Styles.Series = Teil(Of Steema.TeeChart.Styles.Series)(host.Editor, "s_haerteverlauf")
       Assert.Equal(201, haerte.Count)
       Assert.True(haerte.YValues.Value(0) > haerte.YValues.Value(200) + 200)
-      Dim aufkohlen As Long = Feld(Of SEProzess)(host, "m_Prozess").ProzessSchrittBySegIndex(2).DauerInMinuten
+      Dim aufkohlen As Long = Teil(Of SEProzess)(host.Editor, "m_Prozess").ProzessSchrittBySegIndex(2).DauerInMinuten
       Assert.InRange(aufkohlen, 30, 179)
       Assert.Equal(aufkohlen, Abschnittsminuten(host, 3))
       Assert.Equal(geladen, aufkohlen)
@@ -133,7 +115,7 @@ Public Class SimulationControlTests
       Assert.InRange(seg.SegmentTimePC, 30L * 60, 179L * 60)
       ' No: the stored times stay and are entered by hand from now on.
       Assert.Equal(180, Abschnittsminuten(host, 3))
-      Assert.True(DirectCast(Feld(Of ProgrammFlexGrid)(host, "fg_programm").Cols(4)(0), HlpProgrammabschnitt).AbschnittszeitDarfGeaendertWerden)
+      Assert.True(DirectCast(Teil(Of ProgrammFlexGrid)(host.Editor, "fg_programm").Cols(4)(0), HlpProgrammabschnitt).AbschnittszeitDarfGeaendertWerden)
     End Using
   End Sub
 

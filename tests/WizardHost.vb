@@ -67,11 +67,7 @@ Friend Module WizardHost
     s_timer.Add(timer)
     AddHandler timer.Tick, Sub()
                              For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                               If f.Visible AndAlso (TypeOf f Is MyMsgBox OrElse f.GetType().Name = "MessageBoxForm") Then
-                                 texte.Add(f.Text & ": " & String.Join(" ", Alle(Of Control)(f).Select(Function(c) c.Text)))
-                                 Dim knoepfe As List(Of Button) = Alle(Of Button)(f)
-                                 Call If(knoepfe.FirstOrDefault(Function(b) b.DialogResult = antwort), knoepfe.First()).PerformClick()
-                               End If
+                               EditorHost.Beantworte(f, antwort, texte)
                              Next
                            End Sub
     timer.Start()
