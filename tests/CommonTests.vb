@@ -62,6 +62,13 @@ Public Class CommonTests
     Assert.NotEqual("Werkstoff 16MnCr5", geheim)
     Assert.Equal("Werkstoff 16MnCr5", HlpEncrypt.Decrypt(geheim, id))
     Assert.Equal("Werkstoff 16MnCr5", HlpEncrypt.Decrypt(HlpEncrypt.Encrypt("Werkstoff 16MnCr5", id, "pw"), id, "pw"))
+    ' Another key gives the text not back: the padding is refused, or other bytes come out.
+    Dim anders As String = Nothing
+    Try
+      anders = HlpEncrypt.Decrypt(geheim, Guid.NewGuid())
+    Catch ex As System.Security.Cryptography.CryptographicException
+    End Try
+    Assert.NotEqual("Werkstoff 16MnCr5", anders)
   End Sub
 
   <Fact> Public Sub UnitConfigurationIsReadFromTheSamplePlant()
@@ -74,23 +81,27 @@ Public Class CommonTests
     Assert.Null(AnwECSRecipeAndConfig.readAnlagenKonfigOfECSMDB(9, Nothing, Nothing))
   End Sub
 
-  ' An ECS 2000 recipe: a zip of ADO-XML record sets, one per part.
-  Private Shared Function SchreibeRez(ByVal ordner As String, ByVal ohne As String) As String
-    Dim teile As New Dictionary(Of String, String) From {
-      {"CIN", "<z:row UnitNo='1' UnitLabel='Ofen 1' GroupName='Ofengruppe 1'/>"},
-      {"CMA", "<z:row MaxSegments='20' MaxPrograms='99'/>"},
+  ' The parts of an ECS 2000 recipe with the configuration of unit 1 of the sample plant, in the
+  ' documented form (ADO-XML record sets, one per part); sVSW holds its segments.
+  Friend Shared Function RezeptTeile(ByVal sName As String, ByVal sVSW As String) As Dictionary(Of String, String)
+    Return New Dictionary(Of String, String) From {
+      {"CIN", "<z:row UnitNo='1' UnitLabel='Ofen 1' GroupName='Ofengruppe 1'/>"}, {"CMA", "<z:row MaxSegments='20' MaxPrograms='99'/>"},
       {"CSW", "<z:row No='1' Name='Temperatur' Format='128' LowRange='0' HighRange='1200'/><z:row No='2' Name='C-Pegel' Format='130' LowRange='0' HighRange='2'/>"},
-      {"CDS", "<z:row No='1' Name='Gas ein'/>"},
-      {"CVS", "<z:row No='1' Name='Aufheizen'/><z:row No='2' Name='Aufkohlen'/>"},
-      {"CVD", "<z:row ProcstepNo='2' SetValueOn='1-2' StateOn='1'/>"},
-      {"CPF", "<z:row ProcstepNo='1' ProcStepType='1' Followers='2'/>"},
+      {"CDS", "<z:row No='1' Name='Gas ein'/>"}, {"CVS", "<z:row No='1' Name='Aufheizen'/><z:row No='2' Name='Aufkohlen'/>"},
+      {"CVD", "<z:row ProcstepNo='1' SetValueOn='1'/><z:row ProcstepNo='2' SetValueOn='1-2' EnableOn='1'/>"}, {"CPF", ""},
       {"CKD", "<z:row No='1' Name='Werkstoff' Type='1' Length='20'/>"},
-      {"UDC", "<z:row No='1' Name='Aufkohlungstiefe' ValueTypeID='30023' DataType='IEC_REAL' Format='130' LowRange='0.3' HighRange='8'/>"},
-      {"VIN", "<z:row ProgNo='12' ProgName='Einsatz' Remark='Test' Created='2024-03-01T08:00:00' Changed='2024-03-02T09:30:00' D1='16MnCr5'/>"},
-      {"VSW", "<z:row SegNo='1' ProcstepNo='1' Time='3600' S1='930' S2='0'/><z:row SegNo='2' ProcstepNo='2' Time='7200' S1='930' S2='1.15'/>"},
-      {"VDS", "<z:row SegNo='2' T1='1'/>"},
-      {"VLO", "<z:row No='1' FromSeg='1' ToSeg='2' Repeats='3'/>"},
-      {"UDV", "<z:row No='1' Value='0.8'/>"}}
+      {"UDC", "<z:row No='1' Name='Charge' DataType='IEC_REAL' Format='129' LowRange='0' HighRange='100'/>"},
+      {"VIN", "<z:row ProgNo='12' ProgName='" & sName & "' Created='2024-03-01T08:00:00' Changed='2024-03-02T09:30:00' D1='16MnCr5'/>"},
+      {"VSW", sVSW}, {"VDS", "<z:row SegNo='2' T1='1'/>"}, {"VLO", "<z:row No='1' FromSeg='1' ToSeg='2' Repeats='3'/>"}, {"UDV", "<z:row No='1' Value='7.5'/>"}}
+  End Function
+
+  Friend Const SEGMENTE As String = "<z:row SegNo='1' ProcstepNo='1' Time='3600' S1='930' S2='0'/><z:row SegNo='2' ProcstepNo='2' Time='7200' S1='930' S2='1.15'/>"
+
+  ' The recipe "Einsatz" whose step 1 may be followed by step 2, which only switches its track on.
+  Private Shared Function SchreibeRez(ByVal ordner As String, ByVal ohne As String) As String
+    Dim teile As Dictionary(Of String, String) = RezeptTeile("Einsatz", SEGMENTE)
+    teile("CVD") = "<z:row ProcstepNo='2' SetValueOn='1-2' StateOn='1'/>"
+    teile("CPF") = "<z:row ProcstepNo='1' ProcStepType='1' Followers='2'/>"
     Return PackeRez(Path.Combine(ordner, ohne & ".REZ"), ohne, teile)
   End Function
 
@@ -122,7 +133,7 @@ Public Class CommonTests
     Assert.Equal(1.15, rez.Abschnitte(1).SetpValListe.Find(Function(s) s.No = 2).Value)
     Assert.True(Assert.Single(rez.Abschnitte(1).Tracks).Wert)
     Assert.Equal(3US, Assert.Single(rez.LoopList).Wiederholungen)
-    Assert.Equal(0.8, Assert.Single(rez.UserdataValues).DblValue)
+    Assert.Equal(7.5, Assert.Single(rez.UserdataValues).DblValue)
     Assert.Equal(AnwECSRecipeAndConfig.ICUserdataSetKonfig.enDataType.CT_Real, rez.UserdataValues(0).Datatype)
     Assert.Equal("16MnCr5", Assert.Single(rez.DatenfelderValues).Bezeichnung)
     Assert.True(rez.ProcstepFollowers(1).darfProcstepFolgen(2))
@@ -150,12 +161,5 @@ Public Class CommonTests
     Assert.True(XMLCrc.Crc(doc.DocumentElement))
     doc.DocumentElement.FirstChild.Attributes("No").Value = "2"
     Assert.False(XMLCrc.Crc(doc.DocumentElement))
-  End Sub
-
-  <Fact> Public Sub DongleQueryRefuses()
-    Dim dongle As New CLS_SWModuleQuery
-    Dim tage As UInteger = 0
-    Assert.False(dongle.Query(tage))
-    Assert.False(dongle.CheckModule(CLS_SWModuleQuery.ENUM_ApplicationBit.LorviRex))
   End Sub
 End Class

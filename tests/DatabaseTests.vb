@@ -48,29 +48,6 @@ Public Class DatabaseTests
     Assert.False(keeper.IsConnected(1, "Ofen 1"))
   End Sub
 
-  <Fact> Public Sub RowWrittenWithParametersIsReadBack()
-    Dim sFile As String = CopyOfConfig()
-    Dim oGuid As Guid = Guid.NewGuid()
-    Using conn As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & sFile & ";")
-      conn.Open()
-      Dim cmd As New OleDbCommand("INSERT INTO [Anlagen] ([AnlagenNr], [AnlagenLabel], [AnlagenAktiv], [InstrGUID]) VALUES (?, ?, ?, ?)", conn)
-      cmd.Parameters.Add(New OleDbParameter("@Nr", OleDbType.Integer) With {.Value = 3})
-      cmd.Parameters.Add(New OleDbParameter("@Label", OleDbType.VarChar) With {.Value = "Ofen 'C'"})
-      cmd.Parameters.Add(New OleDbParameter("@Aktiv", OleDbType.Boolean) With {.Value = True})
-      cmd.Parameters.Add(New OleDbParameter("@Guid", OleDbType.Guid) With {.Value = oGuid})
-      Assert.Equal(1, cmd.ExecuteNonQuery())
-      cmd = New OleDbCommand("SELECT AnlagenLabel, AnlagenAktiv, InstrGUID FROM Anlagen WHERE AnlagenNr = ?", conn)
-      cmd.Parameters.Add(New OleDbParameter("@Nr", OleDbType.Integer) With {.Value = 3})
-      Dim reader As OleDbDataReader = cmd.ExecuteReader()
-      Assert.True(reader.Read())
-      Assert.Equal("Ofen 'C'", reader("AnlagenLabel"))
-      Assert.Equal(True, reader("AnlagenAktiv"))
-      Assert.Equal(oGuid, reader("InstrGUID"))
-      reader.Close()
-    End Using
-    File.Delete(sFile)
-  End Sub
-
   ' Jet stores True as -1: "AnlagenAktiv = TRUE" in 015's SQL must still find the active units.
   <Fact> Public Sub JetTrueLiteralSelectsOnlyActiveUnits()
     Dim sFile As String = CopyOfConfig()

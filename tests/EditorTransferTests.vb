@@ -12,32 +12,20 @@ Public Class EditorTransferTests
     Directory.CreateDirectory(m_sOrdner)
   End Sub
 
-  ' An ECS 2000 recipe with the configuration of unit 1 of the sample plant, in the documented
-  ' form (a zip of ADO-XML record sets); sVSW holds its segments.
+  ' An ECS 2000 recipe of unit 1 of the sample plant (CommonTests.RezeptTeile); sVSW holds its segments.
   Friend Function SchreibeRez(ByVal sName As String, ByVal sVSW As String) As String
-    Dim teile As New Dictionary(Of String, String) From {
-      {"CIN", "<z:row UnitNo='1' UnitLabel='Ofen 1' GroupName='Ofengruppe 1'/>"}, {"CMA", "<z:row MaxSegments='20' MaxPrograms='99'/>"},
-      {"CSW", "<z:row No='1' Name='Temperatur' Format='128' LowRange='0' HighRange='1200'/><z:row No='2' Name='C-Pegel' Format='130' LowRange='0' HighRange='2'/>"},
-      {"CDS", "<z:row No='1' Name='Gas ein'/>"}, {"CVS", "<z:row No='1' Name='Aufheizen'/><z:row No='2' Name='Aufkohlen'/>"},
-      {"CVD", "<z:row ProcstepNo='1' SetValueOn='1'/><z:row ProcstepNo='2' SetValueOn='1-2' EnableOn='1'/>"}, {"CPF", ""},
-      {"CKD", "<z:row No='1' Name='Werkstoff' Type='1' Length='20'/>"},
-      {"UDC", "<z:row No='1' Name='Charge' DataType='IEC_REAL' Format='129' LowRange='0' HighRange='100'/>"},
-      {"VIN", "<z:row ProgNo='12' ProgName='" & sName & "' Created='2024-03-01T08:00:00' Changed='2024-03-02T09:30:00' D1='16MnCr5'/>"},
-      {"VSW", sVSW}, {"VDS", "<z:row SegNo='2' T1='1'/>"}, {"VLO", "<z:row No='1' FromSeg='1' ToSeg='2' Repeats='3'/>"}, {"UDV", "<z:row No='1' Value='7.5'/>"}}
-    Return CommonTests.PackeRez(Path.Combine(m_sOrdner, sName & ".REZ"), sName, teile)
+    Return CommonTests.PackeRez(Path.Combine(m_sOrdner, sName & ".REZ"), sName, CommonTests.RezeptTeile(sName, sVSW))
   End Function
-
-  Private Const SEGMENTE As String = "<z:row SegNo='1' ProcstepNo='1' Time='3600' S1='930' S2='0'/><z:row SegNo='2' ProcstepNo='2' Time='7200' S1='930' S2='1.15'/>"
 
   Private Function Importiert(ByVal sName As String) As AnwRezept
     Dim rezept As New AnwRezept
-    Assert.Equal(AnwRezept.enE2000RezeptImport.OK, rezept.importiereECS2000REZRezeptFromUploadOrImport(SchreibeRez(sName, SEGMENTE), m_sOrdner, AnwECSExport.ohneReferenzofenID))
+    Assert.Equal(AnwRezept.enE2000RezeptImport.OK, rezept.importiereECS2000REZRezeptFromUploadOrImport(SchreibeRez(sName, CommonTests.SEGMENTE), m_sOrdner, AnwECSExport.ohneReferenzofenID))
     Return rezept
   End Function
 
   <Fact> Public Sub Ecs2000RecipesOfAFolderAreImportedAsNewRecipes()
     Dim sName As String = "Imp" & Guid.NewGuid().ToString("N").Substring(0, 8)
-    SchreibeRez(sName, SEGMENTE)
+    SchreibeRez(sName, CommonTests.SEGMENTE)
     Dim export As New AnwECSExport
     Dim ergebnisse As New List(Of HlpBooleanInfo)
     Dim anzahl As Integer, fertig As Boolean
@@ -114,7 +102,7 @@ Public Class EditorTransferTests
 
   ' Segment 3 (Aufheizen) changes the C level that this step keeps locked.
   <Fact> Public Sub ImportRefusesARecipeThatBreaksItsConfiguration()
-    Dim rez As String = SchreibeRez("Falsch", SEGMENTE & "<z:row SegNo='3' ProcstepNo='1' Time='600' S1='850' S2='0.8'/>")
+    Dim rez As String = SchreibeRez("Falsch", CommonTests.SEGMENTE & "<z:row SegNo='3' ProcstepNo='1' Time='600' S1='850' S2='0.8'/>")
     Assert.Equal(AnwRezept.enE2000RezeptImport.Rezept_ist_bezueglich_Konfig_ungueltig, New AnwRezept().importiereECS2000REZRezeptFromUploadOrImport(rez, m_sOrdner, AnwECSExport.ohneReferenzofenID))
   End Sub
 End Class

@@ -268,10 +268,18 @@ Public Class RallaVoTests
     Assert.Equal(CByte(2), Einstellung("aktuellerModus"))
   End Sub
 
+  ' The recipes are read again from the working folder: a file taken out is gone, put back it shows.
   <Fact> Public Sub DataAreReorganised()
     Dim f As frmMain = Starte()
+    Dim datei As String = Gespeichert(f, "RV"), weg As String = Path.Combine(m_sBasis, "weg.xml")
+    Dim export As AnwECSExport = Teil(Of AnwECSExport)(f, "m_DORDANOR_Export")
+    File.Move(datei, weg)
     Klicke(f, "bi_daten_reorganisieren")
-    Assert.Equal(1, m_meldungen.Count)
+    Assert.DoesNotContain(export.Rezepte, Function(r) r.Rezeptname = "RV")
+    File.Move(weg, datei)
+    Klicke(f, "bi_daten_reorganisieren")
+    Assert.Contains(export.Rezepte, Function(r) r.Rezeptname = "RV")
+    Assert.Equal(2, m_meldungen.Count)
   End Sub
 
   <Fact> Public Sub LogoutLocksTheRibbonAndLoginOpensIt()

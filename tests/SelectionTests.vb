@@ -355,7 +355,7 @@ Public Class SelectionTests
     Klicke(uc, "bi_rezept_loeschen")
     Assert.Equal("", rezept("A"))
     Assert.False(File.Exists(datei))
-    ' There is no printer here: the print dialog is cancelled after the overview's page is drawn.
+    ' The overview's page is drawn, then the print dialog is cancelled.
     EditorHost.Ctl(Of FlexGroupControl)(uc, "my_flexGroupControl").setFilterValueAndUpdate(3, m_p)
     Dim druck As HlpUebersichtDrucken = Teil(Of HlpUebersichtDrucken)(uc, "pd_uebersicht")
     Dim liste As IList = Nothing, seite As Drawing.Printing.PrintPageEventArgs = Nothing

@@ -90,13 +90,8 @@ Friend Module WizardHost
   Public Function NeuesRezept(ByVal name As String) As String
     Dim ordner As String = Path.Combine(Path.GetTempPath(), "wiz_" & Guid.NewGuid().ToString("N"))
     Directory.CreateDirectory(ordner)
-    Dim teile As New Dictionary(Of String, String) From {
-      {"CIN", "<z:row UnitNo='1' UnitLabel='Ofen 1' GroupName='Ofengruppe 1'/>"}, {"CMA", "<z:row MaxSegments='20' MaxPrograms='99'/>"},
-      {"CSW", "<z:row No='1' Name='Temperatur' Format='128' LowRange='0' HighRange='1200'/>"}, {"CDS", "<z:row No='1' Name='Gas ein'/>"},
-      {"CVS", "<z:row No='1' Name='Aufheizen'/>"}, {"CVD", "<z:row ProcstepNo='1' SetValueOn='1'/>"}, {"CPF", ""}, {"CKD", "<z:row No='1' Name='Werkstoff' Type='1' Length='20'/>"},
-      {"UDC", "<z:row No='1' Name='Charge' DataType='IEC_REAL' Format='129' LowRange='0' HighRange='100'/>"},
-      {"VIN", "<z:row ProgNo='1' ProgName='" & name & "' Created='2024-03-01T08:00:00' Changed='2024-03-02T09:30:00'/>"},
-      {"VSW", "<z:row SegNo='1' ProcstepNo='1' Time='3600' S1='930'/>"}, {"VDS", ""}, {"VLO", ""}, {"UDV", "<z:row No='1' Value='7.5'/>"}}
+    Dim teile As Dictionary(Of String, String) = CommonTests.RezeptTeile(name, "<z:row SegNo='1' ProcstepNo='1' Time='3600' S1='930'/>")
+    teile("VDS") = "" : teile("VLO") = ""
     CommonTests.PackeRez(Path.Combine(ordner, name & ".REZ"), name, teile)
     Dim export As New AnwECSExport
     Dim ergebnisse As New List(Of HlpBooleanInfo)

@@ -94,7 +94,7 @@ Public Class DlgWerkstoffe
     End Sub
 
     ''' <summary>
-    ''' The selected material, read fresh from the database, or Nothing when none is selected.
+    ''' The material of the selected list row, or Nothing when none is selected.
     ''' </summary>
     Public ReadOnly Property WerkstoffAuswahl() As XMLMaterial.ICWerkstoff
         Get
