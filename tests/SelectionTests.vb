@@ -152,7 +152,11 @@ Public Class SelectionTests
     Klicke(uc, "bi_alle_aufklappen")
     Klicke(uc, "bi_filter_aufheben")
     Assert.True(grid.Rows.Count - grid.Rows.Fixed - 2 > 3)
+    ' A new start reads the user settings again from user.config.
+    Dim einstellungen As Type = GetType(FlexGroupControl).Assembly.GetType("BralaRen.ProgramManager.CtrlRecipeGroupSelection.My.MySettings")
+    CType(einstellungen.GetProperty("Default").GetValue(Nothing), Configuration.ApplicationSettingsBase).Reload()
     uc.ladeAktuelleFilterRow()
+    Assert.Equal(m_p, grid.Rows(1)(3))
     Assert.Equal("A,B,C", Namen(grid))
     Maus(grid, Zeile(grid, "B"), "OnMouseDown")
     Maus(grid, Zeile(grid, "B"), "OnDoubleClick")

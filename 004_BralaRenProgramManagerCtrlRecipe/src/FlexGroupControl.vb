@@ -161,12 +161,13 @@ Public Class FlexGroupControl
     End Sub
 
     ''' <summary>
-    ''' Keeps the filter texts (one per column, tab-separated) and the sort for ladeAktuelleFilterRow.
+    ''' Keeps the filter texts (column=text, tab-separated: the settings lose leading tabs) and the sort for
+    ''' ladeAktuelleFilterRow.
     ''' </summary>
     Public Sub speichereAktuelleFilterRow()
         Dim werte As New List(Of String)
         For spalte As Integer = 0 To m_grid.Cols.Count - 1
-            werte.Add(zellText(FilterZeile, spalte))
+            werte.Add(spalte & "=" & zellText(FilterZeile, spalte))
         Next
         My.Settings.FilterRowValues = String.Join(vbTab, werte)
         My.Settings.SortColIndex = m_sortier_spalte
@@ -175,9 +176,9 @@ Public Class FlexGroupControl
     End Sub
 
     Public Sub ladeAktuelleFilterRow()
-        Dim werte() As String = My.Settings.FilterRowValues.Split(CChar(vbTab))
-        For spalte As Integer = 0 To Math.Min(werte.Length, m_grid.Cols.Count) - 1
-            m_grid.Rows(FilterZeile)(spalte) = If(werte(spalte) = "", Nothing, werte(spalte))
+        For Each wert As String In My.Settings.FilterRowValues.Split(CChar(vbTab))
+            Dim teile() As String = wert.Split({"="c}, 2)
+            If teile.Length = 2 AndAlso CInt(teile(0)) < m_grid.Cols.Count Then m_grid.Rows(FilterZeile)(CInt(teile(0))) = If(teile(1) = "", Nothing, teile(1))
         Next
         m_sortier_spalte = My.Settings.SortColIndex
         m_sortier_typ = My.Settings.SortColType
