@@ -268,6 +268,29 @@ Public Class RallaVoTests
     Assert.Equal(CByte(2), Einstellung("aktuellerModus"))
   End Sub
 
+  ' A new carburising recipe stays new while its head data are edited: a new part diameter, then
+  ' Save asks for number and name, and the file gets the time of its first save as Created.
+  <Fact> Public Sub NewCarburisingRecipeWithANewDiameterIsSavedAsNew()
+    Dim f As frmMain = Starte()
+    Klicke(f, "rb_modus_offlinediffusion")
+    Klicke(f, "bi_neues_rezept")
+    m_dialog = Sub(d)
+                 If TypeOf d Is DlgWerkstoffdurchmesser Then
+                   EditorHost.Ctl(Of TextBox)(d, "tb_nenndurchmesser").Text = "40"
+                   EditorHost.Klicke(d, "bt_werkstoffdurchmesser_berechnen")
+                 End If
+                 If TypeOf d Is DlgRezeptSpeichern Then EditorHost.Ctl(Of Control)(d, "tb_rezeptname").Text = "RV"
+                 Bestaetige(d)
+               End Sub
+    Alle(Of RadioButton)(Editor(f)).First(Function(rb) rb.Text = "Prog.-Kopf").PerformClick()
+    EditorHost.Klicke(Editor(f), "bt_werkstoffdurchmesser_berechnen")
+    Klicke(f, "bi_rezept_speichern")
+    Assert.Equal({"DlgNeuesRezept", "DlgWerkstoffdurchmesser", "DlgRezeptSpeichern"}, Dialoge())
+    Dim rezept As New AnwRezept
+    Assert.True(rezept.laden(EditorHost.Ctl(Of Control)(Editor(f), "tb_rezept_dateiname").Text))
+    Assert.Equal(Date.Today, rezept.RezeptErstellt.Date)
+  End Sub
+
   <Fact> Public Sub DataAreReorganised()
     Dim f As frmMain = Starte()
     Klicke(f, "bi_daten_reorganisieren")

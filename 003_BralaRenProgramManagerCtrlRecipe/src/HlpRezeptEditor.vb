@@ -140,6 +140,9 @@ Public Class HlpRezeptEditor
                 End If
 
                 If akt_status = enAnwStatus.RezeptEditiert Then
+                    ' Shown first: the editor's Load, run when it first shows, makes the diffusion
+                    ' calculation that the carburising grids are handed to below.
+                    .Visible = istEditorSichtbar(akt_status)
                     If istAufkohlungsrezept Then
                         ' The grids are reset from the recipe before
                         ' uebernehmeWerteAusGridFuerDiffBerechnung copies their values, so the
@@ -150,9 +153,6 @@ Public Class HlpRezeptEditor
                     End If
 
                     .tab_ctrl.SelectedTab = .ti_rezeptdaten
-                    ' istEditorSichtbar throws for unknown states. That exception is caught below
-                    ' and triggers the fallback to the initial state.
-                    .Visible = istEditorSichtbar(akt_status)
                     .Enabled = True
 
                     ' This clears number, name, file name, dates and remark, and resets the loops.
