@@ -109,25 +109,30 @@ Public Class RallaVoTests
     GetType(BaseItem).GetMethod("OnUserClick", NP).Invoke(Teil(Of BaseItem)(f, name), {Nothing})
   End Sub
 
-  ' frmMain as the program builds it: Load's steps after the licence check, then shown, which runs
-  ' Shown (the login) and, once the editor shows, the editor's own Load.
+  ' frmMain as the program builds it: shown, so that the editor's own Load runs first, then in the
+  ' form's Load the steps after the licence check, then Shown (the login).
   Private Function Starte() As frmMain
     ' A timer ticks in the loop of the thread that starts it: the test's, not always the constructor's.
     m_wache.Start()
     Dim f As New frmMain
     m_formen.Add(f)
     RemoveHandler f.Load, CType([Delegate].CreateDelegate(GetType(EventHandler), f, GetType(frmMain).GetMethod("frmMain_Load", NP)), EventHandler)
-    Assert.True(AnwInstallation.installiereAnwendungUndSimulation())
-    initFrmMain.initSprachen(Teil(Of ButtonItem)(f, "bi_sprachen"), f)
-    f.AktuellerModus = frmMain.enModusStatus.Modus_Normale_Rezeptverwaltung
-    Dim editor As CtrlRecipeEditor = Teil(Of CtrlRecipeEditor)(f, "my_rezept_editor")
-    Dim export As AnwECSExport = Teil(Of AnwECSExport)(f, "m_DORDANOR_Export")
-    editor.initControl(AnwECSRegistry.Sprachkuerzel, export, f, False)
-    Assert.Equal(AnwRezeptverwaltung.enFillRezeptverwaltung.OK, AnwRezeptverwaltung.leseAnlagenUndRezepteEin(export, False, True, editor, Nothing, Nothing))
-    GetType(frmMain).GetField("m_OPCConnectionKeeper", NP).SetValue(f, New ECS2000.OPCConnectionKeeper.OPCConnect)
-    f.aktualisiereStatus(AnwECSRegistry.enAnwStatus.waitingForInput, True, False, Nothing)
+    Dim fertig As Boolean
+    AddHandler f.Load, Sub()
+                         Assert.True(AnwInstallation.installiereAnwendungUndSimulation())
+                         initFrmMain.initSprachen(Teil(Of ButtonItem)(f, "bi_sprachen"), f)
+                         f.AktuellerModus = frmMain.enModusStatus.Modus_Normale_Rezeptverwaltung
+                         Dim editor As CtrlRecipeEditor = Teil(Of CtrlRecipeEditor)(f, "my_rezept_editor")
+                         Dim export As AnwECSExport = Teil(Of AnwECSExport)(f, "m_DORDANOR_Export")
+                         editor.initControl(AnwECSRegistry.Sprachkuerzel, export, f, False)
+                         Assert.Equal(AnwRezeptverwaltung.enFillRezeptverwaltung.OK, AnwRezeptverwaltung.leseAnlagenUndRezepteEin(export, False, True, editor, Nothing, Nothing))
+                         GetType(frmMain).GetField("m_OPCConnectionKeeper", NP).SetValue(f, New ECS2000.OPCConnectionKeeper.OPCConnect)
+                         f.aktualisiereStatus(AnwECSRegistry.enAnwStatus.waitingForInput, True, False, Nothing)
+                         fertig = True
+                       End Sub
     f.Show()
     Application.DoEvents()
+    Assert.True(fertig)
     Return f
   End Function
 
@@ -364,6 +369,9 @@ Public Class RallaVoTests
     Klicke(f, "bi_hotline")
     Klicke(f, "bi_info")
     Assert.Equal({"DlgHotline", "DlgInfo"}, Dialoge())
+    ' What the info and the titles read when RallaVo is the program started (My.Application.Info).
+    Dim info As New Microsoft.VisualBasic.ApplicationServices.AssemblyInfo(GetType(frmMain).Assembly)
+    Assert.Equal({"ELDETIX Elektronik GmbH", "Programm-Manager"}, {info.CompanyName, info.ProductName})
   End Sub
 
   <Fact> Public Sub ClosingAsksAndLogsOut()
