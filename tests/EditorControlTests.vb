@@ -201,6 +201,34 @@ Public Class EditorControlTests
     End Try
   End Sub
 
+  ' A loop typed into the loop fields is saved with the recipe and read back into them.
+  <Fact> Public Sub LoopIsSavedWithTheRecipeAndLoadedBack()
+    Dim host As New EditorHost()
+    host.DialogAntwort = Sub(f) EditorHost.Klicke(f, "OK_Button")
+    Try
+      host.Editor.rezept_neu()
+      host.Reiter("Prog.-Editor")
+      For i As Integer = 1 To 3
+        EditorHost.Klicke(host.Editor, "bt_schritt_einfuegen")
+      Next
+      Dim felder() As NumericTextbox = {"von", "bis", "wiederholungen"}.Select(Function(n) EditorHost.Ctl(Of NumericTextbox)(host.Editor, "tb_loops_" & n & "_1")).ToArray()
+      For i As Integer = 0 To 2
+        WizardHost.Rufe(felder(i), "OnKeyPress", New KeyPressEventArgs(CStr(i + 1)(0)))
+        felder(i).Text = CStr(i + 1)
+      Next
+      EditorHost.Ctl(Of Control)(host.Editor, "tb_rezeptbezeichnung").Text = "Schleife " & Guid.NewGuid().ToString("N").Substring(0, 8)
+      host.Editor.rezept_speichern(False)
+      Dim datei As String = EditorHost.Ctl(Of Control)(host.Editor, "tb_rezept_dateiname").Text
+      host.Editor.rezept_neu()
+      Assert.Equal({"0", "0", "0"}, felder.Select(Function(f) f.Text).ToArray())
+      Assert.True(host.Editor.rezept_laden(datei) And host.Editor.rezept_anzeigen(datei))
+      IO.File.Delete(datei)
+      Assert.Equal({"1", "2", "3"}, felder.Select(Function(f) f.Text).ToArray())
+    Finally
+      host.Close()
+    End Try
+  End Sub
+
   ' The step dialogs take no empty or out-of-range entry: the setpoint table keeps the value before
   ' for an empty cell and holds one beyond the range at its limit; the temperature goes back to its
   ' last value and a section time of zero becomes a minute; a setpoint in exponent form beyond its

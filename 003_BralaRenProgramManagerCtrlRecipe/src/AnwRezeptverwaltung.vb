@@ -502,6 +502,10 @@ Public Class AnwRezeptverwaltung
             For Each hlp As HlpIntInfo In p_datafield_values
                 p_recipe.addDatafieldValue(hlp.Index, hlp.Bezeichnung)
             Next
+            p_recipe.deleteAllLoops()
+            For Each lp As AnwRezept.ICRezept.ICLoop In loops_list
+                p_recipe.addLoop(lp.VonSegment, lp.BisSegment, lp.Wiederholungen)
+            Next
 
             ' This check runs before any file is written, so an invalid program leaves an existing
             ' file untouched.
