@@ -4,7 +4,7 @@ Imports BralaRen.ProgramManager.ProgramManagerCommon
 Imports DevComponents.DotNetBar
 Imports SeldaTix
 
-' SeldaTix (008), the wizard that changes the operating program of unit 1 of the sample plant. The
+' SeldaTix (008), the wizard that changes the operating program of a unit of the sample plant. The
 ' dongle stand-in refuses the licence on "Upload starten", so the upload test starts from the state
 ' a granted licence leaves: the rest of that handler, which starts the upload.
 Public Class SeldaTixTests
@@ -19,17 +19,16 @@ Public Class SeldaTixTests
     Return Teil(Of AnwDownload.DownloadStatus)(f, "m_status")
   End Function
 
-  ' The unit runs a recipe of its group as its operating program; it is uploaded into the editor,
-  ' a setpoint is changed there, and after the release it goes back to the unit and is compared.
-  <Fact> Public Sub OperatingProgramIsUploadedEditedReleasedSentAndCompared()
+  ' Starts the wizard on a unit whose operating program (slot 0) is the recipe datei, and starts
+  ' the upload of that program as "Upload starten" does behind its licence check.
+  Private Shared Function LadeHoch(ByVal datei As String, ByVal einheit As Integer) As frmMain
     Dim rezept As New AnwRezept
-    Dim datei As String = WizardHost.NeuesRezept("Sx" & Guid.NewGuid().ToString("N").Substring(0, 6))
     Dim mdb As String = Path.GetTempFileName()
     Assert.True(rezept.laden(datei) AndAlso rezept.exportiereRezeptInMDB(mdb, 20))
     File.Delete(datei)
-    Dim f As frmMain = WizardHost.Starte(Of frmMain)()
+    Dim f As frmMain = WizardHost.Starte(Of frmMain)(einheit)
     Try
-      Process.Start(AnwECSRegistry.Pfad_ECS_RecipeDownloadCMDMitDateiname, "-N:""Ofen 1""-I:""1""-S:""0""-P:""" & mdb & """").WaitForExit()
+      Process.Start(AnwECSRegistry.Pfad_ECS_RecipeDownloadCMDMitDateiname, "-N:""Ofen " & einheit & """-I:""" & einheit & """-S:""0""-P:""" & mdb & """-AllowRunningUnit").WaitForExit()
       Dim export As AnwECSExport = Teil(Of AnwECSExport)(f, "m_DORDANOR_Export")
       Assert.True(CBool(Rufe(f, "pruefeObAlleNotwendigenFilesExistierenUndBereiteSchliessenDerAnwendungVor")))
       Assert.Equal(AnwRezeptverwaltung.enFillRezeptverwaltung.OK, AnwRezeptverwaltung.leseAnlagenUndRezepteEin(export, False, False, Teil(Of CtrlRecipeEditor)(f, "my_editor"), Nothing, Nothing))
@@ -39,6 +38,18 @@ Public Class SeldaTixTests
       Assert.True(SeldaTix.HlpFrmMain.getECSAnlagenParameter(f))
       Rufe(f, "starteEmpfangen")
       Warte(Function() Status(f) = AnwDownload.DownloadStatus.uploadAktivLoescheSteuerwort1und2, 20)
+    Catch
+      f.Dispose()
+      Throw
+    End Try
+    Return f
+  End Function
+
+  ' The unit runs a recipe of its group as its operating program; it is uploaded into the editor,
+  ' a setpoint is changed there, and after the release it goes back to the unit and is compared.
+  <Fact> Public Sub OperatingProgramIsUploadedEditedReleasedSentAndCompared()
+    Dim f As frmMain = LadeHoch(WizardHost.NeuesRezept("Sx" & Guid.NewGuid().ToString("N").Substring(0, 6)), 1)
+    Try
       Dim wiz As Wizard = Teil(Of Wizard)(f, "wiz_betriebprogramm")
       Klicke(wiz, "Weiter")
       Dim fg As ProgrammFlexGrid = Alle(Of ProgrammFlexGrid)(f).Single()
@@ -57,6 +68,18 @@ Public Class SeldaTixTests
       Klicke(wiz, "Schliessen")
       Assert.True(f.IsDisposed)
       Assert.Equal(DialogResult.OK, f.DialogResult)
+    Finally
+      f.Dispose()
+    End Try
+  End Sub
+
+  ' Ofen 2 runs a program of its group through step 2 (Aufkohlen), a step that the process-step
+  ' catalog describes as a flow chart; the upload shows it in the editor.
+  <Fact> Public Sub RunningProgramOfOfen2ThroughStep2IsUploaded()
+    Dim f As frmMain = LadeHoch(WizardHost.NeuesRezept("Sy" & Guid.NewGuid().ToString("N").Substring(0, 6), 2, 2), 2)
+    Try
+      Assert.Empty(m_meldungen)
+      Assert.Equal("Aufkohlen", Alle(Of ProgrammFlexGrid)(f).Single().Rows(2)(2).ToString())
     Finally
       f.Dispose()
     End Try

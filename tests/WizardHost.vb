@@ -13,12 +13,12 @@ Friend Module WizardHost
     s_timer.Clear()
   End Sub
 
-  ' The program's main form, shown after its command line (unit 1) is set as My.Application of its
-  ' assembly hands it on.
-  Public Function Starte(Of T As {Form, New})() As T
+  ' The program's main form, shown after its command line (unit 1, or einheit) is set as
+  ' My.Application of its assembly hands it on.
+  Public Function Starte(Of T As {Form, New})(Optional ByVal einheit As Integer = 1) As T
     SampleHost.Install()
     Dim app As Object = GetType(T).Assembly.GetType(GetType(T).Namespace & ".My.MyProject").GetProperty("Application", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing)
-    GetType(ConsoleApplicationBase).GetProperty("InternalCommandLine", JEDE).SetValue(app, New ReadOnlyCollection(Of String)({"-unitno=1", "-unitname=Ofen 1"}))
+    GetType(ConsoleApplicationBase).GetProperty("InternalCommandLine", JEDE).SetValue(app, New ReadOnlyCollection(Of String)({"-unitno=" & einheit, "-unitname=Ofen " & einheit}))
     Dim f As New T
     f.Show()
     Return f
@@ -85,18 +85,19 @@ Friend Module WizardHost
     timer.Start()
   End Sub
 
-  ' A recipe of group "Ofengruppe 1" in the recipe store, imported from an ECS 2000 recipe (a zip
-  ' of ADO-XML record sets) as the program manager imports one; returns its file.
-  Public Function NeuesRezept(ByVal name As String) As String
+  ' A recipe of group "Ofengruppe 1" (or of unit einheit's group, its segment in process step
+  ' schritt) in the recipe store, imported from an ECS 2000 recipe (a zip of ADO-XML record sets)
+  ' as the program manager imports one; returns its file.
+  Public Function NeuesRezept(ByVal name As String, Optional ByVal einheit As Integer = 1, Optional ByVal schritt As Integer = 1) As String
     Dim ordner As String = Path.Combine(Path.GetTempPath(), "wiz_" & Guid.NewGuid().ToString("N"))
     Directory.CreateDirectory(ordner)
     Dim teile As New Dictionary(Of String, String) From {
-      {"CIN", "<z:row UnitNo='1' UnitLabel='Ofen 1' GroupName='Ofengruppe 1'/>"}, {"CMA", "<z:row MaxSegments='20' MaxPrograms='99'/>"},
+      {"CIN", "<z:row UnitNo='" & einheit & "' UnitLabel='Ofen " & einheit & "' GroupName='Ofengruppe " & einheit & "'/>"}, {"CMA", "<z:row MaxSegments='20' MaxPrograms='99'/>"},
       {"CSW", "<z:row No='1' Name='Temperatur' Format='128' LowRange='0' HighRange='1200'/>"}, {"CDS", "<z:row No='1' Name='Gas ein'/>"},
-      {"CVS", "<z:row No='1' Name='Aufheizen'/>"}, {"CVD", "<z:row ProcstepNo='1' SetValueOn='1'/>"}, {"CPF", ""}, {"CKD", "<z:row No='1' Name='Werkstoff' Type='1' Length='20'/>"},
+      {"CVS", "<z:row No='1' Name='Aufheizen'/><z:row No='2' Name='Aufkohlen'/>"}, {"CVD", "<z:row ProcstepNo='1' SetValueOn='1'/><z:row ProcstepNo='2' SetValueOn='1' EnableOn='1' StateOn='1'/>"}, {"CPF", ""}, {"CKD", "<z:row No='1' Name='Werkstoff' Type='1' Length='20'/>"},
       {"UDC", "<z:row No='1' Name='Charge' DataType='IEC_REAL' Format='129' LowRange='0' HighRange='100'/>"},
       {"VIN", "<z:row ProgNo='1' ProgName='" & name & "' Created='2024-03-01T08:00:00' Changed='2024-03-02T09:30:00'/>"},
-      {"VSW", "<z:row SegNo='1' ProcstepNo='1' Time='3600' S1='930'/>"}, {"VDS", ""}, {"VLO", ""}, {"UDV", "<z:row No='1' Value='7.5'/>"}}
+      {"VSW", "<z:row SegNo='1' ProcstepNo='" & schritt & "' Time='3600' S1='930'/>"}, {"VDS", If(schritt = 2, "<z:row SegNo='1' T1='1'/>", "")}, {"VLO", ""}, {"UDV", "<z:row No='1' Value='7.5'/>"}}
     CommonTests.PackeRez(Path.Combine(ordner, name & ".REZ"), name, teile)
     Dim export As New AnwECSExport
     Dim ergebnisse As New List(Of HlpBooleanInfo)

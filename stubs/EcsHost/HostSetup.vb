@@ -196,16 +196,17 @@ Namespace EcsHost
             End Using
         End Sub
 
-        ' The process-step catalog of the configurator: Ofengruppe 2 runs its step "Aufheizen" as a
-        ' flow chart: Start, a branch on the state of track 1 (off: Ende; on: the interlock of track 1),
-        ' Ende. Its checksum is built on read.
+        ' The process-step catalog of the configurator: Ofengruppe 2 runs its steps as flow charts,
+        ' "Aufheizen" as Start, a branch on the state of track 1 (off: Ende; on: the interlock of
+        ' track 1), Ende; "Aufkohlen" as Start, Ende. Its checksum is built on read.
         Public Shared Sub CreateProcstepCatalog(ByVal sFile As String)
             File.WriteAllText(sFile, "<ProcstepCatalog Crc="""" Version=""1.0""><Procsteps Created=""2020-01-01T00:00:00"" Modified=""2020-01-01T00:00:00"" " & _
                 "StateModified=""2020-01-01T00:00:00"" ID=""6f1c2b0e-2d4a-4c1e-9a51-0000000000a2"" Name=""Ofengruppe 2"" User=""ECS"" State=""1"" RecipeType=""0"" GroupName=""Ofengruppe 2"">" & _
                 "<Procstep No=""1"" Name=""Aufheizen""><Element No=""1"" Type=""16""><Pointer ExitNo=""2"" /></Element>" & _
                 "<Element No=""2"" Type=""17""><Track No=""1"" /><Pointer ExitNo=""4"" /><Pointer ExitNo=""3"" /></Element>" & _
                 "<Element No=""3"" Type=""13""><Track No=""1"" /><Pointer ExitNo=""4"" /></Element>" & _
-                "<Element No=""4"" Type=""15"" /></Procstep></Procsteps></ProcstepCatalog>")
+                "<Element No=""4"" Type=""15"" /></Procstep>" & _
+                "<Procstep No=""2"" Name=""Aufkohlen""><Element No=""1"" Type=""16""><Pointer ExitNo=""2"" /></Element><Element No=""2"" Type=""15"" /></Procstep></Procsteps></ProcstepCatalog>")
         End Sub
 
         ' Copies an assembly and the assemblies it references from its folder, as far as they are there.
