@@ -616,7 +616,7 @@ Public Class frmMain
     ''' Next is disabled every time this page is entered. Only bt_freigabe enables it, so the
     ''' operator confirms on each visit.
     ''' </summary>
-    Private Sub pag4_betriebsspeicher_warnung_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles pag4_betriebsspeicher_warnung.BeforePageDisplayed
+    Private Sub pag4_betriebsspeicher_warnung_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles pag4_betriebsspeicher_warnung.Enter
         Me.pag4_betriebsspeicher_warnung.NextButtonEnabled = eWizardButtonState.False
         Return
     End Sub

@@ -460,7 +460,7 @@ Public Class frmMain : Inherits DevComponents.DotNetBar.Office2007RibbonForm
         pag3_download_freigeben.NextButtonEnabled = eWizardButtonState.Auto
     End Sub
 
-    Private Sub pag3_download_freigeben_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pag3_download_freigeben.BeforePageDisplayed
+    Private Sub pag3_download_freigeben_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pag3_download_freigeben.Enter
         pag3_download_freigeben.NextButtonEnabled = eWizardButtonState.False
     End Sub
 

@@ -222,6 +222,7 @@ Namespace DevComponents.DotNetBar
             be.NewPage.OnBeforePageDisplayed(be)
             If be.Cancel OrElse Not WizardPages.Contains(be.NewPage) Then Return
             ShowPage(be.NewPage)
+            be.NewPage.RaiseEnter()
             be.NewPage.OnAfterPageDisplayed(New WizardPageChangeEventArgs(be.NewPage, old_page))
         End Sub
 
@@ -330,6 +331,11 @@ Namespace DevComponents.DotNetBar
 
         Private Sub RefreshWizard()
             If TypeOf Parent Is Wizard Then CType(Parent, Wizard).RefreshState()
+        End Sub
+
+        ''' <summary>The shown page takes the focus: its Enter runs.</summary>
+        Friend Sub RaiseEnter()
+            OnEnter(EventArgs.Empty)
         End Sub
 
         Friend Sub OnBeforePageDisplayed(ByVal e As WizardCancelPageChangeEventArgs)
