@@ -34,8 +34,7 @@ Partial Public Class AnwFertigungsschritt
     ''' Erzeugt ein neues Objekt
     ''' </summary>
     Public Sub New()
-        _standorte.Clear()
-        _teilrezepte.Clear()
+        resetToInit()
     End Sub
 
     ''' <summary>
@@ -53,8 +52,7 @@ Partial Public Class AnwFertigungsschritt
     Public Sub Clone(ByVal fs As AnwFertigungsschritt)
         ' resetToInit gives a fresh random ID, which the next line replaces with the source
         ' ID. It also clears both user names, which are not copied afterwards.
-        _standorte.Clear()
-        _teilrezepte.Clear()
+        resetToInit()
 
         _id = fs.ID
         _no = fs.Nr

@@ -78,8 +78,8 @@ Public Class DlgTMSVerfahrensschrittAuswahl
             For Each vfs As AnwVerfahrensschritt.VVerfahrensschritt In m_recipe.KonfigDeprecatedDontUseIt.TMSVerfahrensschritte
 
                 ' Nur die Startsegmente zulassen die du nutzen kannst
-                If m_ist_startsegment And Not m_recipe.KonfigDeprecatedDontUseIt.Proctep(vfs.ProcstepNo).Followers.ProcstepType = AnwECSRecipeAndConfig.ICProcstepFollower.enRecipeProcstepType.SEGMENT _
-                     Or Not m_ist_startsegment And Not m_recipe.KonfigDeprecatedDontUseIt.Proctep(vfs.ProcstepNo).Followers.ProcstepType = AnwECSRecipeAndConfig.ICProcstepFollower.enRecipeProcstepType.STARTSEGMENT Then
+                If m_ist_startsegment And Not m_recipe.KonfigDeprecatedDontUseIt.Proctep(vfs.ProcstepNo).Followers.ProcstepType = AnwECSRecipeAndConfig.ICProcstepFollower.enRecipeProcstepType.STARTSEGMENT _
+                     Or Not m_ist_startsegment And Not m_recipe.KonfigDeprecatedDontUseIt.Proctep(vfs.ProcstepNo).Followers.ProcstepType = AnwECSRecipeAndConfig.ICProcstepFollower.enRecipeProcstepType.SEGMENT Then
 
 
                     If previous_startsegment_followers IsNot Nothing Then
@@ -115,8 +115,8 @@ Public Class DlgTMSVerfahrensschrittAuswahl
                 vfs.Bezeichnung = m_recipe.KonfigDeprecatedDontUseIt.Proctep(vfs.ProcstepNo).Name
 
                 ' Nur die Startsegmente zulassen die du nutzen kannst 
-                If m_ist_startsegment And Not m_recipe.KonfigDeprecatedDontUseIt.Proctep(vfs.ProcstepNo).Followers.ProcstepType = AnwECSRecipeAndConfig.ICProcstepFollower.enRecipeProcstepType.SEGMENT _
-                    Or Not m_ist_startsegment And Not m_recipe.KonfigDeprecatedDontUseIt.Proctep(vfs.ProcstepNo).Followers.ProcstepType = AnwECSRecipeAndConfig.ICProcstepFollower.enRecipeProcstepType.STARTSEGMENT Then
+                If m_ist_startsegment And Not m_recipe.KonfigDeprecatedDontUseIt.Proctep(vfs.ProcstepNo).Followers.ProcstepType = AnwECSRecipeAndConfig.ICProcstepFollower.enRecipeProcstepType.STARTSEGMENT _
+                    Or Not m_ist_startsegment And Not m_recipe.KonfigDeprecatedDontUseIt.Proctep(vfs.ProcstepNo).Followers.ProcstepType = AnwECSRecipeAndConfig.ICProcstepFollower.enRecipeProcstepType.SEGMENT Then
 
                     If previous_startsegment_followers IsNot Nothing Then
                         If Not previous_startsegment_followers.Contains(CType(vfs.ProcstepNo, UInteger)) Then

@@ -123,7 +123,7 @@ Public Class AnwDownload
             ' Only slot 0 together with the registry flag for the operating program adds the
             ' running-unit switch.
             If p_program.Programspeicherplatz = 0 And AnwECSRegistry.allowRecipeDownloadToOperatingProgramIfUnitStateIsSomethingLikeRunning Then
-                prozess_arg = prozess_arg & "-AllowRunningUnit"
+                prozess_arg = prozess_arg & """-AllowRunningUnit"""
             End If
             pag_buttons_sperren.BackButtonEnabled = DevComponents.DotNetBar.eWizardButtonState.[True]
             pag_buttons_sperren.FinishButtonEnabled = DevComponents.DotNetBar.eWizardButtonState.[True]

@@ -300,8 +300,8 @@ Public Class AnwECSRecipeAndConfig
             Startsegment = 1
             ecsProgrammSegment = 1
             RecipeAndStart = 1
+            SEGMENT = 1
             Folgesegment = 2
-            SEGMENT = 2
             ecsSegmentFollower = 2
             MultiStartRecipe = 2
         End Enum

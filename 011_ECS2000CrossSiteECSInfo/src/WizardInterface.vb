@@ -34,7 +34,6 @@ Public Class WizardInterface
     End Sub
 
     Public Sub Terminate()
-        If Not m_Watch4SlaveTimer Is Nothing Then m_Watch4SlaveTimer.Stop()
         m_cConfigXML.Clear()
         m_cConfigXML = Nothing
 

@@ -4,7 +4,7 @@
 ' database as it was sent). Like the real tool it reports through the host settings
 ' ecs_recipedownloadcmd.RecipeDownloadProgress and RecipeDownloadStatus: 0 when done, else the
 ' error code.
-'   -N:"name"-I:"unit"-S:"slot"-P:"recipe.mdb"[-AllowRunningUnit]  sends a program to a slot; slot
+'   -N:"name"-I:"unit"-S:"slot"-P:"recipe.mdb"["-AllowRunningUnit"]  sends a program to a slot; slot
 '       0, the operating program, only while the unit is in Reset or End or has no program, or
 '       with -AllowRunningUnit
 '   -GetProgram-N:"name"-I:"unit"-S:"slot"  writes U_<unit>_<slot>.dev into the upload destination:

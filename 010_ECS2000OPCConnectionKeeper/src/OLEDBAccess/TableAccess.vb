@@ -416,11 +416,11 @@ Namespace OLEDBAccess
                 oParam.ParameterName = "@" & sPrimaryKey
                 oParam.Value = oRow.Item(sPrimaryKey)
                 If oRow.IsNull(sPrimaryKey) Then
-                    sAddSQL = sAddSQL & " IS NULL "
+                    sAddSQL = sAddSQL & " IsNull "
                 Else
                     sAddSQL = sAddSQL & " = ? "
-                    oCmd.Parameters.Add(oParam)
                 End If
+                oCmd.Parameters.Add(oParam)
             End If
         Else
             ' Force overwrite by other user data
@@ -435,11 +435,11 @@ Namespace OLEDBAccess
                 oParam.ParameterName = "@" & sPrimaryKey
                 oParam.Value = oRow.Item(sPrimaryKey)
                 If oRow.IsNull(sPrimaryKey) Then
-                    sAddSQL = sAddSQL & " IS NULL "
+                    sAddSQL = sAddSQL & " IsNull "
                 Else
                     sAddSQL = sAddSQL & " = ? "
-                    oCmd.Parameters.Add(oParam)
                 End If
+                oCmd.Parameters.Add(oParam)
             End If
         End If
 
