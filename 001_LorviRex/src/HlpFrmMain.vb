@@ -9,11 +9,12 @@ Public Class HlpFrmMain
     ''' </summary>
     Public Shared Function IsAnotherInstanceRunning(ByVal sProcessToSearch As String) As Boolean
         Dim bFound As Boolean = False
+        Dim m As System.Threading.Mutex = Nothing
         Try
             ' The named mutex makes simultaneously starting copies run this check one after
             ' another. If it cannot be taken within 5000 ms, the result stays False and startup
             ' goes ahead as if no other instance exists.
-            Dim m As New System.Threading.Mutex(False, "ECS_OnlinePGMDownload")
+            m = New System.Threading.Mutex(False, "ECS_OnlinePGMDownload")
             If m.WaitOne(5000) Then
                 Try
                     Dim myActivateProcs As System.Diagnostics.Process() = System.Diagnostics.Process.GetProcessesByName(sProcessToSearch)
@@ -60,6 +61,10 @@ Public Class HlpFrmMain
             ' Any exception, including one from the mutex, reports "no other instance", so the
             ' program starts.
             Return False
+        Finally
+            If Not m Is Nothing Then
+                m.Close()
+            End If
         End Try
     End Function
 
@@ -290,10 +295,12 @@ Public Class HlpFrmMain
     Public Shared Function getECSAnlagenParameter(ByVal p_frmMain As frmMain) As Boolean
 
         'Parameter aus Commandozeile auslesen...ECS-Info
-        p_frmMain.AnlagenNr = CType(p_GetCommandLineArg("-unitno"), Integer)
+        Dim iAnlagenNr As Integer
+        Dim bAnlagenNrOk As Boolean = Integer.TryParse(p_GetCommandLineArg("-unitno"), iAnlagenNr)
+        p_frmMain.AnlagenNr = iAnlagenNr
         p_frmMain.AnlagenName = p_GetCommandLineArg("-unitname")
 
-        If p_frmMain.m_ECS_Export.entsprechenParameterEinerAktuellenAnlage(p_frmMain.AnlagenNr, p_frmMain.AnlagenName) Then
+        If bAnlagenNrOk AndAlso p_frmMain.m_ECS_Export.entsprechenParameterEinerAktuellenAnlage(p_frmMain.AnlagenNr, p_frmMain.AnlagenName) Then
             ProgramManager.ProgramManagerCommon.AnwECSRegistry.AnlagenNrFuerBetriebsprogrammAnlagenbedienungsFernsteuerung = CType(p_frmMain.AnlagenNr, System.UInt32)
             ProgramManager.ProgramManagerCommon.AnwECSRegistry.AnlagenNameFuerBetriebsprogrammAnlagenbedienungsFernsteuerung = p_frmMain.AnlagenName
         Else
@@ -334,7 +341,7 @@ Public Class HlpFrmMain
         If My.Application.CommandLineArgs.Count > 0 Then
             ' The loop does not stop at the first match, so the last matching argument wins.
             For Each text As String In My.Application.CommandLineArgs
-                If text.ToLower.Split("="c)(0) = sName.ToLower Then _
+                If text.ToLower.Split("="c)(0) = sName.ToLower AndAlso text.Contains("=") Then _
                     p_GetCommandLineArg = text.Split("="c)(1).Trim(New Char() {Chr(34)}) 'Chr(34) = Anführungszeichen
             Next
         End If
