@@ -436,6 +436,9 @@ Public Class frmMain
         ' The processes, both transfer timers and the temp-file list go to beendeAnwendung before
         ' closing.
         CtrlRecipeSelection.AnwDownload.beendeAnwendung(Me.m_download_Prozess, Me.m_upload_Prozess, Me.tim_senden, Me.tim_empfang_vergleich, Me.m_zu_loeschende_temporaere_Dateien, Nothing)
+        If Not Me.m_CPASyncWatch Is Nothing Then
+            Me.m_CPASyncWatch.Terminate()
+        End If
         m_keine_Nachfrage_fuer_Anwendung_schliessen = True
 
         Me.DialogResult = Windows.Forms.DialogResult.OK
@@ -565,7 +568,7 @@ Public Class frmMain
 
                             Me.DialogResult = Windows.Forms.DialogResult.Cancel
                             Me.Close()
-
+                            Return
                         End If
 
                         ' A 6xx unit gets a single slot entry whose Index is the recipe number
@@ -898,8 +901,8 @@ Public Class frmMain
             Try
                 Me.wiz_download.Enabled = False
             Catch ex1 As Exception
-                Diagnostics.Debug.WriteLine(ex.ToString)
-                Monitor.Write(ex)
+                Diagnostics.Debug.WriteLine(ex1.ToString)
+                Monitor.Write(ex1)
             End Try
 
         End Try
@@ -911,7 +914,7 @@ Public Class frmMain
     ''' and closes with OK. Anything else answers no and the wizard stays open.
     ''' </summary>
     Private Sub m_CPASyncWatch_RecipeSyncRequest() Handles m_CPASyncWatch.RecipeSyncRequest
-        Dim frm_rezept_sync As New frmRezeptSync(AnwECSRegistry.Sprachkuerzel)
+        Using frm_rezept_sync As New frmRezeptSync(AnwECSRegistry.Sprachkuerzel)
 
         If frm_rezept_sync.ShowDialog() = Windows.Forms.DialogResult.OK Then
             Me.m_keine_Nachfrage_fuer_Anwendung_schliessen = True
@@ -922,6 +925,7 @@ Public Class frmMain
         Else
             Me.m_CPASyncWatch.RecipeSyncRequestAnswer(CrossSiteECSInfo.WizardInterface.ENUM_SyncRequestAnswer.syncRequestTypeAnswerNo)
         End If
+        End Using
     End Sub
 
 
