@@ -63,6 +63,12 @@ Public Class DlgRezeptGruppenSuche
 
     Private Sub DlgRezeptSuchen_Shown(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Shown
 
+        If m_schliesse_Fenster_sobald_wie_moeglich Then
+            Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
+            Me.Close()
+            Exit Sub
+        End If
+
         Dim p_SprachzugriffObj As ECS_Sprachzugriff = ECS_Sprachzugriff.getInstance
         Me.Text = p_SprachzugriffObj.translateText(3716, AnwECSRegistry.Sprachkuerzel, "Rezeptübersicht")
 
