@@ -29,7 +29,7 @@ Public NotInheritable Class MySplashScreen
         Try
 
             If AnwECSRegistry.existsCustomerLogo() = True Then
-                Dim CustomerLogo As New Bitmap(AnwECSRegistry.LayoutCustomerLogoDateinamePlusPfad)
+                Using CustomerLogo As New Bitmap(AnwECSRegistry.LayoutCustomerLogoDateinamePlusPfad)
 
                 ' Both limits are inclusive; a larger logo is not drawn, but the background is
                 ' still replaced by a plain copy.
@@ -39,7 +39,7 @@ Public NotInheritable Class MySplashScreen
                     CustomerLogo.MakeTransparent(Color.Magenta)
 
                     Dim cloneRect As New Rectangle(0, 0, CustomerLogo.Width, CustomerLogo.Height)
-                    Dim cloneBmp As New Bitmap(249, 99)
+                    Dim cloneBmp As Bitmap
 
                     ' The clone keeps the transparency set just before, in a 32-bit alpha format.
                     cloneBmp = CustomerLogo.Clone(cloneRect, Imaging.PixelFormat.Format32bppPArgb)
@@ -52,6 +52,7 @@ Public NotInheritable Class MySplashScreen
 
                 End If
 
+                End Using
             End If  'CustomerLogo
 
         Catch ex As Exception
