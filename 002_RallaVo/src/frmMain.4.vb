@@ -260,7 +260,7 @@ Partial Public Class frmMain
                     Return
                 End If
                 my_rezept_editor.korrigiereSelektionBeiComboboxFokus()
-                MessageBox.Show(_spZugriff.translateText(1804, AnwECSRegistry.Sprachkuerzel, "Das Arbeitsverzeichnis wurde geändert") & "!", _spZugriff.translateText(1802, AnwECSRegistry.Sprachkuerzel, "Arbeitsverzeichnis ändern"), MessageBoxButtons.OK, MessageBoxIcon.Error)
+                MessageBox.Show(_spZugriff.translateText(1804, AnwECSRegistry.Sprachkuerzel, "Das Arbeitsverzeichnis wurde geändert") & "!", _spZugriff.translateText(1802, AnwECSRegistry.Sprachkuerzel, "Arbeitsverzeichnis ändern"), MessageBoxButtons.OK, MessageBoxIcon.Information)
                 my_rezept_editor.stelleFokusWiederHer()
 
             Catch ex As Exception
@@ -281,7 +281,7 @@ Partial Public Class frmMain
         Dim _fDlg As New SaveFileDialog
         _fDlg.Title = _spZugriff.translateText(1818, AnwECSRegistry.Sprachkuerzel, "Werkstoff-Datenbank sichern")
         _fDlg.SupportMultiDottedExtensions = False
-        _fDlg.DefaultExt = "*.xml"
+        _fDlg.DefaultExt = "xml"
 
         _fDlg.FileName = XMLMaterial.StandardPfadUndDateiname
 
