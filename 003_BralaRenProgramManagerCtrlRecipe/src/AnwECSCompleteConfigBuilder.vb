@@ -314,8 +314,11 @@ Public Class AnwECSCompleteConfigBuilder
                         Dim lk_config_pfad As String = PathForSavingServiceCenterConfigurationMDBs + "\" + standort.ID.ToString + "\" + ProgramManagerCommon.AnwECSRegistry.getECSConfigMDBDateiname
                         Dim lk_instrument_config_pfad As String = PathForSavingServiceCenterConfigurationMDBs + "\" + standort.ID.ToString + "\" + ProgramManagerCommon.AnwECSRegistry.getECSInstrumentsMDBDateiname
                         Dim db As New MdbAccess.Ecs2000Data(lk_config_pfad, lk_instrument_config_pfad)
-                        _standort_konfigs.Add(New ICLocationInfos(standort.ID, db.GetAllData, db.GetInstrumentsDefinition, db.getRecipeGroups))
-                        db.Close()
+                        Try
+                            _standort_konfigs.Add(New ICLocationInfos(standort.ID, db.GetAllData, db.GetInstrumentsDefinition, db.getRecipeGroups))
+                        Finally
+                            db.Close()
+                        End Try
                     End If
                 Next
             Catch ex As Exception
@@ -689,11 +692,12 @@ Public Class AnwECSCompleteConfigBuilder
                 p_myCommand.CommandText = "INSERT INTO Sollwert ([Anlage], [Nr], [Aktiv], [Bezeichnung], [Einheit], [Rampe], [ScaleMin], [ScaleMax], [Format], [Farbe], [Linie], [LinieStaerke], [LinieShape], [Graphik], [OID], [ValueTypeID]) VALUES( " + value_insert_sollwert + " )"
 
                 Try
-                    ' A failed set-value insert only goes to debug output. The unit continues and
-                    ' still counts as written.
+                    ' A failed set-value insert goes to debug output and is passed on, so the
+                    ' unit counts as not written.
                     p_myCommand.ExecuteNonQuery()
                 Catch ex As Exception
                     Debug.WriteLine("Sollwert: " + p_myCommand.CommandText.ToString + ", sollwert_value: " + value_insert_sollwert)
+                    Throw
                 End Try
 
             Next
@@ -742,7 +746,12 @@ Public Class AnwECSCompleteConfigBuilder
                 ' flags plus 47 "false". A step with more than 50 gets no padding and produces
                 ' more values than columns.
                 For i = prstep.SetValues.Count To 50 - 1
-                    stepSetValues += ", false"
+                    If isFirst Then
+                        stepSetValues = "false"
+                        isFirst = False
+                    Else
+                        stepSetValues += ", false"
+                    End If
                 Next
 
                 'Tracks add
@@ -780,7 +789,12 @@ Public Class AnwECSCompleteConfigBuilder
                 ' Tracks missing up to 64 are padded with 2, the same code as a disabled track
                 ' whose State is False.
                 For i = prstep.Tracks.Count To 64 - 1
-                    stepTracks += ", 2"
+                    If isFirst Then
+                        stepTracks = "2"
+                        isFirst = False
+                    Else
+                        stepTracks += ", 2"
+                    End If
                 Next
 
                 Dim insert_value_process_step As String = "'" + Guid.NewGuid.ToString + "', " + p_unit.No.ToString + ", " + prstep.No.ToString + ", true, '" + sqlText(prstep.Name) + "', " + stepSetValues + ", " + stepTracks + ", " + prstep.ValueTypeId.ToString
