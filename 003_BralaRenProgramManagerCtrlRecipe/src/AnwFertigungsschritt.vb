@@ -452,9 +452,10 @@ Partial Public Class AnwFertigungsschritt
             ind += 1
         Next
 
-        ' If the ID is not in the list, ind equals Count and RemoveAt throws
-        ' ArgumentOutOfRangeException.
-        _teilrezepte.RemoveAt(ind)
+        ' If the ID is not in the list, ind equals Count and nothing is removed.
+        If ind < _teilrezepte.Count Then
+            _teilrezepte.RemoveAt(ind)
+        End If
     End Sub
 
     Public Sub clearTeilRezeptIDs()
@@ -553,18 +554,20 @@ Partial Public Class AnwFertigungsschritt
     End Property
 
     ''' <summary>
-    ''' Only equal IDs give 0, whatever the numbers. Otherwise a larger or equal Nr gives 1, so
-    ''' two steps with the same Nr and different IDs each compare as greater than the other.
+    ''' Only equal IDs give 0, whatever the numbers. Otherwise a larger Nr gives 1, a smaller
+    ''' Nr gives -1, and two steps with the same Nr are ordered by their IDs.
     ''' </summary>
     Public Function Compare(ByVal x As AnwFertigungsschritt, ByVal y As AnwFertigungsschritt) As Integer Implements System.Collections.Generic.IComparer(Of AnwFertigungsschritt).Compare
         If x.ID.Equals(y.ID) Then
             Return 0
         End If
 
-        If x.Nr >= y.Nr Then
+        If x.Nr > y.Nr Then
             Return 1
-        Else
+        ElseIf x.Nr < y.Nr Then
             Return -1
+        Else
+            Return x.ID.CompareTo(y.ID)
         End If
     End Function
 
