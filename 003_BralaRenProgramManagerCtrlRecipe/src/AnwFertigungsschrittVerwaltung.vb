@@ -33,7 +33,9 @@ Public Class AnwFertigungsschrittVerwaltung
                 Dim cls_file As New ECS2000.Config.CLS_File
                 Return cls_file.StrValue("system.path.CentralizedProgramAssembler_LastBackup")
             Else
-                Return Registry.LocalMachine.OpenSubKey("SOFTWARE\ELDETIX Elektronik GmbH\ECS 2000\1.0\System\Path").GetValue("CentralizedProgramAssembler_LastBackup")
+                Using key As RegistryKey = Registry.LocalMachine.OpenSubKey("SOFTWARE\ELDETIX Elektronik GmbH\ECS 2000\1.0\System\Path")
+                    Return key.GetValue("CentralizedProgramAssembler_LastBackup")
+                End Using
             End If
 
 
@@ -46,7 +48,9 @@ Public Class AnwFertigungsschrittVerwaltung
                     Dim cls_file As New ECS2000.Config.CLS_File
                     cls_file.StrValue("system.path.CentralizedProgramAssembler_LastBackup") = Value
                 Else
-                    Registry.LocalMachine.OpenSubKey("SOFTWARE\ELDETIX Elektronik GmbH\ECS 2000\1.0\System\Path", True).SetValue("CentralizedProgramAssembler_LastBackup", Value)
+                    Using key As RegistryKey = Registry.LocalMachine.OpenSubKey("SOFTWARE\ELDETIX Elektronik GmbH\ECS 2000\1.0\System\Path", True)
+                        key.SetValue("CentralizedProgramAssembler_LastBackup", Value)
+                    End Using
                 End If
 
             End If
@@ -64,7 +68,9 @@ Public Class AnwFertigungsschrittVerwaltung
                 Dim cls_file As New ECS2000.Config.CLS_File
                 Return cls_file.StrValue("system.path.CPA_ProgramAssemblies")
             Else
-                Return Registry.LocalMachine.OpenSubKey("SOFTWARE\ELDETIX Elektronik GmbH\ECS 2000\1.0\System\Path").GetValue(cCentralizedProgramAssemblerKeyName)
+                Using key As RegistryKey = Registry.LocalMachine.OpenSubKey("SOFTWARE\ELDETIX Elektronik GmbH\ECS 2000\1.0\System\Path")
+                    Return key.GetValue(cCentralizedProgramAssemblerKeyName)
+                End Using
             End If
 
         End Get
@@ -75,7 +81,9 @@ Public Class AnwFertigungsschrittVerwaltung
                     Dim cls_file As New ECS2000.Config.CLS_File
                     cls_file.StrValue("system.path.CPA_ProgramAssemblies") = Value
                 Else
-                    Registry.LocalMachine.OpenSubKey("SOFTWARE\ELDETIX Elektronik GmbH\ECS 2000\1.0\System\Path", True).SetValue(cCentralizedProgramAssemblerKeyName, Value)
+                    Using key As RegistryKey = Registry.LocalMachine.OpenSubKey("SOFTWARE\ELDETIX Elektronik GmbH\ECS 2000\1.0\System\Path", True)
+                        key.SetValue(cCentralizedProgramAssemblerKeyName, Value)
+                    End Using
                 End If
 
             Else
@@ -117,6 +125,7 @@ Public Class AnwFertigungsschrittVerwaltung
                 If (regKey.GetValue(cCentralizedProgramAssemblerKeyName) Is Nothing) Then
                     regKey.SetValue(cCentralizedProgramAssemblerKeyName, AnwECSRegistry.PfadECSBasis & "\ProgramAssemblies", RegistryValueKind.String)
                 End If
+                regKey.Close()
 
                 If Not Directory.Exists(PfadCentralizedProgramAssembler) Then
                     Directory.CreateDirectory(PfadCentralizedProgramAssembler)
@@ -385,14 +394,15 @@ Public Class AnwFertigungsschrittVerwaltung
                 Try
                     File.Delete(fs.DateinameInklPfad)
                     ' When the file is still there, the entry stays in the list and False is
-                    ' returned. When Delete throws, the error is logged and the entry is
-                    ' removed anyway.
+                    ' returned. When Delete throws, the error is logged, the entry stays
+                    ' and False is returned.
                     If File.Exists(fs.DateinameInklPfad) Then
                         Return False
                     End If
                 Catch ex As Exception
                     Se.Monitor.Write(ex)
                     Debug.WriteLine(ex.ToString())
+                    Return False
                 End Try
 
                 _liste.Remove(fs)
