@@ -369,8 +369,9 @@ Partial Public Class AnwRezept
             If _rezept Is Nothing Or _konfig Is Nothing Then Return Nothing
             Return getCompleteRecipeAsXMLString()
         Catch ex As Exception
-            ' Callers see only a generic exception, whatever failed inside.
-            Throw New Exception("unexpected state")
+            ' Callers see a generic exception that carries the original one as inner exception.
+            Se.Monitor.Write(ex)
+            Throw New Exception("unexpected state", ex)
         End Try
     End Function
 
