@@ -52,7 +52,7 @@ Partial Public Class AnwRezept
 
         Try
             If unzip_pfad.EndsWith("\") Then
-                unzip_pfad.Remove(unzip_pfad.Length - 1, 1)
+                unzip_pfad = unzip_pfad.Remove(unzip_pfad.Length - 1, 1)
             End If
 
             If Not System.IO.Directory.Exists(unzip_pfad) Then
@@ -186,11 +186,11 @@ Partial Public Class AnwRezept
                             End If
                             If Not _konfig.readTMSStepsFromXMLOPT(PROC_XML, sprache, False, False) Then
 
-                                Debug.WriteLine("importiereECS2000REZRezeptWOPT.readTMSStepsFromXML failed for " & _
-                                                Me._rezept.ProgrammNr & ") '" & _rezept.Programmname & "'")
+                                Debug.WriteLine("importiereECS2000REZRezeptWOPT.readTMSStepsFromXML failed for '" & _
+                                                str_dateiname_ohne_endung & "'")
                                 Se.Monitor.Msg(Se.Monitor.Type.Err_Exception, _
-                                            "importiereECS2000REZRezeptWOPT.readTMSStepsFromXML failed for " & _
-                                            Me._rezept.ProgrammNr & ") '" & _rezept.Programmname & "'")
+                                            "importiereECS2000REZRezeptWOPT.readTMSStepsFromXML failed for '" & _
+                                            str_dateiname_ohne_endung & "'")
                                 _rezept = Nothing
                                 _konfig = Nothing
                                 Return enE2000RezeptImport.PSW_Konfig_konnte_nicht_erstellt_werden
@@ -221,6 +221,8 @@ Partial Public Class AnwRezept
             'konfig oder rezept eine der beiden ist ungueltig, also auch von ausen her (import/export) ungueltige daten verhindern
             If Not _konfig.istRezeptGueltigBezueglichDerKonfig(_rezept) Then
                 'ungueltige daten verhindern!!!
+                _rezept = Nothing
+                _konfig = Nothing
                 Return enE2000RezeptImport.Rezept_ist_bezueglich_Konfig_ungueltig
             End If
         Catch ex As Exception
@@ -288,9 +290,12 @@ Partial Public Class AnwRezept
 
             End If
         Catch ex As Exception
-            ' An exception in this block is only logged, and the import still returns OK.
+            ' An exception in this block is logged and the import fails.
             Debug.WriteLine(ex.ToString())
             Se.Monitor.Write(ex)
+            _rezept = Nothing
+            _konfig = Nothing
+            Return enE2000RezeptImport.AK_Procsteps_konnte_nicht_erstellt_werden
         End Try
         Return enE2000RezeptImport.OK
     End Function
