@@ -280,9 +280,9 @@ Partial Public Class AnwRezept
     End Property
 
     Public Shared Function DateTime2String(ByVal datum As DateTime) As String
-      ' The ":" in the pattern is the current culture's time separator, and zzz writes the offset
+      ' The ":" in the pattern is the invariant culture's time separator, and zzz writes the offset
       ' as e.g. "+01:00".
-      Return datum.ToString("yyyy-MM-ddTHH:mm:sszzz") 'yyyy-MM-ddThh:mm:ss.sTZD
+      Return datum.ToString("yyyy-MM-ddTHH:mm:sszzz", CultureInfo.InvariantCulture) 'yyyy-MM-ddThh:mm:ss.sTZD
     End Function
 
     'Erstellt den zentral festgelegten XMLString aus diesem ECSRezept
