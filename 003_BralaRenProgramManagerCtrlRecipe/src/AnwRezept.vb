@@ -338,7 +338,7 @@ Partial Public Class AnwRezept
     Public Function baueCPAGesamtRezept(ByVal p_fs_id As Guid, ByVal p_fs_no As UInteger, ByVal p_fs_name As String, ByVal p_fs_bemerkung As String, _
                                           ByVal p_recipes As List(Of AnwRezept), _
                                           ByVal id_init_recipe As Guid, ByVal p_cpa_id As Guid, ByVal p_versuchsrezept As Boolean, _
-                                          Optional ByVal error_index As Integer = -1) _
+                                          Optional ByRef error_index As Integer = -1) _
                                           As enBaueGesamtRezept
 
         ' Rezept und Konfig löschen 
