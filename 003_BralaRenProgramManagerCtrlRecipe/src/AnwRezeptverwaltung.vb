@@ -567,7 +567,7 @@ Public Class AnwRezeptverwaltung
             Dim p_rezept_guid_orig As Guid = p_rezept_guid
             ' istRezeptEindeutigFuerEigeneRezepteOPT takes p_dateiname and p_rezept_guid ByRef and
             ' may change them, so the values as passed in are kept above. An overwrite deletes the
-            ' file named by p_dateiname_orig, not the value written back.
+            ' file named by the value written back to p_dateiname.
             result = p_ECS_Export.istRezeptEindeutigFuerEigeneRezepteOPT(p_prgm_nr, p_prgm_name, p_prgm_ofengruppe, p_dateiname, p_rezept_guid)
             If result = AnwECSExport.enRezeptEindeutigkeit.rezept_ist_eindeutig Then
                 Return True
@@ -580,7 +580,7 @@ Public Class AnwRezeptverwaltung
                                                             ecs_sprache.translateText(1607, p_ECS_Sprachkuerzel, "Soll das vorhandene Rezept überschrieben werden") & "?", _
                                                          ecs_sprache.translateText(902, p_ECS_Sprachkuerzel, "Rezept speichern"), Windows.Forms.MessageBoxButtons.YesNo, _
                                                          Windows.Forms.MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes Then
-                    zu_loeschendes_rezept = p_dateiname_orig
+                    zu_loeschendes_rezept = p_dateiname
                 Else
                     Return False
                 End If
@@ -589,7 +589,7 @@ Public Class AnwRezeptverwaltung
                                                             ecs_sprache.translateText(1607, p_ECS_Sprachkuerzel, "Soll das vorhandene Rezept überschrieben werden") & "?", _
                                                          ecs_sprache.translateText(902, p_ECS_Sprachkuerzel, "Rezept speichern"), Windows.Forms.MessageBoxButtons.YesNo, _
                                                          Windows.Forms.MessageBoxIcon.Error) = Windows.Forms.DialogResult.Yes Then
-                    zu_loeschendes_rezept = p_dateiname_orig
+                    zu_loeschendes_rezept = p_dateiname
                 Else
                     Return False
                 End If
@@ -598,7 +598,7 @@ Public Class AnwRezeptverwaltung
                                                             ecs_sprache.translateText(1607, p_ECS_Sprachkuerzel, "Soll das vorhandene Rezept überschrieben werden") & "?", _
                                                          ecs_sprache.translateText(902, p_ECS_Sprachkuerzel, "Rezept speichern"), Windows.Forms.MessageBoxButtons.YesNo, _
                                                          Windows.Forms.MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes Then
-                    zu_loeschendes_rezept = p_dateiname_orig
+                    zu_loeschendes_rezept = p_dateiname
                 Else
                     Return False
                 End If
@@ -606,7 +606,7 @@ Public Class AnwRezeptverwaltung
 
             ' Only the three conflict results set zu_loeschendes_rezept. For any other result it
             ' is still Nothing, so Equals throws and the Catch returns False. The Throw below is
-            ' reached only when the original file name is empty and deletion was requested.
+            ' reached only when the returned file name is empty and deletion was requested.
             If Not zu_loeschendes_rezept.Equals("") And Not p_nur_pruefen_und_nicht_loeschen Then
                 Debug.WriteLine("### wegen Rezept überschreiben das alte gelöscht: " & zu_loeschendes_rezept)
                 IO.File.Delete(zu_loeschendes_rezept)
@@ -713,9 +713,8 @@ Public Class AnwRezeptverwaltung
         Dim aktuellGroessteRezeptNr As Integer = 0
         Dim rezeptdateien() As String = IO.Directory.GetFiles(rezept_verzeichnis)
         For Each dateiname As String In rezeptdateien
-            ' The match is case-sensitive here, so "5.XML" does not count, while importiereRezepte
-            ' matches any case.
-            If dateiname.EndsWith(".xml") Then
+            ' The match ignores case here, as importiereRezepte does, so "5.XML" counts too.
+            If dateiname.ToLower.EndsWith(".xml") Then
                 Dim Nummerstr As String = getDateinameOnlyFromPfad(dateiname)
                 Dim RezeptNummer As Integer = 0
                 If (Integer.TryParse(Nummerstr, RezeptNummer)) Then
@@ -959,9 +958,9 @@ Public Class AnwRezeptverwaltung
                                 Se.Monitor.Msg(Se.Monitor.Type.Error, "ECS2000Rezept importieren -> Fehler Crc: " & dateiname)
                             End If
 
-                            ' The Crc and Exception variants are not excluded here, so such a file
-                            ' gets both the Crc entry above and an Exep entry.
-                            If status <> AnwRezept.enE2000RezeptImport.OK And status <> AnwRezept.enE2000RezeptImport.Konfig_konnte_nicht_erstellt_werden And status <> AnwRezept.enE2000RezeptImport.Rezept_ist_bezueglich_Konfig_ungueltig Then
+                            ' The Crc and Exception variants are excluded here, since such a file
+                            ' already gets the Crc entry above.
+                            If status <> AnwRezept.enE2000RezeptImport.OK And status <> AnwRezept.enE2000RezeptImport.Konfig_konnte_nicht_erstellt_werden And status <> AnwRezept.enE2000RezeptImport.Konfig_konnte_nicht_erstellt_werden_Crc And status <> AnwRezept.enE2000RezeptImport.Konfig_konnte_nicht_erstellt_werden_Exception And status <> AnwRezept.enE2000RezeptImport.Rezept_ist_bezueglich_Konfig_ungueltig Then
                                 System.Diagnostics.Debug.Write("Fehler.Exception")
                                 import_fehlertexte.Add(New HlpBooleanInfo(False, sprache.translateText(616, _
                                          ecs_sprachkuerzel, "Das Programm konnte nicht gelesen werden") & " (Exep): " & dateiname.Replace(pfad & "\", "")))
@@ -986,6 +985,7 @@ Public Class AnwRezeptverwaltung
                             End If
                             System.Diagnostics.Debug.WriteLine("Status: " & status.ToString)
                             counter_rezepte_importiert += 1
+                            If abbrechen_rezepte_importieren Then Exit For
 
                         Else
                             System.Diagnostics.Debug.WriteLine("AnwECSRecipeAndConfig.importiereECS2000Rezepte -> kein ECS-Rezept (OK): " & dateiname)
