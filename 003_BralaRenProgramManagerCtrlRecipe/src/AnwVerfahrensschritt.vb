@@ -144,6 +144,10 @@ Public Class AnwVerfahrensschritt
             m_flipped = flipped
             If polypoints Is Nothing Then
                 m_punkte_ohne_start_und_ende.Clear()
+            Else
+                For Each p As Point In polypoints
+                    m_punkte_ohne_start_und_ende.Add(New Point(p.X, p.Y))
+                Next
             End If
         End Sub
 
@@ -511,8 +515,7 @@ Public Class AnwVerfahrensschritt
                 End If
 
             Catch ex As Exception
-                ' Only exceptions from the walk call itself land here. Exceptions inside the walk
-                ' have already been turned into False.
+                ' Exceptions from the walk call and from inside the walk land here.
                 Debug.WriteLine(ex.ToString)
                 Monitor.Write(ex)
                 Debug.WriteLine("Spurverriegelung_nicht_eingehalten (Exception) -> ps_no: " & vs.ProcstepNo)
@@ -561,6 +564,7 @@ Public Class AnwVerfahrensschritt
                     Debug.WriteLine("Procstep_Nos_muessen_Reihenfolge_einhalten -> procstep_no_check: " & procstep_no_check & ", vs.ProcstepNo: " & vs.ProcstepNo)
                     Monitor.Msg(Monitor.Type.ERR, "Die Verfahrensschritte müssen durchgängig nummeriert sein")
                     fehlertext = sl.translateText(3766, ecs_sprachkuerzel, "Die Verfahrensschritte müssen durchgängig nummeriert sein") & "."
+                    Return enCheckKonfigGegenVerfahrensschritteFehler.Procstep_Nos_muessen_Reihenfolge_einhalten
                 End If
 
                 Dim resultat As enCheckKonfigGegenVerfahrensschritteFehler
@@ -743,9 +747,9 @@ Public Class AnwVerfahrensschritt
                                                             ByRef ist_counter As Integer, _
                                                             ByVal max_counter As Integer) As Boolean
         ' Walks every path from element_no and keeps in alle_moeglichen_akt_spuren the tracks that
-        ' may be on at that point. Returns False when a track interlock fails, when the visit
-        ' counter reaches max_counter, or when any exception occurs. The Catch below turns every
-        ' exception into False, the pointer-count exception included.
+        ' may be on at that point. Returns False when a track interlock fails or when the visit
+        ' counter reaches max_counter. The Catch below logs and passes on every exception, the
+        ' pointer-count exception included.
         Try
 
             ' ist_counter is shared by all branches and is lowered only at Ende, so it limits the
@@ -818,9 +822,13 @@ Public Class AnwVerfahrensschritt
                 alle_moeglichen_akt_spuren.Add(vs(element_no).SteuerspurenNo(0))
 
                 ' Zeigers(1) is the second pointer by list index, the branch taken when the track
-                ' is active. The inactive branch at index 0 is not walked here, and the track
-                ' added above is not removed afterwards.
-                Return checkElementAufSpurVerriegelung(p_xml_konfig, vs, vs(element_no).Zeigers(1).Ziel_No, alle_moeglichen_akt_spuren, ist_counter, max_counter)
+                ' is active. The track is then removed again, and the inactive branch at index 0
+                ' is walked with the list as it came in.
+                If checkElementAufSpurVerriegelung(p_xml_konfig, vs, vs(element_no).Zeigers(1).Ziel_No, alle_moeglichen_akt_spuren, ist_counter, max_counter) = False Then
+                    Return False
+                End If
+                alle_moeglichen_akt_spuren.Remove(vs(element_no).SteuerspurenNo(0))
+                Return checkElementAufSpurVerriegelung(p_xml_konfig, vs, vs(element_no).Zeigers(0).Ziel_No, alle_moeglichen_akt_spuren, ist_counter, max_counter)
 
             ElseIf vs(element_no).Typ = enVElementTyp.Spur_Oder Then
                 'Es herrscht OR, d.h. ein on reicht
@@ -875,10 +883,9 @@ Public Class AnwVerfahrensschritt
         Catch ex As Exception
             Debug.WriteLine(ex.ToString)
             Debug.WriteLine("element_no: " & element_no & ", vs: " & (Not vs Is Nothing).ToString & ", alle_moeglichen_akt_spuren: " & (Not alle_moeglichen_akt_spuren Is Nothing).ToString)
-            ' The caller reads False with ist_counter below max_counter as an interlock failure.
-            ' An exception inside the walk is therefore reported as
-            ' Spurverriegelung_nicht_eingehalten.
-            Return False
+            ' The exception is passed on, so the caller reports it as
+            ' Exception_beim_Pfaddurchlauf.
+            Throw
         End Try
     End Function
 
@@ -1007,9 +1014,8 @@ Public Class AnwVerfahrensschritt
         Public Function getNextFreeElementNo() As Short
             Dim max_gefunden As Short = getNextFreeElementNoInitalValue()
             For Each s As VElement In Elements
-                If s.No > max_gefunden Then
+                If s.No >= max_gefunden Then
                     max_gefunden = s.No + 1
-                    Exit For
                 End If
 
             Next
@@ -1709,7 +1715,6 @@ Public Class AnwVerfahrensschritt
                         'Fehlerbehandlung
                         If ignoriereFehlerhafteElemente = True Then
                             XMLProcstep.createAKMakroElementAsXML(doc, ps, No, Typ, ElementFehlerIndex, New Point(m_pos_x, m_pos_y), VZeiger.enZeigerTyp.Direkt, False, New List(Of Drawing.Point), m_EPAM_Text_No)
-                            XMLProcstep.createAKProcstepSpurUndEingabeElementAsXML(doc, ps, No, Nothing, ElementFehlerIndex, New Point(m_pos_x, m_pos_y), VZeiger.enZeigerTyp.Direkt, False, New List(Of Drawing.Point), m_fenstertexte, m_EPAM_Text_No)
                             Return True
                         Else
                             Return False
@@ -1931,7 +1936,7 @@ Public Class AnwVerfahrensschritt
                      enVElementTyp.Gradient_oder_Abschnittszeit, _
                      enVElementTyp.Sollwert, _
                      enVElementTyp.Sollwerte_Und
-                    If m_sollwerte_no(z_index) >= p_konfig.getSollwerteAnzahl() Then
+                    If m_sollwerte_no(z_index) > p_konfig.getSollwerteAnzahl() Then
                         Return sl.translateText(3100, ecs_sprachkuerzel, "Sollwert") & " " & m_sollwerte_no(z_index)
                     Else
                         Return p_konfig.Sollwert(m_sollwerte_no(z_index)).Name
@@ -2139,7 +2144,7 @@ Public Class AnwVerfahrensschritt
             ' Returns 0 when there is nothing to ask, -1 on Abort, and the dialog's Tag on OK. On
             ' any other result it undoes the changes made to prog_abschnitt and returns
             ' before_elementNo.
-            Dim dlg As New Form
+            Dim dlg As Form = Nothing
             ' An Ende, or any element without pointers, opens no dialog.
             If m_zeiger.Count <= 0 Or m_typ = enVElementTyp.Ende Then
                 'kein Dialog und kein Abtausch
@@ -2206,11 +2211,13 @@ Public Class AnwVerfahrensschritt
             End Select
 
             Dim ret As DialogResult = dlg.ShowDialog()
+            Dim dlg_tag As Object = dlg.Tag
+            dlg.Dispose()
 
             If ret = DialogResult.OK Then
                 ' Tag is converted to Short, so the dialog must set it to the number of the next
                 ' element.
-                Return dlg.Tag
+                Return dlg_tag
             ElseIf ret = DialogResult.Abort Then
                 Return -1
             End If
@@ -2248,6 +2255,14 @@ Public Class AnwVerfahrensschritt
                 Else
                     prog_abschnitt.removeSollwertNoEingabe(m_sollwerte_no(0))
                 End If
+            End If
+
+            If Typ = enVElementTyp.Sollwerte_Und Then
+                For Each sw As Short In m_sollwerte_no
+                    If Not ist_AufkohlProgramm OrElse p_recipe.KonfigDeprecatedDontUseIt.istSollwertNoSollwertDerImAKEditorSichtbarSeinSoll(sw) Then
+                        prog_abschnitt.removeSollwertNoEingabe(sw)
+                    End If
+                Next
             End If
 
             Return before_elementNo
