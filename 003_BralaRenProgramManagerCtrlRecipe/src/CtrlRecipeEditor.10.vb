@@ -49,6 +49,7 @@ Partial Public Class CtrlRecipeEditor
   Private Sub tb_loops_wiederholungen_6_TextChanged(ByVal sender As Object, _
                                          ByVal e As System.EventArgs) _
                                          Handles tb_loops_wiederholungen_6.TextChanged
+    If sperreControlEvents Then Return
     If tb_loops_wiederholungen_6.hasChanged Then
       aktualisiereStatus(enAnwStatus.ungespeichert, True, m_recipe)
       tryToPaintLoops(Me, ch_schleifen)
@@ -356,8 +357,9 @@ Partial Public Class CtrlRecipeEditor
 
   Private Sub bt_hilfe_haerteverlauf_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bt_hilfe_haerteverlauf.Click
     Try
-      Dim dlg As New DlgHelpHaerteverlauf
-      dlg.ShowDialog()
+      Using dlg As New DlgHelpHaerteverlauf
+        dlg.ShowDialog()
+      End Using
     Catch ex As Exception
       Debug.WriteLine(ex.ToString)
       Monitor.Write(ex)
@@ -366,8 +368,9 @@ Partial Public Class CtrlRecipeEditor
 
   Private Sub bt_hilfe_prozessverlauf_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bt_hilfe_prozessverlauf.Click
     Try
-      Dim dlg As New DlgHelpProzessverlauf
-      dlg.ShowDialog()
+      Using dlg As New DlgHelpProzessverlauf
+        dlg.ShowDialog()
+      End Using
     Catch ex As Exception
       Debug.WriteLine(ex.ToString)
       Monitor.Write(ex)
