@@ -442,7 +442,7 @@ Partial Public Class CtrlRecipeEditor
                 lastSelectedWerkstoffIntBez = Me.fg_werkstoff.getValueByAufkohlenKonfigMappingAsString(AnwKonfiguration.enAufkohlenKonfigMapping.Interne_Bezeichnung)
             End If
 
-            Dim dlg_werkstoff As New DlgWerkstoffe(Me.m_ECS_Sprachkuerzel, werkstoffdatenbankEinsehen, lastSelectedWerkstoffBez, lastSelectedWerkstoffNr, lastSelectedWerkstoffIntBez)
+            Using dlg_werkstoff As New DlgWerkstoffe(Me.m_ECS_Sprachkuerzel, werkstoffdatenbankEinsehen, lastSelectedWerkstoffBez, lastSelectedWerkstoffNr, lastSelectedWerkstoffIntBez)
 
             If werkstoffdatenbankEinsehen Then
                 ' The selection is taken only for a carburizing program whose status is neither
@@ -472,6 +472,7 @@ Partial Public Class CtrlRecipeEditor
                     End If
                 End If
             End If
+            End Using
 
         Catch ex As Exception
             Debug.WriteLine(ex.ToString)
@@ -491,7 +492,8 @@ Partial Public Class CtrlRecipeEditor
     Private Sub tb_rezept_no_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles tb_rezept_no.Enter
         If sperreControlEvents Then Exit Sub
 
-        If Me.m_recipe IsNot Nothing Then Me.m_recipe.ProgrammNr = CUInt(Me.tb_rezept_no.Text)
+        Dim nr As UInteger
+        If Me.m_recipe IsNot Nothing AndAlso UInteger.TryParse(Me.tb_rezept_no.Text, nr) Then Me.m_recipe.ProgrammNr = nr
     End Sub
 
     ''' <summary>
