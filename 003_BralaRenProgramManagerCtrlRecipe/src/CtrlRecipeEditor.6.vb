@@ -117,7 +117,7 @@ Partial Public Class CtrlRecipeEditor
                     'kann der leicht leider nicht mit den Default-Rezeptvaiablen (die kommen aus dem Sollwertgrid) enger gesetzt werden
                     m_sperre_Control_Events = True
                     '--------- Für Programm-Grid
-                    fg_programm.neuesProgrammInitialisieren(True, m_recipe, cb_kopfdatensollwerte_anzeigen.Checked, cb_disabled_sichtbar.Checked, True, cob_graph, m_ECS_Sprachkuerzel, m_offline_simulationsmodus, m_offline_simulationsmodus, bt_schritt_kopieren.Visible)
+                    fg_programm.neuesProgrammInitialisieren(True, m_recipe, cb_kopfdatensollwerte_anzeigen.Checked, cb_disabled_sichtbar.Checked, True, cob_graph, m_ECS_Sprachkuerzel, m_uebersetze_sollwerte_spuren_procsteps, m_uebersetze_spur_ein_aus, bt_schritt_kopieren.Visible)
                     '--------- Für Kopfdaten-Grid (incl Enger-Setzen)
                     HlpRezeptEditor.initKopfdatenGrid(fg_werkstoff, fg_kopfdaten, m_Werkstoff, m_Werkstueck, m_Prozess, fg_programm.IstAufkohlungsprogramm, m_recipe, m_ECS_Sprachkuerzel, cb_legierungsfaktor_auto, cb_carbidgrenze_auto)
                     '--------- h_Nos einsetzen
