@@ -66,6 +66,8 @@ Partial Public Class CtrlRecipeEditor
                                                        m_translate.translateText(1705, AnwECSRegistry.Sprachkuerzel, "Es ist ein unerwarteter Fehler aufgetreten"), _
                                                        m_ECS_Sprachkuerzel)
                         m_MyMsgBox.ShowDialog()
+                        fg_programm.Redraw = True
+                        fg_programm.ResumeLayout()
                         'default isOptimized after loading is true -> false
                         aktualisiereStatus(AnwECSRegistry.enAnwStatus.leer, False, m_recipe, False, False)
                         Return False
@@ -167,6 +169,8 @@ Partial Public Class CtrlRecipeEditor
             Return True
 
         Catch ex As Exception
+            fg_programm.Redraw = True
+            fg_programm.ResumeLayout()
             Me.fg_programm.korrigiereSelektionBeiComboboxFokus(m_recipe)
             Dim m_MyMsgBox As New MyMsgBox(m_translate.translateText(3501, AnwECSRegistry.Sprachkuerzel, "Die Datei konnte nicht eingelesen werden") & "! (exep)", _
                                            MyMsgBox.enMsgBoxType.Critical_OK_Box, _
@@ -277,12 +281,16 @@ Partial Public Class CtrlRecipeEditor
             ' The number is compared with CInt but stored with CUInt, so a negative number passes
             ' the comparison and then throws.
             Dim rezeptnummer_wurde_geaendert As Boolean = Not m_recipe.ProgrammNr = CInt(rezept_no)
+            Dim alt_ProgrammNr As UInteger = m_recipe.ProgrammNr
+            Dim alt_ProgrammBezeichnung As String = m_recipe.ProgrammBezeichnung
             m_recipe.ProgrammNr = CUInt(rezept_no)
             m_recipe.ProgrammBezeichnung = rezept_name
 
             Dim result As AnwECSExport.enRezeptEindeutigkeit
-            ' On False, the new number and name have already been written into m_recipe above.
+            ' On False, the previous number and name are written back into m_recipe.
             If Not AnwRezeptverwaltung.sollRezeptWennNichtEindeutigUeberschriebenWerden(m_ECS_Export, m_ECS_Sprachkuerzel, m_recipe, tmp_dateiname, True, result) Then
+                m_recipe.ProgrammNr = alt_ProgrammNr
+                m_recipe.ProgrammBezeichnung = alt_ProgrammBezeichnung
                 Me.fg_programm.stelleFokusWiederHer()
                 Return False
             End If
