@@ -97,6 +97,7 @@ Partial Public Class CtrlRecipeEditor
                                                 Me.m_recipe.Versuchsrezept, _
                                                 Me.m_recipe.CPA_ID, Me.fg_Userdaten)
 
+                    If rezept_speichern_erfolgreich Then
                     ' The Tag fields hold the Date values. The Text fields only hold the display
                     ' form, day.month.year hours:minutes in 24-hour time.
                     Me.tb_rezept_no.Text = sPrgNo
@@ -109,6 +110,7 @@ Partial Public Class CtrlRecipeEditor
                     ' da speicher nun auch benutzt wird wenn der User auf "nur speichern" klickt
                     ' wird ein erfolgreiches speichern wieder als bestaetigt geschrieben.
                     Me.aktualisiereStatus(AnwECSRegistry.enAnwStatus.RezeptGeladen, False, Me.m_recipe, True, False)
+                    End If
 
                 Else
 
