@@ -122,6 +122,8 @@ Partial Public Class CtrlRecipeEditor
                     MessageBox.Show(zugriff.translateText(102, m_ECS_Sprachkuerzel, "Es gibt aktuell keine Seiten zu drucken") + ".", _
                             zugriff.translateText(106, m_ECS_Sprachkuerzel, "Rezept drucken"), _
                             MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
+                    fg_programm.reSetFixedRowsForPrinting()
+                    fg_programm.stelleFokusWiederHer()
                     Exit Sub
                 End If
 
@@ -138,6 +140,8 @@ Partial Public Class CtrlRecipeEditor
                         MessageBox.Show(zugriff.translateText(1705, m_ECS_Sprachkuerzel, "Es ist ein unerwarteter Fehler aufgetreten") + "!", _
                               zugriff.translateText(1813, m_ECS_Sprachkuerzel, "Fehler"), _
                               MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
+                        fg_programm.reSetFixedRowsForPrinting()
+                        fg_programm.stelleFokusWiederHer()
                         Exit Sub
                     End If
                     ' PrintPage is raised once per page and DoPrintPage works from the
@@ -214,7 +218,7 @@ Partial Public Class CtrlRecipeEditor
 
         Dim zugriff As ECS_Sprachzugriff
         zugriff = ECS_Sprachzugriff.getInstance()
-        Dim prevdruckdialog As PrintPreviewDialog
+        Dim prevdruckdialog As PrintPreviewDialog = Nothing
         Try
             '########################################################################
             'Diffusionsoptimierung
@@ -258,6 +262,9 @@ Partial Public Class CtrlRecipeEditor
                     MessageBox.Show(zugriff.translateText(102, m_ECS_Sprachkuerzel, "Es gibt aktuell keine Seiten zu drucken") + ".", _
                             zugriff.translateText(106, m_ECS_Sprachkuerzel, "Rezept drucken"), _
                             MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
+                    fg_programm.reSetFixedRowsForPrinting()
+                    fg_programm.stelleFokusWiederHer()
+                    prevdruckdialog.Dispose()
                     Exit Sub
                 End If
 
@@ -273,6 +280,7 @@ Partial Public Class CtrlRecipeEditor
                 ' Restores the grid layout and focus whether or not anything was printed.
                 fg_programm.reSetFixedRowsForPrinting()
                 fg_programm.stelleFokusWiederHer()
+                prevdruckdialog.Dispose()
                 tab_ctrl.Update()
 
             ElseIf fehlercodeOPT <> HlpRezeptEditor.enOptimierungsCheckFehlermeldung.alles_korrekt_aber_keine_Optimierung_vorhanden Then
@@ -300,6 +308,9 @@ Partial Public Class CtrlRecipeEditor
                 (zugriff.translateText(1813, m_ECS_Sprachkuerzel, "Fehler")), _
                 MessageBoxButtons.OK, MessageBoxIcon.Error)
             fg_programm.stelleFokusWiederHer()
+            If prevdruckdialog IsNot Nothing Then
+                prevdruckdialog.Dispose()
+            End If
         End Try
     End Sub
 
