@@ -1887,7 +1887,7 @@ Partial Class CtrlRecipeEditor
             Or System.Windows.Forms.AnchorStyles.Left) _
             Or System.Windows.Forms.AnchorStyles.Right, System.Windows.Forms.AnchorStyles)
         Me.ch_sollwert_graph.Aspect.ZOffset = 0R
-        Me.ch_sollwert_graph.Axes.Bottom.Labels.DateTimeFormat = "hh:mm:ss"
+        Me.ch_sollwert_graph.Axes.Bottom.Labels.DateTimeFormat = "HH:mm:ss"
         Me.ch_sollwert_graph.Axes.Bottom.Title.Font.Name = "Arial Unicode MS"
         Me.ch_sollwert_graph.Axes.Left.Labels.Font.Name = "Arial Unicode MS"
         Me.ch_sollwert_graph.Axes.Left.Title.Font.Name = "Arial Unicode MS"
