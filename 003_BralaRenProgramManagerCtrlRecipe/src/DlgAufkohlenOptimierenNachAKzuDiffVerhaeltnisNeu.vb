@@ -96,6 +96,11 @@ Public Class DlgAufkohlenOptimierenNachAKzuDiffVerhaeltnisNeu
 
     End Sub
 
+    Private Sub DlgAufkohlenOptimierenNachAKzuDiffVerhaeltnisNeu_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
+        m_Thread.Abort()
+        m_Timer.Stop()
+    End Sub
+
     Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.Click
         fg_programm = Nothing
         fg_kopfdaten = Nothing
@@ -129,9 +134,9 @@ Public Class DlgAufkohlenOptimierenNachAKzuDiffVerhaeltnisNeu
     End Sub
 
     Private Sub m_Timer_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles m_Timer.Tick
-        ' Any thread state other than Running counts as finished: the bar is filled, OK is enabled
+        ' Once the worker is no longer alive the bar is filled, OK is enabled
         ' and the results are shown.
-        If m_Thread.ThreadState = Threading.ThreadState.Running Then
+        If m_Thread.IsAlive Then
             pgb_fortschritt.Value = m_berechnungsschritt
         Else
             pgb_fortschritt.Value = pgb_fortschritt.Maximum
@@ -166,8 +171,9 @@ Public Class DlgAufkohlenOptimierenNachAKzuDiffVerhaeltnisNeu
     ''' </summary>
     Private Sub bt_hilfe_prozessverlauf_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bt_hilfe_prozessverlauf.Click
         Try
-            Dim d = New DlgHelpOptimierungAufkohlanteil
-            d.ShowDialog()
+            Using d = New DlgHelpOptimierungAufkohlanteil
+                d.ShowDialog()
+            End Using
         Catch ex As Exception
             System.Diagnostics.Debug.WriteLine(ex.ToString())
             Se.Monitor.Write(ex)
