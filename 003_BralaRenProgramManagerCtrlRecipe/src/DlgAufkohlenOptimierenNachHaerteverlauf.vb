@@ -121,8 +121,9 @@ ByVal ecs_sprachkuerzel As String)
     Private Sub Cancel_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Cancel_Button.Click
         Try
             Me.m_Thread.Abort()
+            Me.m_Thread.Join()
             Me.m_Timer.Stop()
-            ' Abort comes first so the worker is asked to stop before its changes to recipe and
+            ' Abort and Join come first so the worker has stopped before its changes to recipe and
             ' process are reverted.
             Me.fg_programm.macheHaerteverlaufOptimierungRueckgaengig(Me.m_recipe, Me.m_PvAt_abschnitt + 1, Me.m_PvAt_before_result, Me.m_Prozess, Me.m_DiffSim)
 
@@ -141,6 +142,21 @@ ByVal ecs_sprachkuerzel As String)
         End Try
         Me.DialogResult = DialogResult.Cancel
         Me.Close()
+    End Sub
+
+    Private Sub DlgAufkohlenOptimieren_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+        If Me.m_recipe Is Nothing Then Return
+        Try
+            Me.m_Thread.Abort()
+            Me.m_Thread.Join()
+            Me.m_Timer.Stop()
+            Me.fg_programm.macheHaerteverlaufOptimierungRueckgaengig(Me.m_recipe, Me.m_PvAt_abschnitt + 1, Me.m_PvAt_before_result, Me.m_Prozess, Me.m_DiffSim)
+        Catch ex As Exception
+            Write(ex)
+            System.Diagnostics.Debug.WriteLine(ex.ToString)
+        End Try
+        m_recipe = Nothing
+        Me.DialogResult = DialogResult.Cancel
     End Sub
 
 #End Region
@@ -213,6 +229,7 @@ ByVal ecs_sprachkuerzel As String)
                 System.Diagnostics.Debug.WriteLine(ex2.ToString)
                 Write(ex2)
             End Try
+            Me.m_recipe = Nothing
             Me.DialogResult = DialogResult.Cancel
             Me.Close()
         End Try
@@ -225,8 +242,9 @@ ByVal ecs_sprachkuerzel As String)
 
     Private Sub bt_hilfe_prozessverlauf_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bt_hilfe_prozessverlauf.Click
         Try
-            Dim info As New DlgHelpOptimierungHaerteverlauf
-            info.ShowDialog()
+            Using info As New DlgHelpOptimierungHaerteverlauf
+                info.ShowDialog()
+            End Using
 
         Catch ex As Exception
             System.Diagnostics.Debug.WriteLine(ex.ToString)
