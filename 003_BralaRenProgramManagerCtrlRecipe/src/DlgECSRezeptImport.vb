@@ -164,12 +164,15 @@ Public Class DlgECSRezeptImport
     Private Sub importieren()
         m_counter_import_fehler = 0
         m_counter_rezepte_importiert = 0
-        m_rezepte_einlesen_timer.Start()
+        Dim pfad As String = CStr(Me.Invoke(New Func(Of String)(Function() tb_durchsuchen.Text)))
+        Me.Invoke(New MethodInvoker(AddressOf m_rezepte_einlesen_timer.Start))
         m_import_fehlertexte.Clear()
         m_abbrechen_rezepte_importieren = False
-        ' While this call runs, the timer reads m_counter_rezepte_importiert, m_import_fehlertexte
-        ' and m_ist_Rezepte_importieren_fertig.
-        m_import_OK = AnwRezeptverwaltung.importiereECS2000Rezepte(tb_durchsuchen.Text, m_abbrechen_rezepte_importieren, m_counter_rezepte_importiert, m_import_fehlertexte, m_ecs_sprachkuerzel, m_ecs_export, m_ist_Rezepte_importieren_fertig, m_standard_procstep_catalog)
+        ' While this call runs, the timer reads m_counter_rezepte_importiert and m_import_fehlertexte.
+        ' m_ist_Rezepte_importieren_fertig is set once the result has been assigned.
+        Dim fertig As Boolean = False
+        m_import_OK = AnwRezeptverwaltung.importiereECS2000Rezepte(pfad, m_abbrechen_rezepte_importieren, m_counter_rezepte_importiert, m_import_fehlertexte, m_ecs_sprachkuerzel, m_ecs_export, fertig, m_standard_procstep_catalog)
+        m_ist_Rezepte_importieren_fertig = fertig
     End Sub
 
     ''' <summary>
