@@ -25,7 +25,6 @@ Public Class DlgGeraetezuordnungMehrfach
                             ecs_sprache.translateText(1705, m_ecs_sprachkuerzel, "Es ist ein unerwarteter Fehler aufgetreten"), _
                             MessageBoxButtons.OK, MessageBoxIcon.Error)
             DialogResult = Windows.Forms.DialogResult.Cancel
-            Close()
         Else
             ' Preselect the first group so both properties return a group even if the user never
             ' clicks.
@@ -40,6 +39,10 @@ Public Class DlgGeraetezuordnungMehrfach
         OK_Button.Text = ecs_sprache.translateText(301, m_ecs_sprachkuerzel, "OK")
         Cancel_Button.Text = ecs_sprache.translateText(300, m_ecs_sprachkuerzel, "Abbrechen")
         Me.Size = New Size(499, 263)
+        If lv_gruppen.Items.Count <= 0 Then
+            DialogResult = Windows.Forms.DialogResult.Cancel
+            Close()
+        End If
     End Sub
 
     Public ReadOnly Property AnlagenRefNo() As Integer
