@@ -57,9 +57,9 @@ Public Class DlgHelpProzessverlauf
         lb_russgrenze.Text = sText
 
 
-        ' Size is the outer window size. The designer sets ClientSize to the same 880 x 458, so
-        ' the client area here ends up smaller by the border and caption.
-        Size = New Size(880, 458)
+        ' ClientSize is the inner area. The designer sets ClientSize to the same 880 x 458, so
+        ' the border and caption are added outside it.
+        ClientSize = New Size(880, 458)
 
     End Sub
 End Class
