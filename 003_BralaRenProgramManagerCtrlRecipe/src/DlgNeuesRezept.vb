@@ -11,6 +11,7 @@ Public Class DlgNeuesRezept
     ''' </summary>
     Dim m_rezepttyp As AnwKonfiguration.enRezeptTyp = AnwKonfiguration.enRezeptTyp.Standard
     Dim m_ECS_Sprachkuerzel As String
+    Dim m_konfigUngueltig As Boolean = False
 
 
     Sub New(ByRef ecs_export As AnwECSExport, ecs_sprachkuerzel As String, ByVal simulationsmodus As Boolean)
@@ -46,7 +47,8 @@ Public Class DlgNeuesRezept
             If bOK = False Then
                 MessageBox.Show(ecs_sprache.translateText(3500, m_ECS_Sprachkuerzel, "Die Geräte-Konfig ist ungültig") & "! (CRC-Check-B)", ecs_sprache.translateText(1813, m_ECS_Sprachkuerzel, "Fehler"), MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
-                Me.Close()
+                m_konfigUngueltig = True
+                Exit For
             End If
         Next
         If simulationsmodus = False Then
@@ -140,6 +142,11 @@ Public Class DlgNeuesRezept
         lb_ofengruppen.Text = ecs_sprache.translateText(1709, m_ECS_Sprachkuerzel, "Gruppen")
 
         Me.Size = New Size(452, 198)
+
+        If m_konfigUngueltig Then
+            Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
+            Me.Close()
+        End If
 
     End Sub
 
