@@ -170,6 +170,7 @@ Public Class DlgRezeptKopieren
         Else
             m_werkstoff = Nothing
         End If
+        dlgWStoffDB.Dispose()
 
     End Sub
 
