@@ -106,18 +106,20 @@ Public Class DlgRezeptWiederherstellen
         Me.m_wiederherstellen_fehlertexte.Clear()
         m_abbrechen_rezepte_wiederherstellen = False
 
-        ' The tick handler reads the message list, the counter and the finished flag passed here;
-        ' it learns of progress and completion only through these.
+        ' The tick handler reads the message list and the counter passed here, and the finished flag
+        ' set once the result is stored; it learns of progress and completion only through these.
+        Dim ist_fertig As Boolean = False
         Me.m_wiederherstell_OK = AnwRezeptverwaltung.stelleXMLRezepteWiederher( _
                     m_abbrechen_rezepte_wiederherstellen, _
                     m_wiederherstellen_fehlertexte, _
                     m_ecs_sprachkuerzel, _
                     m_ecs_export, _
-                    m_ist_Rezepte_wiederherstellen_fertig, _
+                    ist_fertig, _
                     m_file_liste, _
                     m_ist_DiffSim, _
                     Me.m_counter_rezepte_wiederhergestellt _
                     )
+        Me.m_ist_Rezepte_wiederherstellen_fertig = True
 
 
     End Sub
