@@ -30,7 +30,7 @@ Public Class DlgVfsAbschnittszeit
             ' Seconds are split into whole hours and leftover minutes, e.g. 5400 s gives 1 h 30
             ' min. A negative time shows as 00:00.
             anzahl_h = Math.Floor(before_segment_abschnittszeit / 3600)
-            anzahl_m = (before_segment_abschnittszeit - anzahl_h * 3600) / 60
+            anzahl_m = (before_segment_abschnittszeit - anzahl_h * 3600) \ 60
             If anzahl_m < 0 Then
                 anzahl_m = 0
             End If
