@@ -125,11 +125,11 @@ Public Class DlgVfsSpurUnd
 
             Dim row_idx As Integer = getRowIndexFromSteuerspurNo(verriegelte_st_No)
 
-            ' The loop stops at the first interlocked track that has no row in this grid and
-            ' returns False, without checking the rest.
+            ' An interlocked track that has no row in this grid is skipped, and the rest are
+            ' still checked.
             If row_idx = -1 Then
                 ' Steuerspur nicht verfügbar
-                Return False
+                Continue For
             End If
 
             ' A cell that was never set gives False through CBool.
