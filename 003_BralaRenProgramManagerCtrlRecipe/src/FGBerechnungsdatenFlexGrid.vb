@@ -229,6 +229,11 @@ Public Class FGBerechnungsdatenFlexGrid
             Return
         End If
 
+        If Me.Cols(c1)(r1) Is Nothing Then
+            Me.Cols(c1)(r1) = m_beforeedit
+            Return
+        End If
+
         Dim eing_value As String = p_recipe.KonfigDeprecatedDontUseIt.korrigiereDisplayFormatFuerDiffusion(getAufkohlKonfigMappingByGridindex(r1), Me.Cols(c1)(r1).ToString)
         ' A result of Nothing rejects the entry. The text saved by BeforeTryToEdit goes back
         ' into the cell, and there is no status change, preview reset or simulation update.
