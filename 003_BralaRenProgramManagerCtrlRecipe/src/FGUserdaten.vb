@@ -505,14 +505,14 @@ Public Class FGUserdaten
                l_konfiguration.DataType = ICUserdataSetKonfig.enDataType.CT_Time Then
                 If My.Application.Culture.NumberFormat.NumberDecimalSeparator.Equals(".") Then
                     If l_konfiguration.DataAttributeHidden Then
-                        Me.Rows(l_row).Item(enColContent.Wert) = CStr(Me.Rows(l_row).Item(enColContent.Hidden_Value)).Replace(",", ".")
+                        Me.Rows(l_row).Item(enColContent.Hidden_Value) = CStr(Me.Rows(l_row).Item(enColContent.Hidden_Value)).Replace(",", ".")
                     Else
                         Me.Rows(l_row).Item(enColContent.Wert) = CStr(Me.Rows(l_row).Item(enColContent.Wert)).Replace(",", ".")
                     End If
                 End If
                 If My.Application.Culture.NumberFormat.NumberDecimalSeparator.Equals(",") Then
                     If l_konfiguration.DataAttributeHidden Then
-                        Me.Rows(l_row).Item(enColContent.Wert) = CStr(Me.Rows(l_row).Item(enColContent.Hidden_Value)).Replace(".", ",")
+                        Me.Rows(l_row).Item(enColContent.Hidden_Value) = CStr(Me.Rows(l_row).Item(enColContent.Hidden_Value)).Replace(".", ",")
                     Else
                         Me.Rows(l_row).Item(enColContent.Wert) = CStr(Me.Rows(l_row).Item(enColContent.Wert)).Replace(".", ",")
                     End If
@@ -538,14 +538,14 @@ Public Class FGUserdaten
                   l_konfiguration.DataType = ICUserdataSetKonfig.enDataType.CT_Time Then
                     If My.Application.Culture.NumberFormat.NumberDecimalSeparator.Equals(".") Then
                         If l_konfiguration.DataAttributeHidden Then
-                            Me.Rows(l_row).Item(enColContent.Wert) = CStr(Me.Rows(l_row).Item(enColContent.Hidden_Value)).Replace(",", ".")
+                            Me.Rows(l_row).Item(enColContent.Hidden_Value) = CStr(Me.Rows(l_row).Item(enColContent.Hidden_Value)).Replace(",", ".")
                         Else
                             Me.Rows(l_row).Item(enColContent.Wert) = CStr(Me.Rows(l_row).Item(enColContent.Wert)).Replace(",", ".")
                         End If
                     End If
                     If My.Application.Culture.NumberFormat.NumberDecimalSeparator.Equals(",") Then
                         If l_konfiguration.DataAttributeHidden Then
-                            Me.Rows(l_row).Item(enColContent.Wert) = CStr(Me.Rows(l_row).Item(enColContent.Hidden_Value)).Replace(".", ",")
+                            Me.Rows(l_row).Item(enColContent.Hidden_Value) = CStr(Me.Rows(l_row).Item(enColContent.Hidden_Value)).Replace(".", ",")
                         Else
                             Me.Rows(l_row).Item(enColContent.Wert) = CStr(Me.Rows(l_row).Item(enColContent.Wert)).Replace(".", ",")
                         End If
