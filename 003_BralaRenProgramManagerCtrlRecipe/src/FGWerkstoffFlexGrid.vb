@@ -197,6 +197,8 @@ Public Class FGWerkstoffFlexGrid
             m_sperre_eingabe = False
         Catch ex As Exception
             Debug.WriteLine(ex.ToString())
+        Finally
+            m_sperre_eingabe = False
         End Try
 
     End Sub
@@ -262,6 +264,8 @@ Public Class FGWerkstoffFlexGrid
             m_sperre_eingabe = False
         Catch ex As Exception
             Debug.WriteLine(ex.ToString())
+        Finally
+            m_sperre_eingabe = False
         End Try
     End Sub
 
@@ -290,7 +294,9 @@ Public Class FGWerkstoffFlexGrid
                                     MyMsgBox.enMsgBoxType.Yes_No_Box,
                                     Sprachzugriff.translateText(4652, m_aktueller_DORDANOR_Sprachkuerzel, "Werkstoff-Werte sind im unzulässigen Bereich"), m_aktueller_DORDANOR_Sprachkuerzel)
 
-            If frmMsgBox.ShowDialog() = System.Windows.Forms.DialogResult.Yes Then
+            Dim dlgErgebnis = frmMsgBox.ShowDialog()
+            frmMsgBox.Dispose()
+            If dlgErgebnis = System.Windows.Forms.DialogResult.Yes Then
                 werkstoff.kappeMaxWerteNachKonfig(p_recipe.KonfigDeprecatedDontUseIt)
             Else
                 Exit Sub
@@ -441,6 +447,10 @@ Public Class FGWerkstoffFlexGrid
         Else
             ' A result of Nothing means the input could not be turned into a value, and the
             ' cell falls back to the text saved in BeforeTryToEdit.
+            If Me.Cols(c1).Item(r1) Is Nothing Then
+                Me.Cols(c1).Item(r1) = m_beforeedit
+                Exit Sub
+            End If
             wert = p_recipe.KonfigDeprecatedDontUseIt.korrigiereDisplayFormatFuerDiffusion(getAufkohlKonfigMappingByGridindex(r1), Me.Cols(c1).Item(r1).ToString())
 
             If wert Is Nothing Then
