@@ -103,7 +103,7 @@ Public Class HlpLoopChecker
                     & " " & loop1.No & "! " & spr.translateText(3744, dordanor_sprachkuerzel, "Zielsegment ist kleiner als Startsegment") & "!"
 
                 Return False
-            ElseIf loop1.Wiederholungen = 0 And (loop1.VonSegment <> 0 Or loop1.BisSegment <> 0) Then
+            ElseIf (loop1.Wiederholungen = 0 Or loop1.Wiederholungen > max_repeats) And (loop1.VonSegment <> 0 Or loop1.BisSegment <> 0) Then
                 If Not error_text Is Nothing Then _
                     error_text = spr.translateText(3742, dordanor_sprachkuerzel, "Fehler in der Schleife") _
                     & " " & loop1.No & "! " & spr.translateText(3745, dordanor_sprachkuerzel, "Anzahl der Wiederholungen ist falsch") & "!"
