@@ -179,12 +179,12 @@ Public Class HlpProgrammabschnitt
         Dim val As Double
         Dim bval As Boolean
 
-        For Each val In m_sollwerte
-            val = 0
+        For x As Integer = 0 To m_sollwerte.Length - 1
+            m_sollwerte(x) = val
         Next
 
-        For Each bval In m_steuerspuren
-            bval = False
+        For x As Integer = 0 To m_steuerspuren.Length - 1
+            m_steuerspuren(x) = bval
         Next
     End Sub
 
