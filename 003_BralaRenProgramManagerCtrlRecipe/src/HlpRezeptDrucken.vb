@@ -62,6 +62,7 @@ Public Class HlpRezeptDrucken
                     ' Magenta pixels in the logo file print as transparent.
                     myBitmapCustomerPrintLogo.MakeTransparent(Color.Magenta)
                     e.Graphics.DrawImage(myBitmapCustomerPrintLogo, leftMargin, topMargin, myImage_width, myImage_height)
+                    myBitmapCustomerPrintLogo.Dispose()
                 ElseIf BralaRen.ProgramManager.ProgramManagerCommon.AnwECSRegistry.existsCustomerLogo Then
                     Debug.WriteLine("CustomerLogo: " & BralaRen.ProgramManager.ProgramManagerCommon.AnwECSRegistry.LayoutCustomerLogoDateinamePlusPfad)
                     Dim myBitmapCustomerLogo As Bitmap
@@ -73,6 +74,7 @@ Public Class HlpRezeptDrucken
 
                     myBitmapCustomerLogo.MakeTransparent(Color.Magenta)
                     e.Graphics.DrawImage(myBitmapCustomerLogo, leftMargin, topMargin, myImage_width, myImage_height)
+                    myBitmapCustomerLogo.Dispose()
                 End If
             Else
                 If BralaRen.ProgramManager.ProgramManagerCommon.AnwECSRegistry.EldetixLogoInDruckFusszeileAusblenden = False Then
@@ -264,6 +266,8 @@ Public Class HlpRezeptDrucken
                     g1.DrawImage(p_frmMain.ch_haerte.Bitmap, 0, 0, bitmap1.Width + 1, bitmap1.Height)
 
                     e.Graphics.DrawImage(bitmap1, myLeftMargin, 90)
+                    g1.Dispose()
+                    bitmap1.Dispose()
 
                     p_frmMain.ch_haerte.Size = GRID_SIZE_BACKUP
 
@@ -284,6 +288,8 @@ Public Class HlpRezeptDrucken
                     g_prozessverlauf.DrawImage(p_frmMain.ch_prozessverlauf.Bitmap, 0, 0, bitmap_prozessverlauf.Width + 1, bitmap_prozessverlauf.Height)
 
                     e.Graphics.DrawImage(bitmap_prozessverlauf, myLeftMargin, 90)
+                    g_prozessverlauf.Dispose()
+                    bitmap_prozessverlauf.Dispose()
 
                     p_frmMain.ch_prozessverlauf.Size = GRID_SIZE_BACKUP
                     addFooter(e, myLeftMargin, e.PageSettings.Landscape)
@@ -298,9 +304,18 @@ Public Class HlpRezeptDrucken
 
             ' The orientation of the following page is set only after the current page is drawn,
             ' because getNextSeite has already advanced the index.
-            e.PageSettings.Landscape = m_ablauf.getLandscapeOfNextPage
+            If nextSeite.IstLetzteSeite Then
+                DefaultPageSettings.Landscape = m_ablauf.getLandscapeOfFirstPage
+            Else
+                DefaultPageSettings.Landscape = m_ablauf.getLandscapeOfNextPage
+            End If
+            e.PageSettings.Landscape = DefaultPageSettings.Landscape
         End If
 
+        myBrush.Dispose()
+        myIcohsFont.Dispose()
+        myIcohsFontSmallBold.Dispose()
+        myIcohsFontSmall.Dispose()
     End Sub
 
     ''' <summary>
@@ -377,6 +392,10 @@ Public Class HlpRezeptDrucken
 
         End If
 
+        myBrush.Dispose()
+        myIcohsFont.Dispose()
+        myIcohsFontSmallBold.Dispose()
+        myIcohsFontSmall.Dispose()
     End Sub
 
     ''' <summary>
@@ -399,6 +418,8 @@ Public Class HlpRezeptDrucken
             End If
         End If
 
+        myBrush.Dispose()
+        myIcohsFontSmall.Dispose()
     End Sub
 
     ''' <summary>
