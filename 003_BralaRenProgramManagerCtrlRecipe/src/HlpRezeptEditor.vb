@@ -663,7 +663,7 @@ Public Class HlpRezeptEditor
         ' the grid shows automatically computed values as well.
         fg_werkstoff.setValueByAufkohlenKonfigMapping(AnwKonfiguration.enAufkohlenKonfigMapping.Legierungsfaktor, p_recipe.KonfigDeprecatedDontUseIt.korrigiereDisplayFormatFuerDiffusion(AnwKonfiguration.enAufkohlenKonfigMapping.Legierungsfaktor, getLegierungsfaktor(fg_werkstoff, p_Werkstoff, wird_LegFak_auto_berechnet, p_recipe).ToString))
         fg_werkstoff.setValueByAufkohlenKonfigMapping(AnwKonfiguration.enAufkohlenKonfigMapping.Carbidgrenze, p_recipe.KonfigDeprecatedDontUseIt.korrigiereDisplayFormatFuerDiffusion(AnwKonfiguration.enAufkohlenKonfigMapping.Carbidgrenze, getCarbidgrenze(fg_werkstoff, p_Werkstoff, wird_CarbidGrz_auto_berechnet, p_recipe).ToString))
-        fg_kopfdaten.setValueByAufkohlenKonfigMapping(AnwKonfiguration.enAufkohlenKonfigMapping.C_Gehalt_Fuer_Grenzhaerte, AnwKonfiguration.korrigiereDisplayFormat(enDisplayFormate.Integer_MinutebasiertZu_SimZeit, p_Werkstueck.GrenzKohlenstoff.ToString))
+        fg_kopfdaten.setValueByAufkohlenKonfigMapping(AnwKonfiguration.enAufkohlenKonfigMapping.C_Gehalt_Fuer_Grenzhaerte, p_recipe.KonfigDeprecatedDontUseIt.korrigiereDisplayFormatFuerDiffusion(AnwKonfiguration.enAufkohlenKonfigMapping.C_Gehalt_Fuer_Grenzhaerte, p_Werkstueck.GrenzKohlenstoff.ToString))
 
 
         ' The two getters run again after the write-back. With automatic calculation off, they now
@@ -1022,7 +1022,7 @@ Public Class HlpRezeptEditor
                     diffsim.OptimierungIstAbgeschlossenOderErfolgtJetzt()
                     Return True
 
-                ElseIf abschnitt_nr > 0 Then
+                ElseIf abschnitt_nr >= 0 Then
                     'optimiere Aufkohlung 
                     If Not diffsim.istOptimiertOderMussNichtOptimiertWerden Then
                         p_frmMain.reset_Diffberechnung(False)
@@ -1065,7 +1065,7 @@ Public Class HlpRezeptEditor
                                 If inputBox01.Result Then
                                     If loops_fehlertext Is Nothing Then
                                         ' fehlertyp is not set on this path. It still holds
-                                        ' alles_korrekt, because abschnitt_nr > 0 is only possible
+                                        ' alles_korrekt, because abschnitt_nr >= 0 is only possible
                                         ' after istRezeptBezueglichOptimierungKorrekt reported
                                         ' alles_korrekt.
                                         Return True
