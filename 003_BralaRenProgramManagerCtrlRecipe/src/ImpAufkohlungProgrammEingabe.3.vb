@@ -238,12 +238,12 @@ Partial Public Class ImpAufkohlungProgrammEingabe
           Return False
         End If
 
-        If TryCast(spalte(0), HlpProgrammabschnitt).Steuerspur(ziel_aufkohlanteil_spur_no) Then
+        If ziel_aufkohlanteil_spur_no <> -1 AndAlso TryCast(spalte(0), HlpProgrammabschnitt).Steuerspur(ziel_aufkohlanteil_spur_no - 1) Then
           Debug.WriteLine("# istAKRezeptMitOptimierung: ChinaModus gefunden!")
           Return True
         End If
 
-        If TryCast(spalte(0), HlpProgrammabschnitt).Steuerspur(haerteverlauf_spur_no) Then
+        If haerteverlauf_spur_no <> -1 AndAlso TryCast(spalte(0), HlpProgrammabschnitt).Steuerspur(haerteverlauf_spur_no - 1) Then
           Debug.WriteLine("# istAKRezeptMitOptimierung: Härteverlauf gefunden!")
           Return True
         End If
