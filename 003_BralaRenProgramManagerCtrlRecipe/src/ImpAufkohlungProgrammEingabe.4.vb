@@ -38,7 +38,7 @@ Partial Public Class ImpAufkohlungProgrammEingabe
     ''' exactly when the end condition is AT.
     ''' </summary>
     Private Shared Sub setDiffKalkEndeSteuerung(abschnittszeit_min As Long, sollwert_temperatur As Integer, sollwert_prozent_At As Double, ByRef p_Schritt As SEProzess.ProzessSchritt, ByRef p_AbschnittszeitDarfGeaendertWerden As Boolean, steuerspur_abschnittszeit As Boolean, steuerspur_at_eingabe As Boolean, steuer_china As Boolean, steuer_haerteverlauf As Boolean, steuer_cpegel As Boolean, steuer_autodiff As Boolean, steuer_randc As Boolean, steuer_russgrenze As Boolean, p_procstep_id As AnwKonfiguration.enProcessStepWerteID)
-        If CShort(steuerspur_abschnittszeit) + CShort(steuerspur_at_eingabe) + CShort(steuer_china) + CShort(steuer_haerteverlauf) > 1 Then
+        If Math.Abs(CShort(steuerspur_abschnittszeit) + CShort(steuerspur_at_eingabe) + CShort(steuer_china) + CShort(steuer_haerteverlauf)) > 1 Then
             Throw New Exception("ImpAufkohlungProgrammEingabe.setDiffKalkEndeSteuerung -> Stp.Abschnittszeit + Stp.AT-Eingabe = true")
         End If
 
