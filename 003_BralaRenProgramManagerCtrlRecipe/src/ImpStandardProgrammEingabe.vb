@@ -19,7 +19,8 @@ Public Class ImpStandardProgrammEingabe
     Private m_combobox_editor As New DevComponents.DotNetBar.Controls.ComboBoxEx
 
     ''' <summary>
-    ''' Holds the step last written by initProcstep or initProgHelpAbschnitt; it is one value
+    ''' Holds the step last written by initProcstep or initProgHelpAbschnitt, or read by
+    ''' BeforeTryToEditSollwert for the column about to be edited; it is one value
     ''' for the whole grid, not one per column.
     ''' </summary>
     Private m_old_procstep_no As Int16 = 0
@@ -288,6 +289,7 @@ Public Class ImpStandardProgrammEingabe
         fg.Cols.Item(c1).ComboList = ""
 
         If r1 = 2 Then
+            OldProcstepNo = ProcstepNo(fg, c1)
             m_combobox_editor = Nothing
             m_combobox_editor = New DevComponents.DotNetBar.Controls.ComboBoxEx
             m_combobox_editor.DropDownStyle = ComboBoxStyle.DropDownList
@@ -484,6 +486,7 @@ Public Class ImpStandardProgrammEingabe
             Catch ex1 As Exception
                 Monitor.Write(ex1)
             End Try
+            m_eingabe_ist_gesperrt = False
         Catch ex As Exception
             Debug.WriteLine("ex n.ok -> ImpStandardProgrammEingabe.AfterTryToEditSollwert " + ex.ToString)
             Try
@@ -493,6 +496,7 @@ Public Class ImpStandardProgrammEingabe
                 Monitor.Msg(Monitor.Type.Warning, ex.ToString)
                 Debug.WriteLine("ex n1.ok -> ImpStandardProgrammEingabe.AfterTryToEditSollwert -> alten Wert zurückschreiben " + ex.ToString)
             End Try
+            m_eingabe_ist_gesperrt = False
         End Try
 
 
@@ -998,6 +1002,7 @@ Public Class ImpStandardProgrammEingabe
                     If item.Index = selected_sollwert_no Then Exit For
                     i += 1
                 Next item
+                If i >= cob_sollwerte.Items.Count Then i = 0
                 cob_sollwerte.SelectedIndex = i
             ElseIf Not (cob_sollwerte.SelectedIndex > 0 And cob_sollwerte.SelectedIndex < cob_sollwerte.Items.Count) Then
                 cob_sollwerte.SelectedIndex = 0
@@ -1416,9 +1421,9 @@ Public Class ImpStandardProgrammEingabe
         'zeichne die Strichgrafik der Spur
         For i As Int32 = 0 To m_steuerspurchart_abstand * (p_recipe.KonfigDeprecatedDontUseIt.getSteuerspurAnzahl - ignoriere_doppelt_sichtbare_abschnitte_in_anderen_segmanten) - 1
 
-            ' Labels go at i Mod 3 = 0 (off text) and i Mod 3 = 1 (on text) for track Floor(i
-            ' / 3) + 1. The third unit of each band gets no label.
-            Dim index_left As Int16 = Math.Floor(i / m_steuerspurchart_abstand) + 1
+            ' Labels go at i Mod 3 = 0 (off text) and i Mod 3 = 1 (on text) for the shown track
+            ' at position Floor(i / 3) + 1. The third unit of each band gets no label.
+            Dim index_left As Int16 = getSichtbareSteuerspurNo(p_recipe, Math.Floor(i / m_steuerspurchart_abstand) + 1)
 
             If i Mod m_steuerspurchart_abstand = 0 Then
                 ch_graph.Axes.Left.Labels.Items.Add(i, p_recipe.KonfigDeprecatedDontUseIt.Steuerspur(index_left).DeactivText)
@@ -1430,6 +1435,20 @@ Public Class ImpStandardProgrammEingabe
 
 
     End Sub
+
+    ''' <summary>
+    ''' Number of the shown track at 1-based position among the shown tracks.
+    ''' </summary>
+    Private Function getSichtbareSteuerspurNo(ByRef p_recipe As AnwRezept, ByVal position As Int32) As Int16
+        Dim n As Int32 = 0
+        For Each steuerspur As AnwKonfiguration.ICSteuerspurKonfig In p_recipe.KonfigDeprecatedDontUseIt.Steuerspuren
+            If steuerspur.InGraphAnzeigen Then
+                n += 1
+                If n = position Then Return steuerspur.No
+            End If
+        Next steuerspur
+        Return position
+    End Function
 
     ''' <summary>
     ''' Axis step from total minutes. Example: 120 gives 5, 30 gives 1, 5 gives 0.25.
