@@ -278,6 +278,7 @@ Public Class ImpStandardProgrammEingabeTMS
 		' Row 2 gets a procstep drop-down. It is told whether this is the first program column and
 		' which procstep stands to the left (-1 if none).
 		If r1 = 2 Then 'procsteo_no
+			OldProcstepNo = CShort(ProcstepNo(fg, c1))
 			m_combobox_editor = Nothing
 			m_combobox_editor = New DevComponents.DotNetBar.Controls.ComboBoxEx
 			m_combobox_editor.DropDownStyle = ComboBoxStyle.DropDownList
@@ -948,6 +949,7 @@ Public Class ImpStandardProgrammEingabeTMS
 					End If
 					new_index += 1
 				Next
+				If new_index >= cob_sollwerte.Items.Count Then new_index = 0
 				cob_sollwerte.SelectedIndex = new_index
 			Else
         ' After Clear, the index is no longer a valid selection, so this falls back to the first
@@ -1362,9 +1364,10 @@ Public Class ImpStandardProgrammEingabeTMS
     'zusätzlich erzeuge link achsen klassen
     For follower As Integer = 0 To m_steuerspurchart_abstand * (p_recipe.KonfigDeprecatedDontUseIt.getSteuerspurAnzahl - numberNoLayerSollwerte) - 1
       ' numberNoLayerSollwerte here is the hidden-track count left from the last column processed,
-      ' or 0 if there is no program column. Label band k is taken from Steuerspur(k + 1):
+      ' or 0 if there is no program column. Label band k is taken from the k-th shown track:
       ' DeactivText at 3k and ActivText at 3k + 1.
-      Dim spur_no As Short = Math.Floor(follower / m_steuerspurchart_abstand) + 1
+      Dim spur_no As Short = getSteuerspurNoVonBand(p_recipe, CInt(Math.Floor(follower / m_steuerspurchart_abstand)))
+      If spur_no < 1 Then Exit For
       If follower Mod m_steuerspurchart_abstand = 0 Then
         ch_graph.Axes.Left.Labels.Items.Add(follower, p_recipe.KonfigDeprecatedDontUseIt.Steuerspur(spur_no).DeactivText)
       End If
@@ -1373,6 +1376,17 @@ Public Class ImpStandardProgrammEingabeTMS
       End If
     Next
   End Sub
+
+  Private Function getSteuerspurNoVonBand(ByRef p_recipe As AnwRezept, ByVal band As Integer) As Short
+    Dim sichtbar As Integer = 0
+    For Each sp As AnwKonfiguration.ICSteuerspurKonfig In p_recipe.KonfigDeprecatedDontUseIt.Steuerspuren
+      If sp.InGraphAnzeigen Then
+        If sichtbar = band Then Return sp.No
+        sichtbar += 1
+      End If
+    Next
+    Return 0
+  End Function
 
   ''' <summary>
   ''' liefert die zeitachsen-incrementierung auf grund der programmgesamtzeit, muss gepruft werden
@@ -1441,10 +1455,9 @@ Public Class ImpStandardProgrammEingabeTMS
 	''' <remarks></remarks>
   Public Function getSteuerspurVomVorherigenAbschnitt(ByRef fg As ProgrammFlexGrid, ByVal col_index As Integer, ByVal p_track_no As Integer, ByRef p_recipe As AnwRezept, ByVal procstep_no As Integer) As Boolean Implements IfProgrammEingabe.getSteuerspurVomVorherigenAbschnitt
 
-    ' Only columns to the right of the first program column supply their stored track state. The
-    ' first program column and the fixed columns fall back to the track configured for
-    ' procstep_no.
-    If col_index > FixedColumns Then
+    ' Program columns, including the first one, supply their stored track state. The fixed
+    ' columns fall back to the track configured for procstep_no.
+    If col_index >= FixedColumns Then
       Return CType(fg.Cols(col_index)(0), HlpProgrammabschnitt).Steuerspur(p_track_no - 1)
     Else
       Return p_recipe.KonfigDeprecatedDontUseIt.Proctep(procstep_no)(CShort(p_track_no))
