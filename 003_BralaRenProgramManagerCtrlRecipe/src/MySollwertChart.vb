@@ -66,6 +66,7 @@ Public Class MySollwertChart
         Dim g As Graphics
         g = Graphics.FromImage(printBitmap)
         g.DrawImage(Me.Bitmap, 0, 0, printBitmap.Width + 1, printBitmap.Height + 1)
+        g.Dispose()
 
         'Daten wiederherstellen
         Me.Size = oldSize
