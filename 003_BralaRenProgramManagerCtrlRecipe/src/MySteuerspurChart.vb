@@ -65,6 +65,7 @@ Public Class MySteuerspurChart
         Dim g As Graphics
         g = Graphics.FromImage(printBitmap)
         g.DrawImage(Me.Bitmap, 0, 0, printBitmap.Width + 1, printBitmap.Height + 1)
+        g.Dispose()
 
         'Daten wiederherstellen
         Me.Size = oldSize
