@@ -2,7 +2,7 @@ Public Class MyNumericDoubleInput
     Inherits System.Windows.Forms.NumericUpDown
 
     ''' <summary>
-    ''' Nothing is 0D here, so an out-of-range value before any valid one reverts to 0.
+    ''' Nothing is 0D here, so an out-of-range value before any valid one reverts to 0, or to UserMinium when 0 is outside the range.
     ''' </summary>
     Private _last_valid_value As Decimal = Nothing
     Private _minimum As Double = -150.0
@@ -22,6 +22,9 @@ Public Class MyNumericDoubleInput
 
         ' A value above UserMaxium or below UserMinium is replaced by the last accepted value
         ' rather than clamped to the limit.
+        If Convert.ToDouble(_last_valid_value) < _minimum OrElse Convert.ToDouble(_last_valid_value) > _maximum Then
+            _last_valid_value = Convert.ToDecimal(_minimum)
+        End If
         If Convert.ToDouble(Value) > _maximum Then
             Value = _last_valid_value
         End If
@@ -117,10 +120,16 @@ Public Class NumericTextbox
     Public ReadOnly Property IntValue() As Integer
         Get
             ' Text that is not numeric, including empty text, gives 0.
-            If Not IsNumeric(Me.Text) Then
+            ' Fractions are truncated; values outside the Integer range give 0.
+            Dim d As Decimal
+            If Not IsNumeric(Me.Text) OrElse Not Decimal.TryParse(Me.Text, d) Then
+                Return 0
+            End If
+            d = Decimal.Truncate(d)
+            If d < Integer.MinValue OrElse d > Integer.MaxValue Then
                 Return 0
             Else
-                Return Integer.Parse(Me.Text)
+                Return CInt(d)
             End If
         End Get
     End Property
