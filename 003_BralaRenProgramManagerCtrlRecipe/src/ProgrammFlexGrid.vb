@@ -53,7 +53,7 @@ Public Class ProgrammFlexGrid
     ''' Holds the row remembered by korrigiereSelektionBeiComboboxFokus. -1 means no row is
     ''' remembered.
     ''' </summary>
-    Private m_row_comboboxmerker As Short = 0
+    Private m_row_comboboxmerker As Short = -1
 
 
     Public Sub setFixedRowsForPrinting()
@@ -163,6 +163,8 @@ Public Class ProgrammFlexGrid
         Dim b As Bitmap = New Bitmap(CType(gridimage.Width * zoomFaktor, Integer), CType(gridimage.Height * zoomFaktor, Integer))
         Dim g As Graphics = Graphics.FromImage(b)
         g.DrawImage(gridimage, 0, 0, b.Width + 1, b.Height + 1)
+        g.Dispose()
+        gridimage.Dispose()
         getImageForPrinting = b
 
     End Function
@@ -455,7 +457,10 @@ Public Class ProgrammFlexGrid
                     End If
                     Return getTimeStringToSekunden(x)
                 End If
-                ' A bare number up to 59 is returned as seconds as it stands, including 0.
+                ' A bare number from 0 to 59 is returned as seconds as it stands, including 0.
+                If CInt(zeitstr) < 0 Then
+                    Return UngueltigeZeiteingabe
+                End If
                 Return CInt(zeitstr)
             End If
 
@@ -855,7 +860,7 @@ Public Class ProgrammFlexGrid
         m_imp_programmer.addProgrammabschnittBeimLaden(Me, prog_abschnitt, p_recipe, p_procstep, ecs_sprachkuerzel, uebersetze_sollwerte_spuren_procsteps, uebersetze_spur_ein_aus, index + FixedColumns)
         ' The display is refreshed only when the added column is the grid's last column.
         If index + FixedColumns + 1 = Me.Cols.Count Then
-            Me.Select(1, index)
+            Me.Select(1, index + FixedColumns)
             m_imp_programmer.aktualisiereAnzeige(Me, p_Prozess, p_DiffSim, p_recipe)
             m_imp_programmer.uebersetzeGrid(Me, ecs_sprachkuerzel, uebersetze_sollwerte_spuren_procsteps, uebersetze_spur_ein_aus, p_recipe)
         End If
@@ -1119,7 +1124,7 @@ Public Class ProgrammFlexGrid
 
     Public Sub verschiebeProgrammSchrittNachRechts(ByRef p_recipe As AnwRezept, ByRef p_Prozess As SEProzess, ByRef p_DiffSim As SEDiffusion, ByVal ecs_sprachkuerzel As String, ByVal uebersetze_sollwerte_spuren_procsteps As Boolean, ByVal uebersetze_spur_ein_aus As Boolean)
         If Not IstAufkohlungsprogramm Then
-            If Me.Selection.c1 < Me.Cols.Count - 1 Then
+            If Me.Selection.c1 > Me.FixedColumns And Me.Selection.c1 < Me.Cols.Count - 1 Then
                 Me.Cols.Item(Me.Selection.c1).Move(Me.Selection.c1 + 1)
                 m_imp_programmer.korrigiereGesamteSollwertUebernahmeInDisabledteAbschnitte(Me, p_recipe)
                 m_imp_programmer.aktualisiereAnzeige(Me, p_Prozess, p_DiffSim, p_recipe)
