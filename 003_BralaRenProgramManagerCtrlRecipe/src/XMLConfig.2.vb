@@ -376,15 +376,16 @@ Partial Public Class XMLConfig
                     value_d = CDbl(value)
 
                     'Formatierung als Zeitfeld 
+                    value_d = System.Math.Round((value_d / 1000), 0) * 1000
                     Dim hours_i As Integer = CInt(System.Math.Floor(value_d / (60 * 60 * 1000)))
                     value_d = value_d - (hours_i * (60 * 60 * 1000.0))
 
                     Dim minuts_i As Integer = CInt(System.Math.Floor(value_d / (60 * 1000)))
                     value_d = value_d - (minuts_i * 60 * 1000)
 
-                    ' Seconds are rounded only after hours and minutes are cut off. A
-                    ' remainder of 59500 ms or more therefore shows as 60 and does not carry
-                    ' into the minutes. Hours take at least three digits and grow past 999.
+                    ' The value is rounded to whole seconds before hours and minutes are cut
+                    ' off, so a second rounded up carries into the minutes. Hours take at
+                    ' least three digits and grow past 999.
                     Dim seconds_i As Integer = CInt(System.Math.Round((value_d / 1000), 0))
                     Return hours_i.ToString("000") & ":" & minuts_i.ToString("00") & ":" & seconds_i.ToString("00")
                 Catch ex As Exception
