@@ -426,6 +426,10 @@ Partial Public Class XMLConfig
             Return False
         End If
 
+        If istValueTypeIDGrundsaetzlichAufkohlrelevanterBerechnungswert(p_valuetype_id) = False Then
+            Return False
+        End If
+
         Return Not (SollwertKonfigByWerteID(p_valuetype_id) Is Nothing)
     End Function
 
