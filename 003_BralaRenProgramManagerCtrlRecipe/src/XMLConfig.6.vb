@@ -301,17 +301,24 @@ Partial Public Class XMLConfig
    End Function
 
    ''' <summary>
-   ''' items is cleared first, so repeated calls do not accumulate entries. The off entry is always
-   ''' at position 0.
+   ''' items is cleared first, so repeated calls do not accumulate entries. When the off entry is
+   ''' offered, it is at position 0.
    ''' </summary>
    Public Sub fillComboboxWithSteuerspurValues(ByVal procstep_no As Short, ByVal steuer_no As Short, ByRef items As ComboBox.ObjectCollection, ByVal transalte As Boolean)
       items.Clear()
       Dim ecs_sz As ECS_Sprachzugriff = ECS_Sprachzugriff.getInstance
 
-      ' A locked track offers only the off entry, while a free track offers off and then on. When
-      ' transalte is set, the entries use translated texts instead of the track's own texts.
+      ' A locked track offers only the on entry if SteurspurMustOn is set and otherwise only the off
+      ' entry, while a free track offers off and then on. When transalte is set, the entries use
+      ' translated texts instead of the track's own texts.
       If Proctep(procstep_no).SteuerspurFree(steuer_no) = False Then
-         If transalte = False Then
+         If Proctep(procstep_no).SteurspurMustOn(steuer_no) = True Then
+            If transalte = False Then
+               items.Add(New HlpBooleanInfo(True, Steuerspur(steuer_no).ActivText))
+            Else
+               items.Add(New HlpBooleanInfo(True, ecs_sz.translateText(1324, AnwECSRegistry.Sprachkuerzel, "EIN")))
+            End If
+         ElseIf transalte = False Then
             items.Add(New HlpBooleanInfo(False, Steuerspur(steuer_no).DeactivText))
          Else
             items.Add(New HlpBooleanInfo(False, ecs_sz.translateText(1301, AnwECSRegistry.Sprachkuerzel, "AUS")))
