@@ -188,12 +188,13 @@ Public Class XMLMaterial
                     If subarticleXML.Name = "Material" Then
                         Dim id As Integer = 0
                         ' VB keeps the value of a local declared without an initializer across
-                        ' loop iterations. id is reset to 0 for each Material, but the two dates
-                        ' and the eleven rates are not. An attribute missing from this Material
-                        ' therefore keeps the value read for the Material before it. Only the
-                        ' first Material falls back to DateTime.MinValue and 0.
+                        ' loop iterations. id, the two dates and the eleven rates are therefore
+                        ' reset for each Material. An attribute missing from this Material falls
+                        ' back to DateTime.MinValue and 0.
                         Dim modified, created As DateTime
                         Dim C, Si, Mn, P, S, Cr, Mo, Ni, V, Al, Cu As Double
+                        modified = DateTime.MinValue : created = DateTime.MinValue
+                        C = 0 : Si = 0 : Mn = 0 : P = 0 : S = 0 : Cr = 0 : Mo = 0 : Ni = 0 : V = 0 : Al = 0 : Cu = 0
 
                         Dim normen, namen, internals As List(Of HlpStringInfo)
 
