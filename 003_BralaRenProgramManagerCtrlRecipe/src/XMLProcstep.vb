@@ -190,8 +190,8 @@ Public Class XMLProcstep
         Dim static_poly_punkte_ohne_start_und_ende As New List(Of Point)
         Dim next_element_no As Short = p_verfahrensschritt.getNextFreeElementNo
         ' Base for the fixed offsets (+1, +3, ...) used as pointer targets further down. The
-        ' Aufkohlen and Diffusion cases raise it by one when they insert the optional CO/H2
-        ' element, so every later target moves with the elements.
+        ' Aufkohlen, HeizenAufkohlen and Diffusion cases raise it by one when they insert the
+        ' optional CO/H2 element, so every later target moves with the elements.
         Dim ak_makro_end_element_no As Short = next_element_no
 
         ' Number of the element that follows the optional CO/H2 element: the macro's own
@@ -451,9 +451,10 @@ Public Class XMLProcstep
                         0, 0, 1, p_verfahrensschritt.ProcstepNo)
                     ' In the Spur_Oder element below, only the first exit follows
                     ' next_element_no. The other three are fixed offsets from
-                    ' ak_makro_end_element_no and stay where they are when the CO/H2 element
-                    ' above is inserted.
+                    ' ak_makro_end_element_no, which moves up by one with the CO/H2 element
+                    ' above.
                     next_element_no += 1
+                    ak_makro_end_element_no += 1
                 End If
 
                 ' 2. Steuerspur-Element
@@ -2284,7 +2285,7 @@ Public Class XMLProcstep
         xml_doc.LoadXml(createAufkohlProcstepsXMLString(p_Konfig, p_expand_ak_maktros))
 
         ' Aufkohlungsrezept einlesen
-        Me.readXMLProcstepsOPT2(xml_doc.OuterXml, ecs_sprachkuerzel, p_Konfig, p_expand_ak_maktros, p_read_configurator_relevant_things, verfahrensschritte)
+        crc_check = Me.readXMLProcstepsOPT2(xml_doc.OuterXml, ecs_sprachkuerzel, p_Konfig, p_expand_ak_maktros, p_read_configurator_relevant_things, verfahrensschritte)
     End Sub
 
 
