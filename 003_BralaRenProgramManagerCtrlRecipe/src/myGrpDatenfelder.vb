@@ -37,17 +37,17 @@ Public Class myGrpDatenfelder
         ' fields on the panel.
         Me.Controls.Clear()
         For Each df_txt_ctrl In _df_txt_ctrls
-            df_txt_ctrl = Nothing
+            df_txt_ctrl.Dispose()
         Next
         _df_txt_ctrls.Clear()
 
         For Each df_lb_ctrls In _df_lb_ctrls
-            df_lb_ctrls = Nothing
+            df_lb_ctrls.Dispose()
         Next
         _df_lb_ctrls.Clear()
 
         For Each df_dim_lb_ctrls In _df_dimensions_label_ctrls
-            df_dim_lb_ctrls = Nothing
+            df_dim_lb_ctrls.Dispose()
         Next
         _df_dimensions_label_ctrls.Clear()
 
