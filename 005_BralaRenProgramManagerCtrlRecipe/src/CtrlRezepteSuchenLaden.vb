@@ -273,6 +273,11 @@ Public Class CtrlRezepteSuchenLaden
                 Me.cb_oefen.Checked = True
                 Me.cob_oefen.SelectedIndex = oefenIndex
 
+                Me.m_rb_ofengruppen_Checked = cb_ofengruppen.Checked
+                Me.m_rb_oefen_Checked = cb_oefen.Checked
+                cob_oefen.Enabled = cb_oefen.Checked
+                cob_gruppen.Enabled = cb_ofengruppen.Checked
+
                 sucheRezepte(m_ECS_Export, cb_ofengruppen.Checked, Me.COB_OfengruppenBezeichnung, cb_oefen.Checked, Me.COB_OfenReferenzID, dtp_erstellt_von.Value, dtp_erstellt_bis.Value, dtp_veaendert_von.Value, dtp_veaendert_bis.Value, Me.cb_name.Checked, tb_rezeptname.Text, Me.cb_bemerkung.Checked, tb_bemerkung.Text)
                 m_suche_gesperrt = False
 
@@ -668,6 +673,10 @@ Public Class CtrlRezepteSuchenLaden
 
         Me.cb_oefen.Checked = False
         Me.cb_ofengruppen.Checked = False
+        Me.m_rb_ofengruppen_Checked = cb_ofengruppen.Checked
+        Me.m_rb_oefen_Checked = cb_oefen.Checked
+        cob_oefen.Enabled = cb_oefen.Checked
+        cob_gruppen.Enabled = cb_ofengruppen.Checked
         Me.cb_name.Checked = False
         Me.cb_bemerkung.Checked = False
 
