@@ -40,6 +40,7 @@ Public Class DlgRezeptDownload
     Private m_ist_multipler_download As Boolean = False
 #End Region 'Attribute
     Private m_close_frm As Boolean = False
+    Private m_download_verweigert As Boolean = False
 #Region "KONSTRUKTOR"
 
     Public Sub New(ByVal p_ecs_export As AnwECSExport, ByVal p_rezepte As List(Of HlpRezeptInfo), ByVal p_ecs_sprachkuerzel As String,
@@ -453,6 +454,7 @@ Public Class DlgRezeptDownload
                 ByVal p_ist_6er As Boolean, ByVal p_programNo As UInt32, ByVal p_selektierter_programmplatz As UInt32) As UInt32
         ' A return value of 0 means the download must not go ahead; a missing file has already
         ' cancelled the dialog.
+        m_download_verweigert = True
         If Not Me.pruefeObAlleNotwendigenFilesExistierenUndBereiteSchliessenDerAnwendungVor Then
             Return 0
         End If
@@ -468,6 +470,7 @@ Public Class DlgRezeptDownload
                 End If
             End If
         End If
+        m_download_verweigert = False
         If p_ist_6er Then
             If p_programNo = 0 Then
                 Return 0
@@ -584,6 +587,7 @@ Public Class DlgRezeptDownload
                 progspeicherplatz_programplatznr = CType(Me.cob_programmspeicherplatz.SelectedItem, HlpIntInfo).Index
             End If
             Dim vorgesehene_programplatznr As UInt32 = Me.initDownloadStartenAndReturnProgramNo(CType(CType(Me.cob_anlagen.SelectedItem, HlpIntInfo).Index, UInt32), CType(Me.cob_anlagen.SelectedItem, HlpIntInfo).Bezeichnung, Me.ist6xxerGeraetAusgewaehlt, Me.m_download_programs(0).ProgNo, progspeicherplatz_programplatznr)
+            If Me.m_download_verweigert Then Exit Sub
             ' The target is written into the recipe before DownloadStarten because the download
             ' reads installation and slot from this object.
             Me.m_download_programs(0).Anlage = progspeicherplatz_anlagenName
@@ -816,6 +820,7 @@ Public Class DlgRezeptDownload
                 Me.fg_5er_programmplaetze.Rows(download_programmindex).Item(2) = Rezept.ProgNo
             Else
                 Me.fg_5er_programmplaetze.Rows(download_programmindex).Item(2) = 1
+                Rezept.Programspeicherplatz = 1
             End If
             '#############################################################################################
             download_programmindex += 1
