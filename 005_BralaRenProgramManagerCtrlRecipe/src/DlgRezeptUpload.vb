@@ -211,6 +211,7 @@ Public Class DlgRezeptUpload
             If Not AnwDownload.istDownloadModulVerfuegbar(True, m_ECS_Sprachkuerzel) Then
                 MessageBox.Show(spr.translateText(3781, m_ECS_Sprachkuerzel, "Es findet bereits eine Gerätekommunikaqtion statt") + ". " + spr.translateText(3782, m_ECS_Sprachkuerzel, "Warten Sie solange, bis diese beendet ist") + ".", spr.translateText(1705, m_ECS_Sprachkuerzel, "Es ist ein unerwarteter Fehler aufgetreten"), MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Me.beendeAllesSoGutWieMoeglich()
+                Exit Sub
             End If
 
 
@@ -316,8 +317,10 @@ Public Class DlgRezeptUpload
 
 
         m_upgeloadetes_rezept = Nothing
+        m_multiple_rezepte_schleife_timer.terminateProcess(Nothing)
         m_progliste_timer.terminateProcess(m_progliste_Prozess)
         m_upload_timer.terminateProcess(m_upload_Prozess)
+        AnwDownload.deaktiviereDownloadModulBenutzung()
         loescheAlleTemporaerenDateien()
         Me.DialogResult = Windows.Forms.DialogResult.Cancel
         Me.Close()
@@ -960,6 +963,11 @@ Public Class DlgRezeptUpload
 
             'annahme erster!
             Dim ubeu As ICUploadProgram = getNextToUpload()
+            If ubeu Is Nothing Then
+                m_multiple_rezepte_schleife_timer.stopTimer(ProgramManagerCommon.InfECSTimer.enStatus.erledigt)
+                pag_resultat.FinishButtonEnabled = DevComponents.DotNetBar.eWizardButtonState.Auto
+                Return
+            End If
             If Not starteUpload(ubeu.No, ubeu.Name) Then
                 ' prozessStartFehler is not erledigt or prozessGestartet, so the next tick takes
                 ' the error branch. That branch logs it and starts the following entry.
