@@ -237,9 +237,10 @@ Public Class HlpRecpipeSelection
                 Dim dlgSave As New SaveFileDialog
                 dlgSave.Title = sprachdienst.translateText(3867, p_ecs_sprachkuerzel, "Programm sichern")
                 dlgSave.SupportMultiDottedExtensions = False
-                dlgSave.DefaultExt = "*.xml"
-                ' Pre-filled with the recipe's full current path, so the dialog opens there.
-                dlgSave.FileName = p_rezepte(0).DateinamePlusPfad
+                dlgSave.DefaultExt = "xml"
+                ' Pre-filled with the recipe's file name, and the dialog opens in the start folder.
+                dlgSave.InitialDirectory = pfad
+                dlgSave.FileName = System.IO.Path.GetFileName(p_rezepte(0).DateinamePlusPfad)
                 If dlgSave.ShowDialog() = Windows.Forms.DialogResult.OK Then
 
                     If AnwRezeptverwaltung.sichereRezept(p_rezepte(0).DateinamePlusPfad, System.IO.Path.GetDirectoryName(dlgSave.FileName)) = False Then
@@ -305,7 +306,7 @@ Public Class HlpRecpipeSelection
             Dim sprachdienst As ECS_Sprachzugriff = ECS_Sprachzugriff.getInstance
             Dim dlg As DlgGeraetezuordnungMehrfach = New DlgGeraetezuordnungMehrfach(p_ecs_export, "")
             If dlg.ShowDialog() = Windows.Forms.DialogResult.OK Then
-                p_Cursor = Cursors.WaitCursor
+                Cursor.Current = Cursors.WaitCursor
 
                 For Each rezeptinfo As HlpRezeptInfo In p_rezepte
                     If AnwRezeptverwaltung.aendereAnlagengruppeUndErstelleKopie(rezeptinfo.DateinamePlusPfad, _
@@ -321,7 +322,7 @@ Public Class HlpRecpipeSelection
                 ' before it remain.
                 aktualisiere_Rezeptliste = True
             End If
-            p_Cursor = Cursors.Default
+            Cursor.Current = Cursors.Default
         End If
     End Sub
     ''' <summary>
@@ -337,7 +338,7 @@ Public Class HlpRecpipeSelection
             Dim sprachdienst As ECS_Sprachzugriff = ECS_Sprachzugriff.getInstance
             Dim dlg As DlgGeraetezuordnungMehrfach = New DlgGeraetezuordnungMehrfach(p_ecs_export, "")
             If dlg.ShowDialog() = Windows.Forms.DialogResult.OK Then
-                p_Cursor = Cursors.WaitCursor
+                Cursor.Current = Cursors.WaitCursor
 
                 For Each rezeptinfo As HlpRezeptInfo In p_rezepte
                     If AnwRezeptverwaltung.aendereAnlagengruppeUndSpeichere(rezeptinfo.DateinamePlusPfad, _
@@ -355,7 +356,7 @@ Public Class HlpRecpipeSelection
 
                 aktualisiere_Rezeptliste = True
             End If
-            p_Cursor = Cursors.Default
+            Cursor.Current = Cursors.Default
 
         End If
     End Sub
