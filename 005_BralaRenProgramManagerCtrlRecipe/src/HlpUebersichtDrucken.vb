@@ -121,6 +121,10 @@ Public Class HlpUebersichtDrucken
         ' Printing continues until the current page reaches the page count.
         e.HasMorePages = _aktuelle_Seite < getSeitenanzahl()
 
+        lFontCaption.Dispose()
+        lFontFooter.Dispose()
+        lFontNorm.Dispose()
+
     End Sub
 
     Private Sub zeichneKaestchenZeile(ByVal left As Integer, ByVal topContent As Integer, ByVal rezept_index As Integer, ByVal e As System.Drawing.Printing.PrintPageEventArgs, Optional ByRef zeilen_hoehe As Integer = -1, Optional ByVal is_header As Boolean = False)
