@@ -6,7 +6,7 @@ Public Class AdoDBAccess
         Try
             If rs.Fields(field_name) IsNot Nothing Then
                 If Not IsDBNull(rs.Fields(field_name)) Then
-                    If IsNumeric(rs.Fields(field_name).Value) Then
+                    If Not IsDBNull(rs.Fields(field_name).Value) Then
                         ret = CStr(rs.Fields(field_name).Value)
                     End If
                 End If
