@@ -412,7 +412,7 @@ Public Class AnwECSExport
                    ((Not with_ofengruppe) Or (with_ofengruppe And m_ofengruppe.Equals(p_Ofengruppe))) And _
                    erstellt_von <= m_erstellt And m_erstellt <= erstellt_bis And _
                    veraendert_von <= m_veraendert And m_veraendert <= veraendert_bis And _
-                   ((Not with_ofen) Or (with_ofen And ecs_export.OfenByID(ofenID).istMitgliedVonOfengruppe(m_ofengruppe)))
+                   ((Not with_ofen) OrElse (with_ofen AndAlso ecs_export.OfenByID(ofenID).istMitgliedVonOfengruppe(m_ofengruppe)))
          End If
       End Function
 
@@ -919,8 +919,8 @@ Public Class AnwECSExport
    Public ReadOnly Property getOfenListeFromOfengruppe(ByVal gruppe As String) As List(Of HlpIntInfo)
       Get
          Dim R_LIST As New List(Of HlpIntInfo)
-         ' Membership is tested with the oven's own group list, which only holds groups attached
-         ' when the oven was first added.
+         ' Membership is tested with the oven's own group list, which holds every group the
+         ' oven has been linked to.
          For Each ofen As ICOfen In m_oefen
             If ofen.istMitgliedVonOfengruppe(gruppe) Then
                R_LIST.Add(New HlpIntInfo(ofen.ID(), ofen.Name(), False))
@@ -1083,15 +1083,15 @@ Public Class AnwECSExport
             End If
          Next
 
-         ' The group is attached to the oven only when the oven is new. An oven that is already
-         ' known keeps its existing group list.
+         ' The oven is added only when it is new. The group is then attached to the oven whether
+         ' it is new or already known.
          If Not isInGrpList Then
             If Not addOfen(ofenID, ofenName, p_config, p_config_as_xml, max_num_of_segments, ist_6xx_er_Geraet, p_ip, p_user, p_passwort) Then
             End If
-            ' OfenByID cannot return Nothing here, because the loop above showed the ID was
-            ' absent, so addOfen has just added it.
-            OfenByID(ofenID).addGruppe(grpname)
          End If
+         ' OfenByID cannot return Nothing here, because the oven was either already known or
+         ' has just been added by addOfen.
+         OfenByID(ofenID).addGruppe(grpname)
 
       Catch ex As Exception
          ' The log entry lists the arguments and the state flag; the exception is then passed on
