@@ -816,7 +816,7 @@ Public Class AnwECSRegistry
                 cfile.BoolValue("rallavo.downloadinprogress", False) = value
                 cfile.Clear()
             Else
-                CType(Microsoft.Win32.Registry.LocalMachine.OpenSubKey(cRezeptverwaltungWinXPMainKey, True), Microsoft.Win32.RegistryKey).SetValue("DownloadInProgress", CInt(value), Microsoft.Win32.RegistryValueKind.DWord)
+                CType(Microsoft.Win32.Registry.LocalMachine.OpenSubKey(cRezeptverwaltungWinXPMainKey, True), Microsoft.Win32.RegistryKey).SetValue("DownloadInProgress", If(value, 1, 0), Microsoft.Win32.RegistryValueKind.DWord)
             End If
         End Set
     End Property
@@ -838,7 +838,7 @@ Public Class AnwECSRegistry
                 cfile.BoolValue("rallavo.closeOperatingProgramEditor", False) = value
                 cfile.Clear()
             Else
-                CType(Microsoft.Win32.Registry.LocalMachine.OpenSubKey(cRezeptverwaltungWinXPMainKey, True), Microsoft.Win32.RegistryKey).SetValue("CloseOperatingProgramEditor", CInt(value), Microsoft.Win32.RegistryValueKind.DWord)
+                CType(Microsoft.Win32.Registry.LocalMachine.OpenSubKey(cRezeptverwaltungWinXPMainKey, True), Microsoft.Win32.RegistryKey).SetValue("CloseOperatingProgramEditor", If(value, 1, 0), Microsoft.Win32.RegistryValueKind.DWord)
             End If
         End Set
     End Property
@@ -860,7 +860,7 @@ Public Class AnwECSRegistry
                 cfile.BoolValue("rallavo.closeOnlineRecipeDownload", False) = value
                 cfile.Clear()
             Else
-                CType(Microsoft.Win32.Registry.LocalMachine.OpenSubKey(cRezeptverwaltungWinXPMainKey, True), Microsoft.Win32.RegistryKey).SetValue("CloseOnlineRecipeDownload", CInt(value), Microsoft.Win32.RegistryValueKind.DWord)
+                CType(Microsoft.Win32.Registry.LocalMachine.OpenSubKey(cRezeptverwaltungWinXPMainKey, True), Microsoft.Win32.RegistryKey).SetValue("CloseOnlineRecipeDownload", If(value, 1, 0), Microsoft.Win32.RegistryValueKind.DWord)
             End If
         End Set
     End Property
@@ -1839,7 +1839,7 @@ Public Class AnwECSRegistry
             Case enRecipeDownloadStatusCode.OPC_SyncWite_BatchNo_fehlgeschlagen
                 Return sprache.translateText(3910, ecs_sprachkuerzel, "Der OPC_SyncWite-BatchNo ist fehlgeschlagen") + ". (" & code & ")"
             Case enRecipeDownloadStatusCode.Programmgeber_weder_Reset_noch_Ende
-                Return sprache.translateText(3910, ecs_sprachkuerzel, "Der Programmgeber steht weder auf Reset noch auf Ende") + ". (" & code & ")"
+                Return sprache.translateText(3901, ecs_sprachkuerzel, "Der Programmgeber steht weder auf Reset noch auf Ende") + ". (" & code & ")"
             Case enRecipeDownloadStatusCode.Uebernahme_ins_Betriebsprogramm_gescheitert
                 Return sprache.translateText(3911, ecs_sprachkuerzel, "Die Übernahme ins Betriebsprogramm ist gescheitert") + ". (" & code & ")"
             Case enRecipeDownloadStatusCode.Zielverzeichnis_fuer_Upload_nicht_konfiguriert
