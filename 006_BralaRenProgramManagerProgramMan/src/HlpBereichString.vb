@@ -96,6 +96,7 @@ Public Class HlpBereichString
         Catch ex As Exception
             Se.Monitor.Write(ex)
             Debug.WriteLine(ex)
+            Throw
         End Try
     End Sub
 
@@ -112,6 +113,7 @@ Public Class HlpBereichString
         Catch ex As Exception
             Se.Monitor.Write(ex)
             Debug.WriteLine(ex)
+            Throw
         End Try
 
     End Sub
