@@ -84,14 +84,16 @@ Public Class MyNumericEdit
         Try
 
             Me.Increment = p_inc
-            ' CUInt rounds a fractional maximum before the digit count is taken.
-            Me.CustomFormat = buildCustomFormatStr(CUInt(p_maximum), p_nachkommastellen)
 
             _max_value = p_maximum
             _min_value = p_minimum
             _sperre_Eingabe = True
             Me.Value = p_minimum
+            _last_valid_value = p_minimum
             _sperre_Eingabe = False
+
+            ' CUInt rounds a fractional maximum before the digit count is taken.
+            Me.CustomFormat = buildCustomFormatStr(CUInt(p_maximum), p_nachkommastellen)
 
         Catch ex As Exception
 
