@@ -13,7 +13,7 @@ Public Class HlpFrmMain
 	''' </summary>
 	Public Shared Function IsAnotherInstanceRunning(ByVal sProcessToSearch As String) As Boolean
 		Dim bRet As Boolean = False
-		Dim mutSinlge As System.Threading.Mutex
+		Dim mutSinlge As System.Threading.Mutex = Nothing
 		Try
 			mutSinlge = New System.Threading.Mutex(False, "ECS_OnlinePGMDownload")
 			' On timeout no check is made and False is returned, so a start that waited too long
@@ -60,6 +60,10 @@ Public Class HlpFrmMain
 		Catch e As Exception
 			Se.Monitor.Write(e)
 			Return (False)
+		Finally
+			If Not mutSinlge Is Nothing Then
+				mutSinlge.Close()
+			End If
 		End Try
 	End Function
 
@@ -242,12 +246,13 @@ Public Class HlpFrmMain
 	End Sub
 
 	Public Shared Function getECSAnlagenParameter(ByVal p_frmMain As frmMain) As Boolean
-		' "-unitno" must be present and numeric, because CInt of an empty or non-numeric value
-		' throws.
-		p_frmMain.AnlagenNr = CInt(p_GetCommandLineArg("-unitno"))
+		' An empty or non-numeric "-unitno" counts as invalid parameters.
+		Dim iAnlagenNr As Integer
+		Dim bAnlagenNrOk As Boolean = Integer.TryParse(p_GetCommandLineArg("-unitno"), iAnlagenNr)
+		p_frmMain.AnlagenNr = iAnlagenNr
 		p_frmMain.AnlagenName = p_GetCommandLineArg("-unitname")
 
-		If p_frmMain.m_DORDANOR_Export.entsprechenParameterEinerAktuellenAnlage(p_frmMain.AnlagenNr, p_frmMain.AnlagenName) = True Then
+		If bAnlagenNrOk AndAlso p_frmMain.m_DORDANOR_Export.entsprechenParameterEinerAktuellenAnlage(p_frmMain.AnlagenNr, p_frmMain.AnlagenName) = True Then
 			' The unit number must not be negative for the UInt32 conversion. Example: -unitno=7
 			' stores 7.
 			AnwECSRegistry.AnlagenNrFuerBetriebsprogrammAnlagenbedienungsFernsteuerung = CType(p_frmMain.AnlagenNr, UInt32)
@@ -268,8 +273,8 @@ Public Class HlpFrmMain
 
 		Dim sValue As String = ""
 		For Each sCurrent As String In My.Application.CommandLineArgs
-			If sCurrent.ToLower.Split(New Char() {"="c})(0) = sName.ToLower Then
-				' A matching argument without "=" throws here. Text after a second "=" is dropped.
+			If sCurrent.ToLower.Split(New Char() {"="c})(0) = sName.ToLower AndAlso sCurrent.Contains("=") Then
+				' Text after a second "=" is dropped.
 				sValue = sCurrent.Split(New Char() {"="c})(1).Trim(New Char() {""""c})
 			End If
 		Next
