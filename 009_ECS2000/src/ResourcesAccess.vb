@@ -43,6 +43,7 @@ Public MustInherit Class ResourcesAccess
         End If
       End If
     Next
+    dasRes.Close()
     Return rv
   End Function
 #End Region
@@ -63,6 +64,7 @@ Public MustInherit Class ResourcesAccess
         rv = de.Value
       End If
     Next
+    dasRes.Close()
     Return rv
   End Function
 #End Region
