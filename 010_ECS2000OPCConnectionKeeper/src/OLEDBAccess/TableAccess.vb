@@ -76,6 +76,9 @@ Namespace OLEDBAccess
             ' primary key.
             oAdapter.MissingSchemaAction = MissingSchemaAction.AddWithKey
             oAdapter.Fill(m_dsData, sTableName)
+            If Len(sPrimaryKey) > 0 AndAlso m_dsData.Tables(0).PrimaryKey.Length <> 1 Then
+                m_dsData.Tables(0).PrimaryKey = New DataColumn() {m_dsData.Tables(0).Columns(sPrimaryKey)}
+            End If
             ' Reads the provider type of each column into m_colTypes. The update statements use
             ' these types for their parameters.
             p_GenerateTableDefinition(sSQL)
@@ -89,6 +92,7 @@ Namespace OLEDBAccess
                 col.ColumnName = "TEMP_KEY_9DED4198-9E14-4CE6-8E88-874E6690F2EA"
                 col.DataType = System.Type.GetType("System.Int32")
                 col.AllowDBNull = False
+                col.AutoIncrement = True
                 m_dsData.Tables(0).Columns.Add(col)
                 col = Nothing
                 iCNT = Nothing
@@ -134,6 +138,8 @@ Namespace OLEDBAccess
             If bUseTransaction = True Then
                 oTrans.Commit()
             End If
+            m_dsData.AcceptChanges()
+            m_dsDataOrg = m_dsData.Copy()
         Catch ex As Exception
             If bUseTransaction = True Then
                 Try
@@ -185,6 +191,7 @@ Namespace OLEDBAccess
         oCmd.CommandType = CommandType.Text
         oCmd.CommandText = sSQL
         oReader = oCmd.ExecuteReader()
+        Try
 
         ' Get Db Stucture
         oDT = oReader.GetSchemaTable
@@ -199,7 +206,9 @@ Namespace OLEDBAccess
         oDT.Clear()
         oDT = Nothing
 
+        Finally
         oReader.Close()
+        End Try
         oReader = Nothing
 
     End Sub
