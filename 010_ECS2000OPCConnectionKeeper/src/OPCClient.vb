@@ -46,6 +46,9 @@ Public Class OPCClient
             Dim oTSCDAState As TsOpcNet.Da.TsCDaServerState
             Dim eServerStatus As ENUM_ServerStatus = ENUM_ServerStatus.Unknown
 
+            If m_cOpcDaServer Is Nothing OrElse Not m_cOpcDaServer.IsConnected Then
+                Return eServerStatus
+            End If
             oTSCDAState = m_cOpcDaServer.GetStatus().ServerState
 
 
