@@ -245,15 +245,16 @@ Namespace ECS2000.Config
             sItem = IN_sItem.ToLower
             sXType = IN_sType.ToLower
 
-            ' A write reloads the file first, so changes made on disk by other processes are not
-            ' overwritten by a stale image.
-            If m_bChangedFlag Then
+            ' A write always reloads the file and holds the mutex until the save, so changes made
+            ' on disk by other processes are not overwritten by a stale image.
+            If Not m_cMutex.WaitOne(5000) Then
+                m_sLastError = "Cannot lock Xml file!"
+                Return bRes
+            End If
+            Try
                 'updates dictionary if some process was changed data on the hard disk
                 m_bChangedFlag = False
                 bRet = p_LoadFile()
-            Else
-                bRet = True
-            End If
 
             If bRet Then 'if cash is synchronized with the disk data
                 sMask = sItem.Split(CChar("."))
@@ -286,6 +287,9 @@ Namespace ECS2000.Config
             Else
                 m_sLastError = "Cannot load Xml file!"
             End If
+            Finally
+                m_cMutex.ReleaseMutex()
+            End Try
 
             Return bRes
         End Function
@@ -301,17 +305,15 @@ Namespace ECS2000.Config
             Dim iCount As Integer
 
             iPosStart = InStr(1, sItem, sReplaceChar)
-            ' iCount is the distance from the first X to the second, plus one. It matches the run
-            ' length only when the two X characters are adjacent.
+            ' iCount is the length of the longest run of consecutive X characters.
             iPosEnd = InStr(iPosStart + 1, sItem, sReplaceChar)
-            If iPosEnd = 0 Then
-                iCount = 1
-            Else
-                iCount = iPosEnd - iPosStart + 1
-            End If
+            iCount = 1
+            Do While sItem.Contains(StrDup(iCount + 1, sReplaceChar))
+                iCount += 1
+            Loop
 
             ' Replaces every run of iCount "X" characters with the index padded to two digits.
-            ' Example: "Seq.Sequence XX.Attr" with index 3 finds X at 14 and 15, so iCount = 2 and
+            ' Example: "Seq.Sequence XX.Attr" with index 3 finds the run of X at 14 and 15, so iCount = 2 and
             ' the result is "Seq.Sequence 03.Attr". An index of 123 gives "123". With a single X,
             ' iCount = 1 and every X in the string is replaced.
             Return sItem.Replace(StrDup(iCount, "X"), iIndex.ToString("00"))
