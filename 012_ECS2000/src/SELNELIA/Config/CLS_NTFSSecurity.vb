@@ -24,12 +24,11 @@ Friend Class CLS_NTFSSecurity
 
         '-- Direcotry is a container that same rules can be inherited to its children.
         Dim cAcr As New FileSystemAccessRule(cSID, enumFSRights, InheritanceFlags.ContainerInherit Or InheritanceFlags.ObjectInherit,
-                                             PropagationFlags.InheritOnly, AccessControlType.Allow)
+                                             PropagationFlags.None, AccessControlType.Allow)
 
-        ' Because of InheritOnly, this rule grants nothing on the directory itself. With
-        ' ContainerInherit and ObjectInherit it only takes effect on the subfolders and files
-        ' beneath it, so every ACE_Dir method below changes what children inherit, not access to
-        ' the folder.
+        ' This rule applies to the directory itself. With ContainerInherit and ObjectInherit it
+        ' also takes effect on the subfolders and files beneath it, so every ACE_Dir method below
+        ' changes both the folder's access and what children inherit.
         Return cAcr
     End Function
 
@@ -118,9 +117,9 @@ Friend Class CLS_NTFSSecurity
 
         Select Case enuSIDType
             Case WellKnownSidType.AccountAdministratorSid
-                sSidString = "BA"
-            Case WellKnownSidType.BuiltinAdministratorsSid
                 sSidString = "LA"
+            Case WellKnownSidType.BuiltinAdministratorsSid
+                sSidString = "BA"
             Case WellKnownSidType.BuiltinPowerUsersSid
                 sSidString = "PU"
             Case WellKnownSidType.BuiltinUsersSid
