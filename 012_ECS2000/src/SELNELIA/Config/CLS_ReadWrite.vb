@@ -519,9 +519,11 @@ Friend Class CLS_ReadWrite
         If sValue IsNot Nothing Then
             '-- Split the string into an array.
             Dim aryStr() As String = sValue.Split(CChar(","))
-            ' Split always returns at least one element, so this holds for every non-Nothing
-            ' string.
-            If aryStr.Length > 0 Then
+            ' Split always returns at least one element, so an empty string (one empty token)
+            ' stands for an empty array.
+            If sValue.Length = 0 Then
+                aryByte = New Byte() {}
+            ElseIf aryStr.Length > 0 Then
                 ReDim aryByte(aryStr.Length - 1)
                 For iStr As Integer = 0 To aryStr.Length - 1
                     ' Each token is read as base 16, so "FF" gives 255. A token above FF throws
