@@ -2139,6 +2139,7 @@ Partial Public Class Ecs2000Data
             If _EcsInstrumentsConnection.State <> ConnectionState.Open Then _
                 Throw New Se.Exception.Db.Connect("Instruments.mdb")
         Catch ex As Exception
+            _EcsConfigConnection.Close()
             Throw New Se.Exception.Db.Connect(InstrumentsMdbPath, ex)
         End Try
     End Sub
@@ -2167,6 +2168,7 @@ Partial Public Class Ecs2000Data
         ' instrument definition drop out at this point and never appear in the returned
         ' dictionary.
         result = GetInstrumentDefinitionData(result)
+        If result Is Nothing Then result = New Dictionary(Of Integer, Unit)
 
         Dim ActValuesList As Dictionary(Of Integer, List(Of ActualValue)) = _getActualValues()
         Dim SetValuesList As Dictionary(Of Integer, List(Of SetValue)) = _getSetValues()
@@ -2182,22 +2184,22 @@ Partial Public Class Ecs2000Data
 
         For Each keyValue As KeyValuePair(Of Integer, Unit) In result
             Dim currentUnit As Unit = keyValue.Value
-            If ActValuesList.ContainsKey(keyValue.Key) Then _
+            If Not ActValuesList Is Nothing AndAlso ActValuesList.ContainsKey(keyValue.Key) Then _
                 currentUnit.ActualValues = ActValuesList(keyValue.Key)
 
-            If lstAlarms.ContainsKey(keyValue.Key) Then _
+            If Not lstAlarms Is Nothing AndAlso lstAlarms.ContainsKey(keyValue.Key) Then _
                 currentUnit.Alarms = lstAlarms(keyValue.Key)
 
-            If SetValuesList.ContainsKey(keyValue.Key) Then _
+            If Not SetValuesList Is Nothing AndAlso SetValuesList.ContainsKey(keyValue.Key) Then _
                 currentUnit.SetValues = SetValuesList(keyValue.Key)
 
-            If TracksList.ContainsKey(keyValue.Key) Then _
+            If Not TracksList Is Nothing AndAlso TracksList.ContainsKey(keyValue.Key) Then _
                 currentUnit.Tracks = TracksList(keyValue.Key)
 
-            If lstHeadData.ContainsKey(keyValue.Key) Then _
+            If Not lstHeadData Is Nothing AndAlso lstHeadData.ContainsKey(keyValue.Key) Then _
                 currentUnit.HeadData = lstHeadData(keyValue.Key)
 
-            If lstContrlCircuits.ContainsKey(keyValue.Key) Then _
+            If Not lstContrlCircuits Is Nothing AndAlso lstContrlCircuits.ContainsKey(keyValue.Key) Then _
                 currentUnit.ControlCircuit = lstContrlCircuits(keyValue.Key)
 
             ' Keyed by No, which equals the key in result, since both come from AnlagenNr.
@@ -2237,9 +2239,10 @@ Partial Public Class Ecs2000Data
                                            _EcsConfigConnection)
         Dim result As New Dictionary(Of Integer, Unit)()
         Dim unitList As New List(Of Unit)()
+        Dim DbReader As OleDbDataReader = Nothing
         Try
             DbCommand.Prepare()
-            Dim DbReader As OleDbDataReader = DbCommand.ExecuteReader( _
+            DbReader = DbCommand.ExecuteReader( _
                                                     CommandBehavior.Default)
             If DbReader Is Nothing Then Throw New Se.Exception.Device.Fail
 
@@ -2274,6 +2277,8 @@ Partial Public Class Ecs2000Data
 
         Catch ex As Exception
             Se.Monitor.Write(ex)
+        Finally
+            If Not DbReader Is Nothing Then DbReader.Close()
         End Try
         Return result
     End Function
@@ -2317,9 +2322,10 @@ Partial Public Class Ecs2000Data
         Dim DbCommand As New OleDbCommand(sqlcmdStr, _
                                            _EcsInstrumentsConnection)
         Dim result As New Dictionary(Of Integer, Unit)()
+        Dim DbReader As OleDbDataReader = Nothing
         Try
             DbCommand.Prepare()
-            Dim DbReader As OleDbDataReader = DbCommand.ExecuteReader( _
+            DbReader = DbCommand.ExecuteReader( _
                                                     CommandBehavior.Default)
             If DbReader Is Nothing Then Throw New Se.Exception.Device.Fail
 
@@ -2357,6 +2363,8 @@ Partial Public Class Ecs2000Data
 
         Catch ex As Exception
             Se.Monitor.Write(ex)
+        Finally
+            If Not DbReader Is Nothing Then DbReader.Close()
         End Try
         Return result
     End Function
@@ -2371,9 +2379,10 @@ Partial Public Class Ecs2000Data
         Dim DbCommand As New OleDbCommand(sqlcmdStr, _
                                            _EcsInstrumentsConnection)
         Dim result As New List(Of InstrumentDefinition)()
+        Dim DbReader As OleDbDataReader = Nothing
         Try
             DbCommand.Prepare()
-            Dim DbReader As OleDbDataReader = DbCommand.ExecuteReader( _
+            DbReader = DbCommand.ExecuteReader( _
                                                     CommandBehavior.Default)
             If DbReader Is Nothing Then Throw New Se.Exception.Device.Fail
 
@@ -2390,6 +2399,8 @@ Partial Public Class Ecs2000Data
             Loop
         Catch ex As Exception
             Se.Monitor.Write(ex)
+        Finally
+            If Not DbReader Is Nothing Then DbReader.Close()
         End Try
         Return result
     End Function
@@ -2630,9 +2641,10 @@ Partial Public Class Ecs2000Data
         Dim DbCommand As New OleDbCommand(sqlcmdStr, _
                                                 _EcsConfigConnection)
 
+        Dim DbReader As OleDbDataReader = Nothing
         Try
             DbCommand.Prepare()
-            Dim DbReader As OleDbDataReader = DbCommand.ExecuteReader( _
+            DbReader = DbCommand.ExecuteReader( _
                                                     CommandBehavior.Default)
             If DbReader Is Nothing Then Throw New Se.Exception.Device.Fail
 
@@ -2666,7 +2678,9 @@ Partial Public Class Ecs2000Data
             Return result
 
         Catch ex As Exception
-
+            Se.Monitor.Write(ex)
+        Finally
+            If Not DbReader Is Nothing Then DbReader.Close()
         End Try
         Return Nothing
     End Function
@@ -2717,9 +2731,10 @@ Partial Public Class Ecs2000Data
         Dim sqlcmdStr As String = "SELECT * FROM [Sollwert] where Aktiv = TRUE"
         Dim DbCommand As New OleDbCommand(sqlcmdStr, _
                                                 _EcsConfigConnection)
+        Dim DbReader As OleDbDataReader = Nothing
         Try
             DbCommand.Prepare()
-            Dim DbReader As OleDbDataReader = DbCommand.ExecuteReader( _
+            DbReader = DbCommand.ExecuteReader( _
                                                     CommandBehavior.Default)
 
             If DbReader Is Nothing Then Throw New Se.Exception.Device.Fail
@@ -2752,6 +2767,8 @@ Partial Public Class Ecs2000Data
             Return result
         Catch ex As Exception
             Se.Monitor.Write(ex)
+        Finally
+            If Not DbReader Is Nothing Then DbReader.Close()
         End Try
 
 
@@ -2818,9 +2835,10 @@ Partial Public Class Ecs2000Data
         Dim DbCommand As New OleDbCommand(sqlcmdStr, _
                                                 _EcsConfigConnection)
 
+        Dim DbReader As OleDbDataReader = Nothing
         Try
             DbCommand.Prepare()
-            Dim DbReader As OleDbDataReader = DbCommand.ExecuteReader( _
+            DbReader = DbCommand.ExecuteReader( _
                                                     CommandBehavior.Default)
             If DbReader Is Nothing Then Throw New Se.Exception.Device.Fail
 
@@ -2855,6 +2873,8 @@ Partial Public Class Ecs2000Data
 
         Catch ex As Exception
             Se.Monitor.Write(ex)
+        Finally
+            If Not DbReader Is Nothing Then DbReader.Close()
         End Try
 
         Return Nothing
@@ -2950,9 +2970,10 @@ Partial Public Class Ecs2000Data
         Dim DbCommand As New OleDbCommand(SqlCmdStr, _
                                           _EcsConfigConnection)
 
+        Dim DbReader As OleDbDataReader = Nothing
         Try
             DbCommand.Prepare()
-            Dim DbReader As OleDbDataReader = DbCommand.ExecuteReader(CommandBehavior.Default)
+            DbReader = DbCommand.ExecuteReader(CommandBehavior.Default)
             If DbReader Is Nothing Then Throw New Se.Exception.Device.Fail
 
             ' Prepare Indexes one time
@@ -2978,6 +2999,8 @@ Partial Public Class Ecs2000Data
 
         Catch ex As Exception
             Se.Monitor.Write(ex)
+        Finally
+            If Not DbReader Is Nothing Then DbReader.Close()
         End Try
 
         Return Nothing
@@ -3100,9 +3123,10 @@ Partial Public Class Ecs2000Data
         Dim DbCommand As New OleDbCommand(SqlCmdStr, _
                                                 _EcsConfigConnection)
 
+        Dim DbReader As OleDbDataReader = Nothing
         Try
             DbCommand.Prepare()
-            Dim DbReader As OleDbDataReader = DbCommand.ExecuteReader( _
+            DbReader = DbCommand.ExecuteReader( _
                                                     CommandBehavior.Default)
             If DbReader Is Nothing Then Throw New Se.Exception.Device.Fail
 
@@ -3136,6 +3160,8 @@ Partial Public Class Ecs2000Data
             Return result
         Catch ex As Exception
             Se.Monitor.Write(ex)
+        Finally
+            If Not DbReader Is Nothing Then DbReader.Close()
         End Try
         Return Nothing
     End Function
@@ -3215,9 +3241,10 @@ Partial Public Class Ecs2000Data
         Dim DbCommand As New OleDbCommand(SqlCmdStr, _
                                           _EcsConfigConnection)
 
+        Dim DbReader As OleDbDataReader = Nothing
         Try
             DbCommand.Prepare()
-            Dim DbReader As OleDbDataReader = DbCommand.ExecuteReader(CommandBehavior.Default)
+            DbReader = DbCommand.ExecuteReader(CommandBehavior.Default)
             If DbReader Is Nothing Then Throw New Se.Exception.Device.Fail
 
             ' Prepare Indexes one time
@@ -3240,6 +3267,8 @@ Partial Public Class Ecs2000Data
 
         Catch ex As Exception
             Se.Monitor.Write(ex)
+        Finally
+            If Not DbReader Is Nothing Then DbReader.Close()
         End Try
 
         Return Nothing
@@ -3303,9 +3332,10 @@ Partial Public Class Ecs2000Data
         Dim DbCommand As New OleDbCommand(SqlCmdStr, _
                                                 _EcsConfigConnection)
 
+        Dim DbReader As OleDbDataReader = Nothing
         Try
             DbCommand.Prepare()
-            Dim DbReader As OleDbDataReader = DbCommand.ExecuteReader( _
+            DbReader = DbCommand.ExecuteReader( _
                                                     CommandBehavior.Default)
             If DbReader Is Nothing Then Throw New Se.Exception.Device.Fail
 
@@ -3340,6 +3370,8 @@ Partial Public Class Ecs2000Data
 
         Catch ex As Exception
             Se.Monitor.Write(ex)
+        Finally
+            If Not DbReader Is Nothing Then DbReader.Close()
         End Try
 
         Return Nothing
@@ -3477,9 +3509,10 @@ Partial Public Class Ecs2000Data
         Dim DbCommand As New OleDbCommand(sqlcmdStr, _
                                                 _EcsConfigConnection)
 
+        Dim DbReader As OleDbDataReader = Nothing
         Try
             DbCommand.Prepare()
-            Dim DbReader As OleDbDataReader = DbCommand.ExecuteReader( _
+            DbReader = DbCommand.ExecuteReader( _
                                                     CommandBehavior.Default)
             If DbReader Is Nothing Then Throw New Se.Exception.Device.Fail
 
@@ -3512,6 +3545,8 @@ Partial Public Class Ecs2000Data
 
         Catch ex As Exception
             Se.Monitor.Write(ex)
+        Finally
+            If Not DbReader Is Nothing Then DbReader.Close()
         End Try
 
         Return Nothing
@@ -3585,11 +3620,11 @@ Partial Public Class Ecs2000Data
         Dim lastTracks As List(Of Track) = Unit.Tracks
 
         ' A unit without process steps is returned unchanged. A unit that has steps but no set
-        ' values throws Argument.Nothing instead.
+        ' values has its steps narrowed to no set values.
         If lastProcStep Is Nothing OrElse _
                 lastProcStep.Count <= 0 Then Return Unit
         If lastSetValue Is Nothing OrElse _
-                lastSetValue.Count <= 0 Then Throw New Se.Exception.Argument.Nothing("SetValues")
+                lastSetValue.Count <= 0 Then lastSetValue = New List(Of SetValue)
 
         Dim procStepList As New List(Of Ecs2000Data.ProcessStep)
 
@@ -3605,14 +3640,15 @@ Partial Public Class Ecs2000Data
             Dim lock As New Dictionary(Of Integer, Boolean)
             ' Keeps only the step entries whose number exists among the unit's active set values,
             ' and carries each Locked flag over unchanged.
-            For Each l As ProcessStep.SetValue In _process.SetValues
+            For Each l As ProcessStep.SetValue In If(_process.SetValues, New List(Of ProcessStep.SetValue))
                 If Not Dic.ContainsKey(l.No) Then Continue For
                 lock.Add(l.No, l.Locked)
             Next
             ' If none of the step's set values matches a unit set value, lock is empty.
-            ' SetSetvalues ignores empty input, so in that case the step keeps its unfiltered set
-            ' value list.
+            ' SetSetvalues ignores empty input, so in that case the step's set value list is
+            ' cleared instead.
             _process.SetSetvalues(lock)
+            If lock.Count <= 0 AndAlso Not _process.SetValues Is Nothing Then _process.SetValues.Clear()
 
             If lastTracks Is Nothing OrElse lastTracks.Count <= 0 Then
                 procStepList.Add(_process)
@@ -3627,14 +3663,17 @@ Partial Public Class Ecs2000Data
                 SpurList.Add(_Track.No, _Track)
             Next
 
-            For Each _proSpur As ProcessStep.Track In _process.Tracks
+            For Each _proSpur As ProcessStep.Track In If(_process.Tracks, New List(Of ProcessStep.Track))
                 If SpurList.ContainsKey(_proSpur.No) Then _
                     proSpur.Add(_proSpur)
             Next
-            ' When none of the step's tracks matches a unit track, proSpur is empty and the Tracks
-            ' setter throws Argument.Nothing. GetAllData does not catch it, so the exception
-            ' reaches the caller of GetAllData.
-            _process.Tracks = proSpur
+            ' When none of the step's tracks matches a unit track, proSpur is empty. The Tracks
+            ' setter rejects an empty list, so the step's own track list is cleared instead.
+            If proSpur.Count > 0 Then
+                _process.Tracks = proSpur
+            ElseIf Not _process.Tracks Is Nothing Then
+                _process.Tracks.Clear()
+            End If
             procStepList.Add(_process)
         Next
         Unit.Programmer.ProcessSteps = procStepList
@@ -3648,9 +3687,10 @@ Partial Public Class Ecs2000Data
         Dim SqlCmdTxt As String = "SELECT * FROM [Alarm] WHERE Nr <10000"
         Dim DbCommand As New OleDbCommand(SqlCmdTxt, _EcsConfigConnection)
 
+        Dim DbReader As OleDbDataReader = Nothing
         Try
             DbCommand.Prepare()
-            Dim DbReader As OleDbDataReader = DbCommand.ExecuteReader( _
+            DbReader = DbCommand.ExecuteReader( _
                                                             CommandBehavior.Default)
             If DbReader Is Nothing Then Throw New Se.Exception.Device.Fail
 
@@ -3684,6 +3724,8 @@ Partial Public Class Ecs2000Data
 
         Catch ex As Exception
             Se.Monitor.Write(ex)
+        Finally
+            If Not DbReader Is Nothing Then DbReader.Close()
         End Try
         Return Nothing
     End Function
