@@ -345,6 +345,7 @@ Public Class XmlCreator
         ' The header is appended before Units, so under Root the header elements always come
         ' first.
         _CreateXMLHeader(xmlDoc, rootNode)
+        rootNode.Item("NumUnits").InnerText = _unitlist.Count.ToString()
         unitsNode = xmlDoc.CreateNode(XmlNodeType.Element, "Units", Nothing)
         rootNode.AppendChild(unitsNode)
 
@@ -437,7 +438,7 @@ Public Class XmlCreator
 
     ''' <summary>
     ''' Writes fixed header values that are not taken from the units. The same header goes into
-    ''' every document.
+    ''' every document; CreateCompleteXML then sets NumUnits to the number of units.
     ''' </summary>
     Private Sub _CreateXMLHeader(ByVal xmlDoc As XmlDocument, ByVal rootNode As XmlNode)
         Dim xmlNode, licenseNode As XmlNode
