@@ -93,6 +93,7 @@ Public Class Permission
       If _th.ThreadState <> Threading.ThreadState.Unstarted Then Return
       _Handle = 0
       _th.Name = "Permission"
+      _th.IsBackground = True
       _th.Start()
     End SyncLock
   End Sub
@@ -186,10 +187,11 @@ Public Class Permission
       Next
       Dim Formatter As New Runtime.Serialization.Formatters.Binary.BinaryFormatter
       Formatter.Context = New Runtime.Serialization.StreamingContext(Runtime.Serialization.StreamingContextStates.File)
-      _CurDataList = Formatter.Deserialize(New IO.MemoryStream(bDesc))
-      If Not IsCheckSumOK And _CurDataList.Contains("EL") Then _CurDataList.Remove("EL")
-      If Not IsCheckSumOK And _CurDataList.Contains("PR") Then _CurDataList.Remove("PR")
-      Dim ctl As String = CStr(_rkIdentities.GetValue("ctl", Nothing)).ToLowerInvariant
+      Dim nDataList As Collections.SortedList = Formatter.Deserialize(New IO.MemoryStream(bDesc))
+      If Not IsCheckSumOK And nDataList.Contains("EL") Then nDataList.Remove("EL")
+      If Not IsCheckSumOK And nDataList.Contains("PR") Then nDataList.Remove("PR")
+      _CurDataList = nDataList
+      Dim ctl As String = CStr(_rkIdentities.GetValue("ctl", String.Empty)).ToLowerInvariant
       Dim cls As String() = _rkIdentities.GetValue("cls", Nothing)
       If cls Is Nothing OrElse cls.Length = 0 Then
         If String.IsNullOrEmpty(ctl) Then
@@ -302,16 +304,18 @@ Public Class Permission
                       ByVal PermissionId As System.Guid) As Boolean
     If _IsDisposed Then Throw New Exception.ObjectDisposed(0, 0, 0)
     If String.IsNullOrEmpty(Key) Then Throw New Exception.Key.Null(0, 0, 0)
-    If _MyProbes.ContainsKey(Key) Then Throw New Exception.Key.AlreadyExists(0, 0, 0)
-    Dim Item As ProbeItem
-    Item.Id = PermissionId
-    If _DataList Is Nothing OrElse Not _DataList.Contains("PR") Then
-      Item.Value = False
-    Else
-      Item.Value = (Array.IndexOf(CType(_DataList("PR"), Guid()), PermissionId) >= 0)
-    End If
-    _MyProbes.Add(Key, Item)
-    Return Item.Value
+    SyncLock _MyProbes
+      If _MyProbes.ContainsKey(Key) Then Throw New Exception.Key.AlreadyExists(0, 0, 0)
+      Dim Item As ProbeItem
+      Item.Id = PermissionId
+      If _DataList Is Nothing OrElse Not _DataList.Contains("PR") Then
+        Item.Value = False
+      Else
+        Item.Value = (Array.IndexOf(CType(_DataList("PR"), Guid()), PermissionId) >= 0)
+      End If
+      _MyProbes.Add(Key, Item)
+      Return Item.Value
+    End SyncLock
   End Function
   Public Function Add(ByVal Key As String, _
                       ByVal PermissionId As String) As Boolean
@@ -320,9 +324,11 @@ Public Class Permission
   Public Function Grant(ByVal Key As String) As Boolean
     If _IsDisposed Then Throw New Exception.ObjectDisposed(0, 0, 0)
     If _DataList Is Nothing Then Throw New Exception.Access.Invalid(0, 0, 0)
-    If Not _MyProbes.ContainsKey(Key) Then Throw New Exception.Key.NotFound(0, 0, 0)
-    Dim Item As ProbeItem = _MyProbes(Key)
-    Return Item.Value
+    SyncLock _MyProbes
+      If Not _MyProbes.ContainsKey(Key) Then Throw New Exception.Key.NotFound(0, 0, 0)
+      Dim Item As ProbeItem = _MyProbes(Key)
+      Return Item.Value
+    End SyncLock
   End Function
   Public Sub OnLogOn()
     If _IsDisposed Then Throw New Exception.ObjectDisposed(0, 0, 0)
@@ -412,16 +418,18 @@ Public Class Permission
       End If
       Dim vPropertyChanged As Boolean = False
       Dim Level As Integer
-      For i As Integer = 0 To _MyProbes.Count - 1
-        Dim Item As ProbeItem = _MyProbes.Values(i)
-        Dim Key As String = _MyProbes.Keys(i)
-        Dim vPermission As Boolean = (Array.IndexOf(CType(_DataList("PR"), Guid()), Item.Id) >= 0)
-        If Item.Value Xor vPermission Then
-          vPropertyChanged = True
-          Item.Value = vPermission
-          _MyProbes(Key) = Item
-        End If
-      Next
+      SyncLock _MyProbes
+        For i As Integer = 0 To _MyProbes.Count - 1
+          Dim Item As ProbeItem = _MyProbes.Values(i)
+          Dim Key As String = _MyProbes.Keys(i)
+          Dim vPermission As Boolean = (Array.IndexOf(CType(_DataList("PR"), Guid()), Item.Id) >= 0)
+          If Item.Value Xor vPermission Then
+            vPropertyChanged = True
+            Item.Value = vPermission
+            _MyProbes(Key) = Item
+          End If
+        Next
+      End SyncLock
       Level = _DataList("EL")
       If Not _MyLevel Then
         ' nothing to do
@@ -439,7 +447,7 @@ Public Class Permission
   End Sub
   Private Sub _LanguageChanged()
     Try
-      If _ResourceManager Is Nothing = False Then
+      If _ResourceManager Is Nothing = False AndAlso _Languages IsNot Nothing AndAlso _Languages.Length > 0 Then
         Dim ItemText As String = Nothing
         For i As Integer = 0 To _Languages.Length
           If i < _Languages.Length Then ItemText = _Languages(i)
