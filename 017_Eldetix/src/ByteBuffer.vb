@@ -11,7 +11,7 @@ Public Class ByteBuffer
         If iLength = -1 Then
             iLimit = bytArray.GetUpperBound(0)
         Else
-            iLimit = iLength - 1
+            iLimit = iStartPosition + iLength - 1
         End If
 
         If iLimit < bytArray.GetLowerBound(0) Then Throw New Exception("Not enough data")
