@@ -102,6 +102,7 @@ Public Class Client
         If m_Socket Is Nothing Then
             ' Only SocketException is reported through Exception with a False result; any other
             ' error propagates to the caller.
+            Dim bConnected As Boolean = False
             Try
                 m_Socket = New TcpClient
                 m_Socket.Connect(sHost, iPortNr)
@@ -109,12 +110,18 @@ Public Class Client
                     0, _
                     AddressOf p_NewDataCallback, _
                     AddressOf p_DisconnectedCallback)
+                bConnected = True
                 Return True
             Catch e As System.Net.Sockets.SocketException
                 ' Optional Exception
                 Exception = e
             Finally
-                m_Socket = Nothing
+                If Not bConnected Then
+                    If Not m_Socket Is Nothing Then
+                        m_Socket.Close()
+                    End If
+                    m_Socket = Nothing
+                End If
             End Try
         Else
             Throw New Exception("Already connected")
@@ -140,6 +147,9 @@ Public Class Client
             Catch ex As Exception
                 ' Set m_Socket to nothing if the clinet connect fails.
                 ' Calling bConnect() again can then work.
+                If Not m_Socket Is Nothing Then
+                    m_Socket.Close()
+                End If
                 m_Socket = Nothing
                 Throw New Exception("Connect error", ex)
             End Try
@@ -209,6 +219,7 @@ Public Class Client
 
     Private Sub p_DisconnectedCallback(ByVal iClientID As Integer)
         Try
+            m_Socket = Nothing
             If Not m_frmThreadSyncObj Is Nothing Then
                 If (m_frmThreadSyncObj.InvokeRequired = True And m_bThreadSyncActive = True) Then
                     m_frmThreadSyncObj.BeginInvoke(New InvokeDisconnected(AddressOf p_DisconnectedCallback), _
