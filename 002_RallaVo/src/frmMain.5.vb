@@ -175,7 +175,7 @@ Partial Public Class frmMain
         Dim fdiag As New OpenFileDialog
         fdiag.Title = sprache.translateText(1814, AnwECSRegistry.Sprachkuerzel, "Rezepte wiederherstellen")
         fdiag.SupportMultiDottedExtensions = False
-        fdiag.DefaultExt = "*.xml"
+        fdiag.DefaultExt = "xml"
         fdiag.Multiselect = True
         'Konfigurieren der Startdirectory vom Filedialog
         Dim config_plus_recipe_path As String = AnwECSRegistry.PfadECSBasis
@@ -206,7 +206,7 @@ Partial Public Class frmMain
         Dim fdiag As New OpenFileDialog
         fdiag.Title = sprache.translateText(1819, AnwECSRegistry.Sprachkuerzel, "Werkstoff-Datenbank wiederherstellen")
         fdiag.SupportMultiDottedExtensions = False
-        fdiag.DefaultExt = "*.xml"
+        fdiag.DefaultExt = "xml"
         If fdiag.ShowDialog <> System.Windows.Forms.DialogResult.OK Then Exit Sub
         Dim is_offlinediff_materialDB As Boolean
         ' The file is validated before anything is restored. An invalid file only produces the
@@ -419,8 +419,8 @@ Partial Public Class frmMain
                 ' no user logged in.
                 Me.refreshUIOnUserLoginChange(False, False)
             Catch ex1 As Exception
-                Debug.WriteLine(ex.ToString)
-                Se.Monitor.Write(ex)
+                Debug.WriteLine(ex1.ToString)
+                Se.Monitor.Write(ex1)
             End Try
         End Try
     End Sub
