@@ -47,8 +47,7 @@ Public Class DlgHelpOptimierungAufkohlanteil
             translator.translateText(4134, AnwECSRegistry.Sprachkuerzel, "Optimierung in Betracht gezogen werden.")
         lb_aufkohlanteil3.Text = helpText
 
-        ' This sets the outer size at runtime, overriding the size the designer derives from
-        ' ClientSize.
-        Me.Size = New Size(880, 552)
+        ' This sets the inner size at runtime; border and caption are added outside it.
+        Me.ClientSize = New Size(880, 552)
     End Sub
 End Class
