@@ -51,9 +51,9 @@ Public Class DlgHelpOptimierungHaerteverlauf
         Me.lb_fehler.Text = hilfeText2
 
 
-        ' Size includes the frame and caption, unlike the designer's ClientSize with the same
+        ' ClientSize excludes the frame and caption, like the designer's ClientSize with the same
         ' numbers.
-        Me.Size = New Size(880, 489)
+        Me.ClientSize = New Size(880, 489)
 
     End Sub
 End Class
