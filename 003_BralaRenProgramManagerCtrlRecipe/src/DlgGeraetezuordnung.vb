@@ -43,7 +43,6 @@ Public Class DlgGeraetezuordnung
         If lv_gruppen.Items.Count <= 0 Then
             MessageBox.Show(ecs_sprachzugriff.translateText(3729, m_ecs_sprachkuerzel, "Gerätezuordnung ändern"), ecs_sprachzugriff.translateText(1705, m_ecs_sprachkuerzel, "Es ist ein unerwarteter Fehler aufgetreten"), MessageBoxButtons.OK, MessageBoxIcon.Error)
             Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
-            Me.Close()
         Else
             ' Preselect the first group so OK works without the user clicking an entry.
             lv_gruppen.Items(0).Selected = True
@@ -63,6 +62,10 @@ Public Class DlgGeraetezuordnung
         ' Sets the outer size, border and caption included, to the numbers the designer used for
         ' the client area.
         Me.Size = New Size(499, 333)
+        If lv_gruppen.Items.Count <= 0 Then
+            Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
+            Me.Close()
+        End If
     End Sub
 
     Public ReadOnly Property Anlagengruppe() As String
