@@ -77,6 +77,20 @@ Public Class LorviRexTests
     End Try
   End Sub
 
+  ' A command line without the unit number, or with -unitno and no value, names no unit.
+  <Fact> Public Sub CommandLineWithoutUnitNumberNamesNoUnit()
+    Dim f As frmMain = Starte()
+    Try
+      For Each argumente As String() In New String()() {New String() {"-unitname=Ofen 1"}, New String() {"-unitno", "-unitname=Ofen 1"}}
+        Befehlszeile(Of frmMain)(argumente)
+        Assert.False(LorviRex.HlpFrmMain.getECSAnlagenParameter(f))
+        Assert.Equal(0UI, AnwECSRegistry.AnlagenNrFuerBetriebsprogrammAnlagenbedienungsFernsteuerung)
+      Next
+    Finally
+      f.Dispose()
+    End Try
+  End Sub
+
   ' Another slot has no warning page; Cancel ends the wizard.
   <Fact> Public Sub AnotherSlotSkipsTheWarningAndCancelCloses()
     Dim f As frmMain = Starte()

@@ -32,7 +32,7 @@ Public Class OptimisationTests
                            WizardHost.Warte(Function() EditorHost.Ctl(Of Button)(f, "OK_Button").Enabled)
                            Dim r As C1.Win.C1FlexGrid.Row = EditorHost.Ctl(Of C1.Win.C1FlexGrid.C1FlexGrid)(f, "fg_result").Rows(1)
                            gezeigt = {r(0), r(1), r(2)}
-                           EditorHost.Klicke(f, antwort)
+                           If antwort = "" Then f.Close() Else EditorHost.Klicke(f, antwort)
                          End Sub
     SimulationControlTests.Klicke(host, "bt_werkstoffdurchmesser_berechnen")
     host.Editor.rezept_speichern(False)
@@ -62,14 +62,17 @@ Public Class OptimisationTests
     End Using
   End Sub
 
+  ' Cancel, or the window's close box ("").
   <Fact> Public Sub CancelledHardnessOptimisationIsUndone()
-    Dim ergebnis() As Object = Nothing
-    Using host As EditorHost = Optimiert(SP_HAERTEVERLAUF, "Cancel_Button", ergebnis)
-      Assert.NotEqual(80.0, CDbl(ergebnis(1)))
-      Assert.Equal({70.0, 80.0}, {PvAT(host, 2), PvAT(host, 3)})
-      Assert.Contains("Error: Die Optimierung wurde abgebrochen.", host.Meldungen)
-      Assert.NotEqual(AnwECSRegistry.enAnwStatus.RezeptGeladen, host.Status)
-    End Using
+    For Each antwort As String In {"Cancel_Button", ""}
+      Dim ergebnis() As Object = Nothing
+      Using host As EditorHost = Optimiert(SP_HAERTEVERLAUF, antwort, ergebnis)
+        Assert.NotEqual(80.0, CDbl(ergebnis(1)))
+        Assert.Equal({70.0, 80.0}, {PvAT(host, 2), PvAT(host, 3)})
+        Assert.Contains("Error: Die Optimierung wurde abgebrochen.", host.Meldungen)
+        Assert.NotEqual(AnwECSRegistry.enAnwStatus.RezeptGeladen, host.Status)
+      End Using
+    Next
   End Sub
 
   ' The hardness optimisation sets the % of case depth at which carburising ends; the simulation,

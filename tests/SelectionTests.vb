@@ -209,12 +209,14 @@ Public Class SelectionTests
     Assert.Equal("", Namen(grid))
   End Sub
 
-  ' Steps through the download wizard to its result page, starts the transfer, waits for the result
-  ' list to end and closes the wizard; returns the result rows.
-  Private Function Herunterladen(ByVal uc As UCRecipeGroupSelection) As String
+  ' Steps through the download wizard to its result page (to the operating program where asked),
+  ' starts the transfer, waits for the result list to end and closes the wizard; returns the result rows.
+  Private Function Herunterladen(ByVal uc As UCRecipeGroupSelection, Optional ByVal betriebsprogramm As Boolean = False) As String
     Dim ergebnis As String = Nothing
     Bediene(Of DlgRezeptDownload)(Function(dlg)
                                     If EditorHost.Ctl(Of Control)(dlg, "pag_resultat").Visible Then Return True
+                                    Dim slots As ComboBox = EditorHost.Ctl(Of ComboBox)(dlg, "cob_programmspeicherplatz")
+                                    If betriebsprogramm AndAlso slots.Visible Then slots.SelectedIndex = 0
                                     EditorHost.Knoepfe(dlg).First(Function(b) b.Text = "Weiter").PerformClick()
                                     Return False
                                   End Function,
@@ -238,7 +240,11 @@ Public Class SelectionTests
 
   <Fact> Public Sub SendsOneRecipeToTheUnitAndComparesWhatItReadsBack()
     Dim rezept As AnwRezept = NeuesRezept("Ofengruppe 1", m_p & "A", "")
+    NeuesRezept("Ofengruppe 2", m_p & "C", "")
     Dim uc As UCRecipeGroupSelection = ZeigeGruppensuche()
+    ' Ofen 2 runs, so the wizard refuses its operating program and sends nothing.
+    Waehle(uc, m_p & "C")
+    Assert.DoesNotContain("gesendet", Herunterladen(uc, True))
     Waehle(uc, m_p & "A")
     Dim ergebnis As String = Herunterladen(uc)
     Assert.Contains("Der Rezeptvergleich läuft", ergebnis)

@@ -17,12 +17,17 @@ Friend Module WizardHost
   ' My.Application of its assembly hands it on.
   Public Function Starte(Of T As {Form, New})(Optional ByVal einheit As Integer = 1) As T
     SampleHost.Install()
-    Dim app As Object = GetType(T).Assembly.GetType(GetType(T).Namespace & ".My.MyProject").GetProperty("Application", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing)
-    GetType(ConsoleApplicationBase).GetProperty("InternalCommandLine", JEDE).SetValue(app, New ReadOnlyCollection(Of String)({"-unitno=" & einheit, "-unitname=Ofen " & einheit}))
+    Befehlszeile(Of T)("-unitno=" & einheit, "-unitname=Ofen " & einheit)
     Dim f As New T
     f.Show()
     Return f
   End Function
+
+  ' The command line that My.Application of the program's assembly hands on.
+  Public Sub Befehlszeile(Of T As Form)(ByVal ParamArray argumente() As String)
+    Dim app As Object = GetType(T).Assembly.GetType(GetType(T).Namespace & ".My.MyProject").GetProperty("Application", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing)
+    GetType(ConsoleApplicationBase).GetProperty("InternalCommandLine", JEDE).SetValue(app, New ReadOnlyCollection(Of String)(argumente))
+  End Sub
 
   ' A field, control or property of the form, whatever its access.
   Public Function Teil(Of T)(ByVal o As Object, ByVal name As String) As T
