@@ -16,7 +16,7 @@ Public Class AnwRezeptverwaltung
         OK
         reorganisiereProcstepCatalogFehlgeschlagen
         unbekannter_Fehler
-        ' The names the programs compare with (002, 001, 008).
+        ' The names the programs compare with (RallaVo, LorviRex, SeldaTix).
         success = OK
         gesamteinlesung_geklappt = OK
         RezeptAnlageLoadOK = OK

@@ -958,7 +958,7 @@ Public Class AnwDownload
 
         Fehler = 5 '* Anwendung
 
-        ' The names the transfer programs (001, 008) give these states, in the order AnwDownload raises them.
+        ' The names the transfer programs (LorviRex, SeldaTix) give these states, in the order AnwDownload raises them.
         Uploadstart = Init
         noDownloadRunning = Init
         Abgebrochen = Init

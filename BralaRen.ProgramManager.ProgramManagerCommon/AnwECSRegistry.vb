@@ -445,7 +445,7 @@ Public Class AnwECSRegistry
     End Function
 
     ''' <summary>
-    ''' The editor (003, HlpRezeptEditor.aktualisiereStatus) and the main window (002,
+    ''' The editor (HlpRezeptEditor.aktualisiereStatus) and the main window (RallaVo's
     ''' initFrmMain.aktualisiereStatus) each know only the six states 0-5, and the editor hands every
     ''' status on to the window, so each further name equals one of them. A new recipe (4) stays
     ''' new while it is edited (3) in both, and entering 4 clears the editor's fields. Names that are

@@ -11,7 +11,7 @@ Public MustInherit Class WellKnownResources
     LogoPrint
     LogoBackground
     LogoTransparent
-    ' Names used by the splash screen (007) and the watermark (002).
+    ' Names used by the splash screen and RallaVo's watermark.
     SplashScreen = EcsIntroImage
     DORDANORLogo256Color = LogoBackground
   End Enum
@@ -43,7 +43,7 @@ Public MustInherit Class WellKnownResources
     CustomerLogoY = 251
     CustomerLogoWidth = 252
     CustomerLogoHeigth = 253
-    ' Names used by the splash screen (007).
+    ' Names used by the splash screen.
     SplashScreenApplicationWidth = IntroImageWidth
     SplashScreenApplicationHeight = IntroImageHeigth
     IntroCopyRight = IntroTextCopyright

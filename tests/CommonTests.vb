@@ -1,6 +1,6 @@
 Imports BralaRen.ProgramManager.ProgramManagerCommon
 
-' 006 ProgramManagerCommon: texts, recipe store, settings, ranges, encryption, unit configuration
+' ProgramManagerCommon: texts, recipe store, settings, ranges, encryption, unit configuration
 ' and ECS 2000 recipes, on the sample plant of the ECS 2000 host set-up.
 Public Class CommonTests
 

@@ -1,7 +1,7 @@
 Imports System.Data.OleDb
 
-' The Jet databases through the OleDb stand-in, the ECS 2000 host set-up (sample plant), 015
-' MdbAccess and 010 OPCConnectionKeeper.
+' The Jet databases through the OleDb stand-in, the ECS 2000 host set-up (sample plant),
+' MdbAccess and OPCConnectionKeeper.
 Public Class DatabaseTests
   Private ReadOnly m_sSystem As String
 
@@ -48,7 +48,7 @@ Public Class DatabaseTests
     Assert.False(keeper.IsConnected(1, "Ofen 1"))
   End Sub
 
-  ' Jet stores True as -1: "AnlagenAktiv = TRUE" in 015's SQL must still find the active units.
+  ' Jet stores True as -1: "AnlagenAktiv = TRUE" in MdbAccess's SQL must still find the active units.
   <Fact> Public Sub JetTrueLiteralSelectsOnlyActiveUnits()
     Dim sFile As String = CopyOfConfig()
     Using conn As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & sFile & ";")

@@ -1,7 +1,7 @@
 Imports BralaRen.ProgramManager.Diffusion
 Imports Schritt = BralaRen.ProgramManager.Diffusion.SEProzess.ProzessSchritt
 
-' 018 carburising simulation: surface transfer, diffusion, end conditions, soot limit, hardness conversion.
+' Diffusion, the carburising simulation: surface transfer, diffusion, end conditions, soot limit, hardness conversion.
 Public Class DiffusionTests
 
   ' 16MnCr5 case-hardening steel, 30 mm part, oil quench, limit hardness 550 HV.

@@ -1,7 +1,7 @@
 Imports BralaRen.ProgramManager.ProgramManagerCommon
 Imports BralaRen.ProgramManager.CtrlRecipeEditor
 
-' 003 CtrlRecipeEditor on a host form as the programs join it: texts, new recipes, program
+' CtrlRecipeEditor on a host form as the programs join it: texts, new recipes, program
 ' editing through the step dialogs, and the recipe jobs on the sample plant (standard recipes)
 ' and in the offline simulation mode (carburising recipes).
 Public Class EditorControlTests

@@ -1,7 +1,7 @@
 Imports BralaRen.ProgramManager.ProgramManagerCommon
 Imports BralaRen.ProgramManager.CtrlRecipeEditor
 
-' 003 CtrlRecipeEditor on a host form: saving through the control and the
+' CtrlRecipeEditor on a host form: saving through the control and the
 ' exports of a carburising recipe (Excel workbook of the simulation, XML).
 Public Class EditorOutputTests
 

@@ -1,7 +1,7 @@
 Imports BralaRen.ProgramManager.ProgramManagerCommon
 Imports BralaRen.ProgramManager.CtrlRecipeEditor
 
-' 003 recipe management on the sample plant: installation, units and recipes, recipe files with
+' The recipe management on the sample plant: installation, units and recipes, recipe files with
 ' their checksum, copies, backup and restore, the material database, the loop rules. Each test
 ' works in working folders of its own, as the programs' "change working folder" sets them.
 Public Class EditorTests

@@ -2,7 +2,7 @@ Imports System.Data.OleDb
 Imports BralaRen.ProgramManager.CtrlRecipeEditor
 Imports BralaRen.ProgramManager.ProgramManagerCommon
 
-' 003 recipe transfer: an ECS 2000 recipe imported as a new recipe, a recipe exported into the
+' Recipe transfer: an ECS 2000 recipe imported as a new recipe, a recipe exported into the
 ' empty-recipe database and as OCSS XML, a unit's state through the map file; on the sample plant.
 Public Class EditorTransferTests
   Private ReadOnly m_sOrdner As String = Path.Combine(Path.GetTempPath(), "rez_" & Guid.NewGuid().ToString("N"))

@@ -1,4 +1,4 @@
-' Infrastructure parts: 012 configuration store, 016 monitor, 009/007 resources and splash screen.
+' Infrastructure parts: the configuration store (ECS2000.Config), the monitor (Se), resources and splash screen (ECS2000).
 Public Class InfraTests
 
   Private Shared Function NewTempFolder() As String

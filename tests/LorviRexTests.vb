@@ -5,7 +5,7 @@ Imports BralaRen.ProgramManager.CtrlRecipeSelection
 Imports DevComponents.DotNetBar
 Imports LorviRex
 
-' LorviRex (001), the wizard that sends one recipe to a program slot of unit 1 of the sample plant.
+' LorviRex, the wizard that sends one recipe to a program slot of unit 1 of the sample plant.
 ' The dongle stand-in refuses the licence on the first page's Next, so each test starts from the
 ' state a granted licence leaves: the rest of that Next handler, then page 2.
 Public Class LorviRexTests

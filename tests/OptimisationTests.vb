@@ -2,7 +2,7 @@ Imports BralaRen.ProgramManager.ProgramManagerCommon
 Imports BralaRen.ProgramManager.CtrlRecipeEditor
 Imports BralaRen.ProgramManager.Diffusion
 
-' 003 recipe editor: optimising a carburising program by its share of carburising time or by the
+' The recipe editor: optimising a carburising program by its share of carburising time or by the
 ' hardness profile, and undoing it, in the control on a host form; the ECS 2000 recipe import wizard.
 Public Class OptimisationTests
 

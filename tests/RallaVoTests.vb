@@ -3,7 +3,7 @@ Imports BralaRen.ProgramManager.CtrlRecipeEditor
 Imports DevComponents.DotNetBar
 Imports RallaVo
 
-' 002 RallaVo, the program manager: its start up to the licence check, then its ribbon commands on
+' RallaVo, the program manager: its start up to the licence check, then its ribbon commands on
 ' frmMain as the program builds it, from the state a granted licence leaves (mode chosen, editor
 ' initialised, units read), with working folders of the test's own.
 Public Class RallaVoTests
@@ -98,7 +98,7 @@ Public Class RallaVoTests
     Return m_dialoge.Select(Function(d) d.GetType().Name).ToArray()
   End Function
 
-  ' A setting of 002's own My.Settings.
+  ' A setting of RallaVo's own My.Settings.
   Private Shared Function Einstellung(ByVal name As String) As Object
     Dim t As Type = GetType(frmMain).Assembly.GetType("RallaVo.My.MySettings")
     Return t.GetProperty(name).GetValue(t.GetProperty("Default").GetValue(Nothing))

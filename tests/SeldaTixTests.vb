@@ -4,7 +4,7 @@ Imports BralaRen.ProgramManager.ProgramManagerCommon
 Imports DevComponents.DotNetBar
 Imports SeldaTix
 
-' SeldaTix (008), the wizard that changes the operating program of a unit of the sample plant. The
+' SeldaTix, the wizard that changes the operating program of a unit of the sample plant. The
 ' dongle stand-in refuses the licence on "Upload starten", so the upload test starts from the state
 ' a granted licence leaves: the rest of that handler, which starts the upload.
 Public Class SeldaTixTests

@@ -3,7 +3,7 @@ Imports BralaRen.ProgramManager.CtrlRecipeEditor
 Imports BralaRen.ProgramManager.CtrlRecipeSelection
 Imports BralaRen.ProgramManager.CtrlRecipeGroupSelection
 
-' 004/005 recipe selection: group selection, search, sending to and receiving from the units (the
+' The recipe selection: group selection, search, sending to and receiving from the units (the
 ' transfer tool stand-in keeps their slots), delete, regroup, copy, back up and print, from the
 ' controls on a form, on the sample plant of the ECS 2000 host set-up (Ofen 1: a 6xx controller in Reset).
 Public Class SelectionTests

@@ -2,7 +2,7 @@ Imports BralaRen.ProgramManager.ProgramManagerCommon
 Imports BralaRen.ProgramManager.CtrlRecipeEditor
 Imports BralaRen.ProgramManager.Diffusion
 
-' 003 recipe editor, the carburising jobs: offline simulation on the Diffusion tab and the comparison
+' The recipe editor, the carburising jobs: offline simulation on the Diffusion tab and the comparison
 ' of section times, in the control on a host form (offline simulation mode, the built-in carburising furnace).
 Public Class SimulationControlTests
 

@@ -1,7 +1,7 @@
 Imports BralaRen.ProgramManager.CtrlRecipeEditor
 Imports BralaRen.ProgramManager.ProgramManagerCommon
 
-' What the tests of the two download wizards (001 LorviRex, 008 SeldaTix) share: their start with a
+' What the tests of the two download wizards (LorviRex, SeldaTix) share: their start with a
 ' unit on the command line, their own members, their message boxes, and a recipe of unit 1.
 Friend Module WizardHost
   Private Const JEDE As BindingFlags = BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic
