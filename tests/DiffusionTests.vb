@@ -27,7 +27,7 @@ Public Class DiffusionTests
     diff.berechneGesamteSimulation()
     Assert.Equal(SEDiffusion.enSimulationsStatus.Fertig, diff.SimulationsStatus)
     Assert.Equal(minuten, diff.AktuelleSimulationsMinute)
-    Assert.Equal(CDbl(minuten), prozess.ProzessSchrittBySegIndex(1).DauerInMinuten)
+    Assert.Equal(minuten, prozess.ProzessSchrittBySegIndex(1).DauerInMinuten)
     Return diff
   End Function
 
@@ -57,9 +57,9 @@ Public Class DiffusionTests
       diff.berechneEineMinute()
     Loop
     ' Heating 20 -> 930 °C at 5 K/min ends on temperature after 182 min; the holding step ends at 50 % of 1.6 mm.
-    Assert.Equal(182.0, prozess.ProzessSchrittBySegIndex(1).DauerInMinuten)
+    Assert.Equal(182, prozess.ProzessSchrittBySegIndex(1).DauerInMinuten)
     Assert.InRange(diff.AktuellerATWert, 0.8, 0.82)
-    Assert.Equal(CDbl(diff.AktuelleSimulationsMinute - 182), prozess.ProzessSchrittBySegIndex(2).DauerInMinuten)
+    Assert.Equal(diff.AktuelleSimulationsMinute - 182, prozess.ProzessSchrittBySegIndex(2).DauerInMinuten)
     Assert.Equal(SEDiffusion.enSimulationsStatus.Fertig, diff.SimulationsStatus)
   End Sub
 
