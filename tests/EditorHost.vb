@@ -98,8 +98,7 @@ Public Class EditorHost
 
   ' Opens a tab of the editor as a user does, through its tab strip.
   Public Sub Reiter(ByVal text As String)
-    Dim reiter As RadioButton = Alle(Of RadioButton)(Editor).First(Function(rb) rb.Text = text)
-    reiter.PerformClick()
+    Alle(Of RadioButton)(Editor).First(Function(rb) rb.Text = text).PerformClick()
     Application.DoEvents()
   End Sub
 

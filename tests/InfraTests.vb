@@ -2,8 +2,7 @@
 Public Class InfraTests
 
   Private Shared Function NewTempFolder() As String
-    Dim sFolder As String = IO.Path.Combine(IO.Path.GetTempPath(), "InfraTests_" & Guid.NewGuid().ToString("N"))
-    Return sFolder
+    Return IO.Path.Combine(IO.Path.GetTempPath(), "InfraTests_" & Guid.NewGuid().ToString("N"))
   End Function
 
   <Fact> Public Sub ConfigValueWrittenIsReadBackByAnotherInstance()
