@@ -98,11 +98,11 @@ Public Class CommonTests
   Friend Const SEGMENTE As String = "<z:row SegNo='1' ProcstepNo='1' Time='3600' S1='930' S2='0'/><z:row SegNo='2' ProcstepNo='2' Time='7200' S1='930' S2='1.15'/>"
 
   ' The recipe "Einsatz" whose step 1 may be followed by step 2, which only switches its track on.
-  Private Shared Function SchreibeRez(ByVal ordner As String, ByVal ohne As String) As String
+  Private Shared Function SchreibeRez(ByVal ordner As String, ByVal name As String) As String
     Dim teile As Dictionary(Of String, String) = RezeptTeile("Einsatz", SEGMENTE)
     teile("CVD") = "<z:row ProcstepNo='2' SetValueOn='1-2' StateOn='1'/>"
     teile("CPF") = "<z:row ProcstepNo='1' ProcStepType='1' Followers='2'/>"
-    Return PackeRez(Path.Combine(ordner, ohne & ".REZ"), ohne, teile)
+    Return PackeRez(Path.Combine(ordner, name & ".REZ"), name, teile)
   End Function
 
   ' Zips the parts as the ADO-XML record sets "<name>.<part>".
