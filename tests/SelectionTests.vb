@@ -22,7 +22,7 @@ Public Class SelectionTests
 
   Private m_selektiert, m_ok As Integer
   Private ReadOnly m_status As New List(Of AnwDownload.DownloadStatus)
-  Private ReadOnly m_p As String = Guid.NewGuid().ToString("N").Substring(0, 6)
+  Private ReadOnly m_praefix As String = Guid.NewGuid().ToString("N").Substring(0, 6)
 
   Public Sub New()
     SampleHost.Install()
@@ -33,8 +33,8 @@ Public Class SelectionTests
   Public Sub Dispose() Implements IDisposable.Dispose
     m_wache.Dispose()
     m_formen.ForEach(Sub(f) f.Close())
-    ' The recipes of this test (m_p in their name or remark) leave the shared recipe folder with it.
-    For Each datei As String In Directory.GetFiles(AnwECSRegistry.PfadRezeptverwaltung, "*.xml").Where(Function(d) File.ReadAllText(d).Contains(m_p))
+    ' The recipes of this test (m_praefix in their name or remark) leave the shared recipe folder with it.
+    For Each datei As String In Directory.GetFiles(AnwECSRegistry.PfadRezeptverwaltung, "*.xml").Where(Function(d) File.ReadAllText(d).Contains(m_praefix))
       File.Delete(datei)
     Next
   End Sub
@@ -126,19 +126,19 @@ Public Class SelectionTests
   End Sub
 
   Private Function Zeile(ByVal grid As C1.Win.C1FlexGrid.C1FlexGrid, ByVal name As String) As Integer
-    Return grid.Rows.Cast(Of C1.Win.C1FlexGrid.Row)().First(Function(r) If(r(3), "").ToString() = m_p & name).Index
+    Return grid.Rows.Cast(Of C1.Win.C1FlexGrid.Row)().First(Function(r) If(r(3), "").ToString() = m_praefix & name).Index
   End Function
 
   Private Function Namen(ByVal grid As C1.Win.C1FlexGrid.C1FlexGrid) As String
-    Return String.Join(",", grid.Rows.Cast(Of C1.Win.C1FlexGrid.Row)().Where(Function(r) r.Visible AndAlso r.Index >= grid.Rows.Fixed AndAlso If(r(3), "").ToString().StartsWith(m_p)).Select(Function(r) r(3).ToString().Substring(6)))
+    Return String.Join(",", grid.Rows.Cast(Of C1.Win.C1FlexGrid.Row)().Where(Function(r) r.Visible AndAlso r.Index >= grid.Rows.Fixed AndAlso If(r(3), "").ToString().StartsWith(m_praefix)).Select(Function(r) r(3).ToString().Substring(6)))
   End Function
 
   <Fact> Public Sub GroupSelectionFiltersGroupsAndHandsThePickedRecipeToTheHost()
-    NeuesRezept("Ofengruppe 1", m_p & "A", "x") : NeuesRezept("Ofengruppe 1", m_p & "B", "") : NeuesRezept("Ofengruppe 2", m_p & "C", "") : NeuesRezept("Ofengruppe 2", "D", m_p)
+    NeuesRezept("Ofengruppe 1", m_praefix & "A", "x") : NeuesRezept("Ofengruppe 1", m_praefix & "B", "") : NeuesRezept("Ofengruppe 2", m_praefix & "C", "") : NeuesRezept("Ofengruppe 2", "D", m_praefix)
     Dim uc As UCRecipeGroupSelection = ZeigeGruppensuche()
     Dim fgc As FlexGroupControl = EditorHost.Ctl(Of FlexGroupControl)(uc, "my_flexGroupControl")
     Dim grid As C1.Win.C1FlexGrid.C1FlexGrid = fgc.Grid
-    fgc.setFilterValueAndUpdate(3, m_p)
+    fgc.setFilterValueAndUpdate(3, m_praefix)
     Assert.Equal(3, grid.Rows.Count - grid.Rows.Fixed)
     uc.setAnlagengruppeVorauswahl("Ofengruppe 2")
     Assert.Equal("C", Namen(grid))
@@ -156,11 +156,11 @@ Public Class SelectionTests
     Dim einstellungen As Type = GetType(FlexGroupControl).Assembly.GetType("BralaRen.ProgramManager.CtrlRecipeGroupSelection.My.MySettings")
     CType(einstellungen.GetProperty("Default").GetValue(Nothing), Configuration.ApplicationSettingsBase).Reload()
     uc.ladeAktuelleFilterRow()
-    Assert.Equal(m_p, grid.Rows(1)(3))
+    Assert.Equal(m_praefix, grid.Rows(1)(3))
     Assert.Equal("A,B,C", Namen(grid))
     Maus(grid, Zeile(grid, "B"), "OnMouseDown")
     Maus(grid, Zeile(grid, "B"), "OnDoubleClick")
-    Assert.Equal(m_p & "B", Assert.Single(uc.Rezepte).Rezeptname)
+    Assert.Equal(m_praefix & "B", Assert.Single(uc.Rezepte).Rezeptname)
     Assert.Equal(1, m_ok)
     Assert.True(m_selektiert > 0)
     Klicke(uc, "bi_filter_aufheben")
@@ -173,12 +173,12 @@ Public Class SelectionTests
     Assert.True(suche.initCtrlParameter(Me, "ENG", True, False, "tester", New ECS2000.OPCConnectionKeeper.OPCConnect(), Nothing, 100))
     Klicke(suche, "bi_filter_aufheben")
     EditorHost.Ctl(Of CheckBox)(suche, "cb_name").Checked = True
-    EditorHost.Ctl(Of TextBox)(suche, "tb_rezeptname").Text = m_p
+    EditorHost.Ctl(Of TextBox)(suche, "tb_rezeptname").Text = m_praefix
     Return suche
   End Function
 
   <Fact> Public Sub SearchFindsRecipesByGroupNameAndRemark()
-    NeuesRezept("Ofengruppe 1", m_p & "A", "gasnitriert") : NeuesRezept("Ofengruppe 1", m_p & "B", "") : NeuesRezept("Ofengruppe 2", m_p & "C", "Gas")
+    NeuesRezept("Ofengruppe 1", m_praefix & "A", "gasnitriert") : NeuesRezept("Ofengruppe 1", m_praefix & "B", "") : NeuesRezept("Ofengruppe 2", m_praefix & "C", "Gas")
     Dim suche As CtrlRezepteSuchenLaden = ZeigeSuche()
     Dim grid As RezeptverwaltungFlexGrid = EditorHost.Ctl(Of RezeptverwaltungFlexGrid)(suche, "fg_rezeptverwaltung")
     Assert.Equal("A,B,C", Namen(grid))
@@ -190,12 +190,12 @@ Public Class SelectionTests
     Assert.Equal("C", Namen(grid))
     Maus(grid, Zeile(grid, "C"), "OnMouseDown")
     Maus(grid, Zeile(grid, "C"), "OnDoubleClick")
-    Assert.Equal(m_p & "C", Assert.Single(suche.Rezepte).Rezeptname)
+    Assert.Equal(m_praefix & "C", Assert.Single(suche.Rezepte).Rezeptname)
     Assert.Equal(1, m_ok)
   End Sub
 
   <Fact> Public Sub SearchFiltersOnFurnaceOrGroupNeverBothAndOnDates()
-    NeuesRezept("Ofengruppe 1", m_p & "A", "") : NeuesRezept("Ofengruppe 2", m_p & "C", "")
+    NeuesRezept("Ofengruppe 1", m_praefix & "A", "") : NeuesRezept("Ofengruppe 2", m_praefix & "C", "")
     Dim suche As CtrlRezepteSuchenLaden = ZeigeSuche()
     Dim grid As RezeptverwaltungFlexGrid = EditorHost.Ctl(Of RezeptverwaltungFlexGrid)(suche, "fg_rezeptverwaltung")
     EditorHost.Ctl(Of CheckBox)(suche, "cb_ofengruppen").Checked = True
@@ -239,24 +239,24 @@ Public Class SelectionTests
   End Function
 
   <Fact> Public Sub SendsOneRecipeToTheUnitAndComparesWhatItReadsBack()
-    Dim rezept As AnwRezept = NeuesRezept("Ofengruppe 1", m_p & "A", "")
-    NeuesRezept("Ofengruppe 2", m_p & "C", "")
+    Dim rezept As AnwRezept = NeuesRezept("Ofengruppe 1", m_praefix & "A", "")
+    NeuesRezept("Ofengruppe 2", m_praefix & "C", "")
     Dim uc As UCRecipeGroupSelection = ZeigeGruppensuche()
     ' Ofen 2 runs, so the wizard refuses its operating program and sends nothing.
-    Waehle(uc, m_p & "C")
+    Waehle(uc, m_praefix & "C")
     Assert.DoesNotContain("gesendet", Herunterladen(uc, True))
-    Waehle(uc, m_p & "A")
+    Waehle(uc, m_praefix & "A")
     Dim ergebnis As String = Herunterladen(uc)
     Assert.Contains("Der Rezeptvergleich läuft", ergebnis)
     Assert.Contains("Alle Jobs erledigt", ergebnis)
     Assert.True(File.Exists(Slot(rezept.ProgrammNr)))
-    Assert.Contains("Programm " & rezept.ProgrammNr & " / " & m_p & "A gesendet", File.ReadAllText(Path.Combine(EcsHost.HostSetup.DefaultBaseFolder, "olpt_alarmhistory.log")))
+    Assert.Contains("Programm " & rezept.ProgrammNr & " / " & m_praefix & "A gesendet", File.ReadAllText(Path.Combine(EcsHost.HostSetup.DefaultBaseFolder, "olpt_alarmhistory.log")))
   End Sub
 
   <Fact> Public Sub SendsSeveralRecipesOneAfterTheOther()
-    Dim a As AnwRezept = NeuesRezept("Ofengruppe 1", m_p & "A", ""), b As AnwRezept = NeuesRezept("Ofengruppe 1", m_p & "B", "")
+    Dim a As AnwRezept = NeuesRezept("Ofengruppe 1", m_praefix & "A", ""), b As AnwRezept = NeuesRezept("Ofengruppe 1", m_praefix & "B", "")
     Dim uc As UCRecipeGroupSelection = ZeigeGruppensuche()
-    Waehle(uc, m_p & "A", m_p & "B")
+    Waehle(uc, m_praefix & "A", m_praefix & "B")
     Dim ergebnis As String = Herunterladen(uc)
     Assert.Equal(2, ergebnis.Split(CChar(vbLf)).Count(Function(z) z.Contains("Alle Jobs erledigt")))
     Assert.True(File.Exists(Slot(a.ProgrammNr)) And File.Exists(Slot(b.ProgrammNr)))
@@ -283,16 +283,16 @@ Public Class SelectionTests
   End Function
 
   <Fact> Public Sub DownloadReportsSentComparedOrErrorToItsHost()
-    Dim a As AnwRezept = NeuesRezept("Ofengruppe 1", m_p & "A", "")
-    Dim datei As String = m_export.Rezepte.First(Function(r) r.Rezeptname = m_p & "A").Dateiname
-    Sende(datei, a.ProgrammNr, m_p & "A", 1, a.ProgrammNr)
+    Dim a As AnwRezept = NeuesRezept("Ofengruppe 1", m_praefix & "A", "")
+    Dim datei As String = m_export.Rezepte.First(Function(r) r.Rezeptname = m_praefix & "A").Dateiname
+    Sende(datei, a.ProgrammNr, m_praefix & "A", 1, a.ProgrammNr)
     Assert.Equal(New AnwDownload.DownloadStatus() {AnwDownload.DownloadStatus.SendeDownload, AnwDownload.DownloadStatus.VergleicheDownload, AnwDownload.DownloadStatus.SendeUpload, AnwDownload.DownloadStatus.DownloadErfolgreich}, m_status.ToArray())
     m_status.Clear()
     ' Ofen 2 runs its program, so its operating program may not be replaced.
-    Assert.Contains("Das Programm konnte nicht gesendet werden", Sende(datei, a.ProgrammNr, m_p & "A", 2, 0))
+    Assert.Contains("Das Programm konnte nicht gesendet werden", Sende(datei, a.ProgrammNr, m_praefix & "A", 2, 0))
     Assert.Equal(New AnwDownload.DownloadStatus() {AnwDownload.DownloadStatus.downloadStartetLoescheSteuerwort1und2, AnwDownload.DownloadStatus.downloadAktivSendeDatenAllerFGaufDB20}, m_status.ToArray())
     m_status.Clear()
-    Sende(datei & ".fehlt", a.ProgrammNr, m_p & "A", 1, a.ProgrammNr)
+    Sende(datei & ".fehlt", a.ProgrammNr, m_praefix & "A", 1, a.ProgrammNr)
     Assert.Equal(New AnwDownload.DownloadStatus() {AnwDownload.DownloadStatus.DownloadFehlgeschlagen}, m_status.ToArray())
     ' Closing the wizard ends a transfer that still runs.
     Dim laeuft As Process = Process.Start("sleep", "30")
@@ -301,8 +301,8 @@ Public Class SelectionTests
   End Sub
 
   <Fact> Public Sub ReadsTheUnitsProgramListAndSavesAReceivedProgramAsNewRecipe()
-    Dim a As AnwRezept = NeuesRezept("Ofengruppe 1", m_p & "A", "")
-    Sende(m_export.Rezepte.First(Function(r) r.Rezeptname = m_p & "A").Dateiname, a.ProgrammNr, m_p & "A", 1, a.ProgrammNr)
+    Dim a As AnwRezept = NeuesRezept("Ofengruppe 1", m_praefix & "A", "")
+    Sende(m_export.Rezepte.First(Function(r) r.Rezeptname = m_praefix & "A").Dateiname, a.ProgrammNr, m_praefix & "A", 1, a.ProgrammNr)
     Dim uc As UCRecipeGroupSelection = ZeigeGruppensuche()
     Dim liste As String = Nothing, ergebnis As String = Nothing
     Bediene(Of DlgRezeptUpload)(Function(dlg)
@@ -312,7 +312,7 @@ Public Class SelectionTests
                                     If lbo.Items.Count = 0 Then Return False
                                     liste = String.Join(vbLf, lbo.Items.Cast(Of Object)())
                                     lbo.ClearSelected()
-                                    lbo.SetSelected(lbo.Items.Cast(Of Object)().ToList().FindIndex(Function(i) i.ToString().Contains(m_p & "A")), True)
+                                    lbo.SetSelected(lbo.Items.Cast(Of Object)().ToList().FindIndex(Function(i) i.ToString().Contains(m_praefix & "A")), True)
                                   End If
                                   EditorHost.Knoepfe(dlg).First(Function(b) b.Text = "Weiter").PerformClick()
                                   Return False
@@ -324,9 +324,9 @@ Public Class SelectionTests
                                   Return True
                                 End Function)
     Klicke(uc, "bi_geraete_programmliste")
-    Assert.Matches("0*" & a.ProgrammNr & " +" & m_p & "A", liste)
+    Assert.Matches("0*" & a.ProgrammNr & " +" & m_praefix & "A", liste)
     Assert.Contains("Das Rezept wurde gespeichert", ergebnis)
-    Assert.Equal(2, m_export.Rezepte.Where(Function(r) r.Rezeptname = m_p & "A" And r.Ofengruppe = "Ofengruppe 1").Count())
+    Assert.Equal(2, m_export.Rezepte.Where(Function(r) r.Rezeptname = m_praefix & "A" And r.Ofengruppe = "Ofengruppe 1").Count())
   End Sub
 
   ' Chooses the second furnace group in the group dialog and confirms it.
@@ -340,20 +340,20 @@ Public Class SelectionTests
   End Sub
 
   <Fact> Public Sub RegroupsCopiesBacksUpDeletesAndPrintsSelectedRecipes()
-    NeuesRezept("Ofengruppe 1", m_p & "A", "") : NeuesRezept("Ofengruppe 1", m_p & "B", "")
+    NeuesRezept("Ofengruppe 1", m_praefix & "A", "") : NeuesRezept("Ofengruppe 1", m_praefix & "B", "")
     Dim uc As UCRecipeGroupSelection = ZeigeGruppensuche()
-    Dim rezept As Func(Of String, String) = Function(n) String.Join(",", m_export.Rezepte.Where(Function(r) r.Rezeptname = m_p & n).Select(Function(r) r.Ofengruppe).OrderBy(Function(g) g))
-    Waehle(uc, m_p & "A")
+    Dim rezept As Func(Of String, String) = Function(n) String.Join(",", m_export.Rezepte.Where(Function(r) r.Rezeptname = m_praefix & n).Select(Function(r) r.Ofengruppe).OrderBy(Function(g) g))
+    Waehle(uc, m_praefix & "A")
     WaehleGruppe2()
     Klicke(uc, "bi_geraetezuordnung")
     Assert.Equal("Ofengruppe 2", rezept("A"))
-    Waehle(uc, m_p & "B")
+    Waehle(uc, m_praefix & "B")
     WaehleGruppe2()
     Klicke(uc, "bi_geraetezuordnung_mit_kopie")
     Assert.Equal("Ofengruppe 1,Ofengruppe 2", rezept("B"))
-    Dim sicherung As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), m_p)).FullName
-    Waehle(uc, m_p & "A")
-    Dim datei As String = m_export.Rezepte.First(Function(r) r.Rezeptname = m_p & "A").Dateiname
+    Dim sicherung As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), m_praefix)).FullName
+    Waehle(uc, m_praefix & "A")
+    Dim datei As String = m_export.Rezepte.First(Function(r) r.Rezeptname = m_praefix & "A").Dateiname
     Bediene(Of Form)(Function(dlg)
                        If dlg.GetType().Name <> "DialogForm" Then Return False
                        Alle(Of ComboBox)(dlg).First(Function(c) c.Text.EndsWith(".xml")).Text = Path.Combine(sicherung, "Sicherung.xml")
@@ -366,7 +366,7 @@ Public Class SelectionTests
     Assert.Equal("", rezept("A"))
     Assert.False(File.Exists(datei))
     ' The overview's page is drawn, then the print dialog is cancelled.
-    EditorHost.Ctl(Of FlexGroupControl)(uc, "my_flexGroupControl").setFilterValueAndUpdate(3, m_p)
+    EditorHost.Ctl(Of FlexGroupControl)(uc, "my_flexGroupControl").setFilterValueAndUpdate(3, m_praefix)
     Dim druck As HlpUebersichtDrucken = Teil(Of HlpUebersichtDrucken)(uc, "pd_uebersicht")
     Dim liste As IList = Nothing, seite As Drawing.Printing.PrintPageEventArgs = Nothing
     Bediene(Of Form)(Function(dlg)
