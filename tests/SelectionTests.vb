@@ -342,15 +342,15 @@ Public Class SelectionTests
   <Fact> Public Sub RegroupsCopiesBacksUpDeletesAndPrintsSelectedRecipes()
     NeuesRezept("Ofengruppe 1", m_praefix & "A", "") : NeuesRezept("Ofengruppe 1", m_praefix & "B", "")
     Dim uc As UCRecipeGroupSelection = ZeigeGruppensuche()
-    Dim rezept As Func(Of String, String) = Function(n) String.Join(",", m_export.Rezepte.Where(Function(r) r.Rezeptname = m_praefix & n).Select(Function(r) r.Ofengruppe).OrderBy(Function(g) g))
+    Dim gruppen As Func(Of String, String) = Function(n) String.Join(",", m_export.Rezepte.Where(Function(r) r.Rezeptname = m_praefix & n).Select(Function(r) r.Ofengruppe).OrderBy(Function(g) g))
     Waehle(uc, m_praefix & "A")
     WaehleGruppe2()
     Klicke(uc, "bi_geraetezuordnung")
-    Assert.Equal("Ofengruppe 2", rezept("A"))
+    Assert.Equal("Ofengruppe 2", gruppen("A"))
     Waehle(uc, m_praefix & "B")
     WaehleGruppe2()
     Klicke(uc, "bi_geraetezuordnung_mit_kopie")
-    Assert.Equal("Ofengruppe 1,Ofengruppe 2", rezept("B"))
+    Assert.Equal("Ofengruppe 1,Ofengruppe 2", gruppen("B"))
     Dim sicherung As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), m_praefix)).FullName
     Waehle(uc, m_praefix & "A")
     Dim datei As String = m_export.Rezepte.First(Function(r) r.Rezeptname = m_praefix & "A").Dateiname
@@ -363,7 +363,7 @@ Public Class SelectionTests
     Klicke(uc, "bi_rezept_sichern")
     Assert.True(File.Exists(Path.Combine(sicherung, Path.GetFileName(datei.Replace("\", "/")))))
     Klicke(uc, "bi_rezept_loeschen")
-    Assert.Equal("", rezept("A"))
+    Assert.Equal("", gruppen("A"))
     Assert.False(File.Exists(datei))
     ' The overview's page is drawn, then the print dialog is cancelled.
     EditorHost.Ctl(Of FlexGroupControl)(uc, "my_flexGroupControl").setFilterValueAndUpdate(3, m_praefix)
