@@ -9,7 +9,7 @@ Imports RallaVo
 Public Class RallaVoTests
   Implements IDisposable
 
-  Private Const NP As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public
+  Private Const JEDE As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public
   Private ReadOnly m_sBasis As String = Path.Combine(Path.GetTempPath(), "rv_" & Guid.NewGuid().ToString("N"))
   Private ReadOnly m_sAltRezepte As String, m_sAltSimulation As String
   ' The message boxes the jobs showed (caption: text), each answered with m_antwort or else OK.
@@ -26,7 +26,7 @@ Public Class RallaVoTests
     ' Timers that earlier classes left running would answer this class's message boxes first.
     Dim queues As Hashtable = CType(GetType(Form).Assembly.GetType("System.Windows.Forms.XplatUIX11").GetField("MessageQueues", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing), Hashtable)
     For Each q As Object In If(queues, New Hashtable).Values
-      For Each t As Timer In CType(q.GetType().GetField("timer_list", NP).GetValue(q), ArrayList).ToArray()
+      For Each t As Timer In CType(q.GetType().GetField("timer_list", JEDE).GetValue(q), ArrayList).ToArray()
         t.Stop()
       Next
     Next
@@ -84,13 +84,13 @@ Public Class RallaVoTests
 
   ' Mono's file and folder dialogs: the path goes into the dialog's own name box or folder, then OK.
   Private Shared Sub Waehle(ByVal d As Form, ByVal pfad As String)
-    Dim dlg As Object = d.GetType().GetField("owner", NP).GetValue(d)
+    Dim dlg As Object = d.GetType().GetField("owner", JEDE).GetValue(d)
     If TypeOf dlg Is FolderBrowserDialog Then
       CType(dlg, FolderBrowserDialog).SelectedPath = pfad
-      CType(GetType(FolderBrowserDialog).GetField("okButton", NP).GetValue(dlg), Button).PerformClick()
+      CType(GetType(FolderBrowserDialog).GetField("okButton", JEDE).GetValue(dlg), Button).PerformClick()
     Else
-      CType(GetType(FileDialog).GetField("fileNameComboBox", NP).GetValue(dlg), ComboBox).Text = pfad
-      CType(GetType(FileDialog).GetField("openSaveButton", NP).GetValue(dlg), Button).PerformClick()
+      CType(GetType(FileDialog).GetField("fileNameComboBox", JEDE).GetValue(dlg), ComboBox).Text = pfad
+      CType(GetType(FileDialog).GetField("openSaveButton", JEDE).GetValue(dlg), Button).PerformClick()
     End If
   End Sub
 
@@ -106,7 +106,7 @@ Public Class RallaVoTests
 
   ' A user's click on a ribbon or quick bar item.
   Private Shared Sub Klicke(ByVal f As Object, ByVal name As String)
-    GetType(BaseItem).GetMethod("OnUserClick", NP).Invoke(Teil(Of BaseItem)(f, name), {Nothing})
+    GetType(BaseItem).GetMethod("OnUserClick", JEDE).Invoke(Teil(Of BaseItem)(f, name), {Nothing})
   End Sub
 
   ' frmMain as the program builds it: shown, so that the editor's own Load runs first, then in the
@@ -116,7 +116,7 @@ Public Class RallaVoTests
     m_wache.Start()
     Dim f As New frmMain
     m_formen.Add(f)
-    RemoveHandler f.Load, CType([Delegate].CreateDelegate(GetType(EventHandler), f, GetType(frmMain).GetMethod("frmMain_Load", NP)), EventHandler)
+    RemoveHandler f.Load, CType([Delegate].CreateDelegate(GetType(EventHandler), f, GetType(frmMain).GetMethod("frmMain_Load", JEDE)), EventHandler)
     Dim fertig As Boolean
     AddHandler f.Load, Sub()
                          Assert.True(AnwInstallation.installiereAnwendungUndSimulation())
@@ -126,7 +126,7 @@ Public Class RallaVoTests
                          Dim export As AnwECSExport = Teil(Of AnwECSExport)(f, "m_DORDANOR_Export")
                          editor.initControl(AnwECSRegistry.Sprachkuerzel, export, f, False)
                          Assert.Equal(AnwRezeptverwaltung.enFillRezeptverwaltung.OK, AnwRezeptverwaltung.leseAnlagenUndRezepteEin(export, False, True, editor, Nothing, Nothing))
-                         GetType(frmMain).GetField("m_OPCConnectionKeeper", NP).SetValue(f, New ECS2000.OPCConnectionKeeper.OPCConnect)
+                         GetType(frmMain).GetField("m_OPCConnectionKeeper", JEDE).SetValue(f, New ECS2000.OPCConnectionKeeper.OPCConnect)
                          f.aktualisiereStatus(AnwECSRegistry.enAnwStatus.waitingForInput, True, False, Nothing)
                          fertig = True
                        End Sub
@@ -330,7 +330,7 @@ Public Class RallaVoTests
     Dim f As frmMain = Starte()
     Dim sprachen As ItemCollection(Of BaseItem) = Teil(Of ButtonItem)(f, "bi_sprachen").SubItems
     Dim alt As BaseItem = sprachen.First(Function(i) CType(i.Tag, XMLLanguages.ICSprache).ECSKuerzel = AnwECSRegistry.Sprachkuerzel)
-    Dim onUserClick As MethodInfo = GetType(BaseItem).GetMethod("OnUserClick", NP)
+    Dim onUserClick As MethodInfo = GetType(BaseItem).GetMethod("OnUserClick", JEDE)
     onUserClick.Invoke(sprachen.First(Function(i) i IsNot alt), {Nothing})
     Assert.NotEqual(CType(alt.Tag, XMLLanguages.ICSprache).ECSKuerzel, AnwECSRegistry.Sprachkuerzel)
     Assert.Equal(Threading.Thread.CurrentThread.CurrentUICulture.Name, Einstellung("aktuelleUICulture"))
