@@ -270,7 +270,7 @@ Public Class RallaVoTests
     Klicke(f, "rb_modus_offlinediffusion")
     Assert.Equal(frmMain.enModusStatus.Modus_Offline_Diffusion, f.AktuellerModus)
     Assert.True(Editor(f).OfflineSimulationsmodus)
-    Assert.Equal(CByte(2), Einstellung("aktuellerModus"))
+    Assert.Equal(CByte(frmMain.enModusStatus.Modus_Offline_Diffusion), Einstellung("aktuellerModus"))
   End Sub
 
   ' A new carburising recipe stays new while its head data are edited: a new part diameter, then
