@@ -202,7 +202,7 @@ Public Class SEDiffusion
     ''' linear zwischen eutektoidem (727 °C, 0.77 %) und eutektischem Punkt (1148 °C, 2.11 %).
     ''' </summary>
     Public Shared Function berechneRussgrenze(temperatur As Double, prozent As Double) As Double
-        Return Math.Max(0.77 + (temperatur - 727) * (2.11 - 0.77) / (1148 - 727), 0) * prozent / 100
+        Return Math.Max(0.77 + (temperatur - A1) * (2.11 - 0.77) / (1148 - A1), 0) * prozent / 100
     End Function
 
     ''' <summary>
