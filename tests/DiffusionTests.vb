@@ -1,7 +1,7 @@
 Imports BralaRen.ProgramManager.Diffusion
 Imports Schritt = BralaRen.ProgramManager.Diffusion.SEProzess.ProzessSchritt
 
-' 018 carburising simulation: surface transfer, diffusion, end conditions, soot limit, hardness conversion.
+' Diffusion, the carburising simulation: surface transfer, diffusion, end conditions, soot limit, hardness conversion.
 Public Class DiffusionTests
 
   ' 16MnCr5 case-hardening steel, 30 mm part, oil quench, limit hardness 550 HV.
@@ -27,7 +27,7 @@ Public Class DiffusionTests
     diff.berechneGesamteSimulation()
     Assert.Equal(SEDiffusion.enSimulationsStatus.Fertig, diff.SimulationsStatus)
     Assert.Equal(minuten, diff.AktuelleSimulationsMinute)
-    Assert.Equal(CDbl(minuten), prozess.ProzessSchrittBySegIndex(1).DauerInMinuten)
+    Assert.Equal(minuten, prozess.ProzessSchrittBySegIndex(1).DauerInMinuten)
     Return diff
   End Function
 
@@ -57,9 +57,9 @@ Public Class DiffusionTests
       diff.berechneEineMinute()
     Loop
     ' Heating 20 -> 930 °C at 5 K/min ends on temperature after 182 min; the holding step ends at 50 % of 1.6 mm.
-    Assert.Equal(182.0, prozess.ProzessSchrittBySegIndex(1).DauerInMinuten)
+    Assert.Equal(182, prozess.ProzessSchrittBySegIndex(1).DauerInMinuten)
     Assert.InRange(diff.AktuellerATWert, 0.8, 0.82)
-    Assert.Equal(CDbl(diff.AktuelleSimulationsMinute - 182), prozess.ProzessSchrittBySegIndex(2).DauerInMinuten)
+    Assert.Equal(diff.AktuelleSimulationsMinute - 182, prozess.ProzessSchrittBySegIndex(2).DauerInMinuten)
     Assert.Equal(SEDiffusion.enSimulationsStatus.Fertig, diff.SimulationsStatus)
   End Sub
 
