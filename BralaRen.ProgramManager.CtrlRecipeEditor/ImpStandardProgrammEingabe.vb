@@ -1424,6 +1424,7 @@ Public Class ImpStandardProgrammEingabe
             ' Labels go at i Mod 3 = 0 (off text) and i Mod 3 = 1 (on text) for the shown track
             ' at position Floor(i / 3) + 1. The third unit of each band gets no label.
             Dim index_left As Int16 = getSichtbareSteuerspurNo(p_recipe, Math.Floor(i / m_steuerspurchart_abstand) + 1)
+            If index_left < 1 Then Exit For
 
             If i Mod m_steuerspurchart_abstand = 0 Then
                 ch_graph.Axes.Left.Labels.Items.Add(i, p_recipe.KonfigDeprecatedDontUseIt.Steuerspur(index_left).DeactivText)
@@ -1437,9 +1438,10 @@ Public Class ImpStandardProgrammEingabe
     End Sub
 
     ''' <summary>
-    ''' Number of the shown track at 1-based position among the shown tracks.
+    ''' Number of the shown track at 1-based position among the shown tracks, 0 past the last one.
+    ''' Both program inputs label their track bands with it.
     ''' </summary>
-    Private Function getSichtbareSteuerspurNo(ByRef p_recipe As AnwRezept, ByVal position As Int32) As Int16
+    Friend Shared Function getSichtbareSteuerspurNo(ByRef p_recipe As AnwRezept, ByVal position As Int32) As Int16
         Dim n As Int32 = 0
         For Each steuerspur As AnwKonfiguration.ICSteuerspurKonfig In p_recipe.KonfigDeprecatedDontUseIt.Steuerspuren
             If steuerspur.InGraphAnzeigen Then
@@ -1447,7 +1449,7 @@ Public Class ImpStandardProgrammEingabe
                 If n = position Then Return steuerspur.No
             End If
         Next steuerspur
-        Return position
+        Return 0
     End Function
 
     ''' <summary>

@@ -1366,7 +1366,7 @@ Public Class ImpStandardProgrammEingabeTMS
       ' numberNoLayerSollwerte here is the hidden-track count left from the last column processed,
       ' or 0 if there is no program column. Label band k is taken from the k-th shown track:
       ' DeactivText at 3k and ActivText at 3k + 1.
-      Dim spur_no As Short = getSteuerspurNoVonBand(p_recipe, CInt(Math.Floor(follower / m_steuerspurchart_abstand)))
+      Dim spur_no As Short = ImpStandardProgrammEingabe.getSichtbareSteuerspurNo(p_recipe, CInt(Math.Floor(follower / m_steuerspurchart_abstand)) + 1)
       If spur_no < 1 Then Exit For
       If follower Mod m_steuerspurchart_abstand = 0 Then
         ch_graph.Axes.Left.Labels.Items.Add(follower, p_recipe.KonfigDeprecatedDontUseIt.Steuerspur(spur_no).DeactivText)
@@ -1376,17 +1376,6 @@ Public Class ImpStandardProgrammEingabeTMS
       End If
     Next
   End Sub
-
-  Private Function getSteuerspurNoVonBand(ByRef p_recipe As AnwRezept, ByVal band As Integer) As Short
-    Dim sichtbar As Integer = 0
-    For Each sp As AnwKonfiguration.ICSteuerspurKonfig In p_recipe.KonfigDeprecatedDontUseIt.Steuerspuren
-      If sp.InGraphAnzeigen Then
-        If sichtbar = band Then Return sp.No
-        sichtbar += 1
-      End If
-    Next
-    Return 0
-  End Function
 
   ''' <summary>
   ''' liefert die zeitachsen-incrementierung auf grund der programmgesamtzeit, muss gepruft werden
