@@ -264,7 +264,6 @@ Partial Public Class CtrlRecipeEditor
                             MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
                     fg_programm.reSetFixedRowsForPrinting()
                     fg_programm.stelleFokusWiederHer()
-                    prevdruckdialog.Dispose()
                     Exit Sub
                 End If
 
@@ -280,7 +279,6 @@ Partial Public Class CtrlRecipeEditor
                 ' Restores the grid layout and focus whether or not anything was printed.
                 fg_programm.reSetFixedRowsForPrinting()
                 fg_programm.stelleFokusWiederHer()
-                prevdruckdialog.Dispose()
                 tab_ctrl.Update()
 
             ElseIf fehlercodeOPT <> HlpRezeptEditor.enOptimierungsCheckFehlermeldung.alles_korrekt_aber_keine_Optimierung_vorhanden Then
@@ -308,6 +306,7 @@ Partial Public Class CtrlRecipeEditor
                 (zugriff.translateText(1813, m_ECS_Sprachkuerzel, "Fehler")), _
                 MessageBoxButtons.OK, MessageBoxIcon.Error)
             fg_programm.stelleFokusWiederHer()
+        Finally
             If prevdruckdialog IsNot Nothing Then
                 prevdruckdialog.Dispose()
             End If
