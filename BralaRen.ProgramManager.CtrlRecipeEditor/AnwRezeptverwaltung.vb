@@ -563,10 +563,9 @@ Public Class AnwRezeptverwaltung
 
             Dim zu_loeschendes_rezept As String = Nothing
 
-            Dim p_dateiname_orig As String = p_dateiname
             Dim p_rezept_guid_orig As Guid = p_rezept_guid
             ' istRezeptEindeutigFuerEigeneRezepteOPT takes p_dateiname and p_rezept_guid ByRef and
-            ' may change them, so the values as passed in are kept above. An overwrite deletes the
+            ' may change them (the guid as passed in is kept above). An overwrite deletes the
             ' file named by the value written back to p_dateiname.
             result = p_ECS_Export.istRezeptEindeutigFuerEigeneRezepteOPT(p_prgm_nr, p_prgm_name, p_prgm_ofengruppe, p_dateiname, p_rezept_guid)
             If result = AnwECSExport.enRezeptEindeutigkeit.rezept_ist_eindeutig Then
