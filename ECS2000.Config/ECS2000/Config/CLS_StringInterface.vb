@@ -300,13 +300,9 @@ Namespace ECS2000.Config
         '       Note:        Item looks like: SEQ.Sequence XX.Attributes NN.YYYY
         '**
         Private Function p_InsertIndexNo(ByVal sItem As String, ByVal iIndex As Integer, ByVal sReplaceChar As String) As String
-            Dim iPosStart As Integer
-            Dim iPosEnd As Integer
             Dim iCount As Integer
 
-            iPosStart = InStr(1, sItem, sReplaceChar)
             ' iCount is the length of the longest run of consecutive X characters.
-            iPosEnd = InStr(iPosStart + 1, sItem, sReplaceChar)
             iCount = 1
             Do While sItem.Contains(StrDup(iCount + 1, sReplaceChar))
                 iCount += 1
