@@ -404,17 +404,23 @@ Public Class XMLMaterial
     ''' <summary>
     ''' Copies a backup over material.xml in neuerPfad, overwriting it, but only after the backup
     ''' passed testXMLMaterial. The copy is not loaded, so lists in memory keep their contents until
-    ''' readXMLMaterial runs again. Exceptions from File.Copy reach the caller.
+    ''' readXMLMaterial runs again. Returns False when the backup is missing or fails the test, or
+    ''' when the copy throws, for example when the target folder cannot be written.
     ''' </summary>
     Public Shared Function stelleWerkstoffDBWiederher(ByVal alterPfad_inkl_Dateiname As String, ByVal neuerPfad As String) As Boolean
 
-        If File.Exists(alterPfad_inkl_Dateiname) Then
-            Dim crc_check As Boolean = True
-            If testXMLMaterial(alterPfad_inkl_Dateiname, crc_check) Then
-                File.Copy(alterPfad_inkl_Dateiname, neuerPfad + "\" + StandardDateiname, True)
-                Return True
+        Try
+            If File.Exists(alterPfad_inkl_Dateiname) Then
+                Dim crc_check As Boolean = True
+                If testXMLMaterial(alterPfad_inkl_Dateiname, crc_check) Then
+                    File.Copy(alterPfad_inkl_Dateiname, neuerPfad + "\" + StandardDateiname, True)
+                    Return True
+                End If
             End If
-        End If
+        Catch ex As Exception
+            Debug.WriteLine(ex.ToString)
+            Monitor.Write(ex)
+        End Try
         Return False
     End Function
 

@@ -219,8 +219,10 @@ Partial Public Class frmMain
                 pfad_vorl = AnwECSRegistry.PfadRezeptverwaltung
             End If
             If BralaRen.ProgramManager.CtrlRecipeEditor.XMLMaterial.stelleWerkstoffDBWiederher(fdiag.FileName, pfad_vorl) Then
+                MessageBox.Show(sprache.translateText(1808, AnwECSRegistry.Sprachkuerzel, "Die Werkstoff-Datenbank konnte wiederhergestellt werden") & "!", sprache.translateText(1819, AnwECSRegistry.Sprachkuerzel, "Werkstoff-Datenbank wiederherstellen"), MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Else
+                MessageBox.Show(sprache.translateText(1705, AnwECSRegistry.Sprachkuerzel, "Es ist ein unerwarteter Fehler aufgetreten") & "!", sprache.translateText(1819, AnwECSRegistry.Sprachkuerzel, "Werkstoff-Datenbank wiederherstellen"), MessageBoxButtons.OK, MessageBoxIcon.Error)
             End If
-            MessageBox.Show(sprache.translateText(1808, AnwECSRegistry.Sprachkuerzel, "Die Werkstoff-Datenbank konnte wiederhergestellt werden") & "!", sprache.translateText(1819, AnwECSRegistry.Sprachkuerzel, "Werkstoff-Datenbank wiederherstellen"), MessageBoxButtons.OK, MessageBoxIcon.Information)
         Else
             MessageBox.Show(sprache.translateText(1811, AnwECSRegistry.Sprachkuerzel, "Dies ist keine gültige Werkstoff-DB") & "!", sprache.translateText(1817, AnwECSRegistry.Sprachkuerzel, "Fehler"), MessageBoxButtons.OK, MessageBoxIcon.Information)
         End If

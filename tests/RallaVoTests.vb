@@ -230,6 +230,14 @@ Public Class RallaVoTests
     Assert.Equal("DlgWerkstoffe", Dialoge().Last())
     Assert.Equal(3, m_meldungen.Count)
     Assert.DoesNotContain(m_meldungen, Function(m) m.Contains("nicht") OrElse m.Contains("not"))
+    ' A material database that cannot be copied into its folder (gone since it was set) is not
+    ' reported as restored.
+    AnwECSRegistry.PfadRezeptverwaltung = Ordner("G")
+    Directory.Delete(AnwECSRegistry.PfadRezeptverwaltung)
+    m_dialog = Sub(d) Waehle(d, werkstoffe)
+    Klicke(f, "bi_werkstoffe_wiederherstellen")
+    Assert.Equal(4, m_meldungen.Count)
+    Assert.NotEqual(m_meldungen(1), m_meldungen(3))
   End Sub
 
   <Fact> Public Sub WorkingFolderIsChangedAndEcsRecipesImported()
