@@ -348,6 +348,11 @@ Public Class DlgVfsGradientenOderTemperatur
 
         m_eingabe_gesperrt = True
 
+        ' A gradient of 0 would make the time endless, so it becomes 0.01, as OK makes it.
+        If CType(tb_gradient.Text, Double) = 0 Then
+            tb_gradient.Text = 0.01
+        End If
+
         ' Inverse of the above. Example: 830 K at 13.83 K/min gives about 3600.9 s, stored as 3601
         ' in the Long. Abs keeps the time positive when temperature and gradient have opposite
         ' signs.

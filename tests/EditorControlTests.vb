@@ -253,6 +253,16 @@ Public Class EditorControlTests
       EditorHost.Klicke(d, "OK_Button")
     End Using
     Assert.Equal({850.0, 60.0}, {abschnitt.Sollwert(0), CDbl(abschnitt.AbschnittszeitSekunden)})
+    ' A gradient of zero, taken over into temperature and time, leaves the dialog working.
+    Using d As New DlgVfsGradientenOderTemperatur(3, "", abschnitt, rezept, "ENG", False, 1, 0, 0)
+      d.Show()
+      EditorHost.Ctl(Of RadioButton)(d, "rb_gradienten").Checked = True
+      EditorHost.Ctl(Of MyNumericEdit)(d, "ii_temperatur_abschnittszeit").ValueDbl = 850
+      EditorHost.Ctl(Of TextBox)(d, "tb_gradient").Text = "0"
+      EditorHost.Ctl(Of RadioButton)(d, "rb_temperatur_abschnittszeit").Checked = True
+      EditorHost.Ctl(Of MyNumericEdit)(d, "ii_temperatur_abschnittszeit").ValueDbl = 900
+      Assert.Equal(900D, EditorHost.Ctl(Of MyNumericDoubleInput)(d, "ii_temperatur").Value)
+    End Using
     Using d As New DlgVfsSollwert(3, "", 1, rezept, AnwECSRecipeAndConfig.enDisplayFormate.TN_EN, abschnitt, "ENG", False, False, 700)
       d.Show()
       Dim tb As TextBox = EditorHost.Ctl(Of TextBox)(d, "tb_sollwert_exponent")
