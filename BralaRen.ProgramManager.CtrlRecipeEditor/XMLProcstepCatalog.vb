@@ -444,20 +444,20 @@ Public Class XMLProcstepCatalog
                                         ByVal groupname As String, _
                                         ByVal new_state As XMLProcstepCatalog.ProcstepCatalogState) As Boolean
 
-        ' When activating, every entry of the same group reached before the target is set
-        ' Inactiv, including the target itself just before it gets new_state. If the ID is not
-        ' found, the whole group ends up Inactiv and False is returned.
+        ' When activating, every entry of the same group is set Inactiv, the target itself just
+        ' before it gets new_state. If the ID is not found, the whole group ends up Inactiv and
+        ' False is returned.
         For Each ps In m_catalog
             If new_state = ProcstepCatalogState.Activ And ps.GroupName.Equals(groupname) Then
                 ps.State = ProcstepCatalogState.Inactiv
             End If
             If ps.ID.Equals(id) Then
                 ps.State = new_state
-                Return True
+                changeProcstepState = True
             End If
         Next
 
-        Return False
+        Return changeProcstepState
 
     End Function
 
@@ -537,8 +537,8 @@ Public Class XMLProcstepCatalog
         End If
 
         ' A failed configuration check is accepted only when ignoreConfigCheck is set and the
-        ' step is already marked Invalid.
-        If Not new_ps.checkProcstepRegardingConfig(p_konfig) Then
+        ' step is already marked Invalid. A step without a configuration is not checked.
+        If p_konfig IsNot Nothing AndAlso Not new_ps.checkProcstepRegardingConfig(p_konfig) Then
             If Not ignoreConfigCheck Then
                 Return addProcstepError.Ist_bezueglich_Konfig_fehlerhaft
             End If
@@ -848,7 +848,7 @@ Public Class XMLProcstepCatalog
             Return False
         End If
 
-        Return cat.CrcOnLastUpdateString.Equals(m_crc_on_last_update)
+        Return Not cat.CrcOnLastUpdateString.Equals(m_crc_on_last_update)
 
     End Function
 

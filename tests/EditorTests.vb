@@ -80,6 +80,24 @@ Public Class EditorTests
     Assert.True(New XMLProcstepCatalog().readCatalog(XMLProcstepCatalog.StandardPathAndFilename))
   End Sub
 
+  ' The catalog keeps one active step in a group, takes an inactive step without a configuration,
+  ' and sees whether its file was written by another catalog since it read it.
+  <Fact> Public Sub CatalogKeepsOneActiveStepPerGroupAndSeesOutsideChanges()
+    Dim datei As String = Path.Combine(m_sRezepte, "katalog.xml"), erster As Guid = Guid.NewGuid(), zweiter As Guid = Guid.NewGuid()
+    Dim eintrag As String = "<Procsteps Created=""2020-01-01"" Modified=""2020-01-01"" StateModified=""2020-01-01"" ID=""{0}"" User=""ECS"" State=""{1}"" RecipeType=""0"" GroupName=""Ofengruppe 2"" />"
+    File.WriteAllText(datei, "<ProcstepCatalog Crc=""1"">" & String.Format(eintrag, erster, 2) & String.Format(eintrag, zweiter, 1) & "</ProcstepCatalog>")
+    Dim katalog As New XMLProcstepCatalog
+    Assert.True(katalog.readCatalog(datei))
+    Assert.False(katalog.hasCatalogBeenUpdatedFromOutside())
+    Assert.True(katalog.changeProcstepState(erster, "Ofengruppe 2", XMLProcstepCatalog.ProcstepCatalogState.Activ))
+    Assert.Equal(XMLProcstepCatalog.ProcstepCatalogState.Inactiv, katalog.getProcstepInfos(zweiter).State)
+    File.WriteAllText(datei, "<ProcstepCatalog Crc=""2"">" & String.Format(eintrag, Guid.NewGuid(), 2) & "</ProcstepCatalog>")
+    Dim anderer As New XMLProcstepCatalog
+    Assert.True(anderer.readCatalog(datei))
+    Assert.Equal(XMLProcstepCatalog.addProcstepError.OK, katalog.addProcstepToCatalog(anderer.getProcstepInfos(0)))
+    Assert.True(katalog.hasCatalogBeenUpdatedFromOutside())
+  End Sub
+
   <Fact> Public Sub UnitsGroupsAndRecipesAreReadFromTheHostDatabases()
     Dim datei As String = Gespeichert(LeseEin(), "Einsatz")
     Dim export As AnwECSExport = LeseEin()
