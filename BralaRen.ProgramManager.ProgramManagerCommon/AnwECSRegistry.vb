@@ -988,7 +988,7 @@ Public Class AnwECSRegistry
             If AnwECSRegistry.istECS2000VersionFuerWindows7 Then
                 Dim cfile As New ECS2000.Config.CLS_File()
                 Dim DblDiff As Double = cfile.DblValue("rallavo.Allowed_Percent_From_CaseDepth_Difference_between_PC_and_Device_in_Percent", DefaultPercentFromCaseDepthDifferenceInPercent)
-                If DblDiff < 0 Or DblDiff > 1 Then
+                If DblDiff < 0 Or DblDiff > 100 Then
                     AllowedPercentFromCaseDepthDifferenceBetweenPCandDeviceInPercent = 0
                 End If
 
@@ -1023,7 +1023,7 @@ Public Class AnwECSRegistry
                     AllowedPercentFromCaseDepthDifferenceBetweenPCandDeviceInPercent = 0
                 End Try
 
-                If double_value < 0 Or double_value > 1 Then
+                If double_value < 0 Or double_value > 100 Then
                     AllowedPercentFromCaseDepthDifferenceBetweenPCandDeviceInPercent = 0
                 End If
 
@@ -1031,8 +1031,8 @@ Public Class AnwECSRegistry
             End If
         End Get
         Set(ByVal value As Double)
-            ' Values outside 0..1 are stored as 0, and the same limit applies in both stores.
-            If value < 0 Or value > 1 Then
+            ' Values outside 0..100 are stored as 0, and the same limit applies in both stores.
+            If value < 0 Or value > 100 Then
                 value = 0
             End If
 

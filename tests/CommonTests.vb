@@ -39,13 +39,18 @@ Public Class CommonTests
 
   <Fact> Public Sub ToleranceInMinutesIsStoredAndReadAsWholeNumber()
     Dim alt As UInt32 = AnwECSRegistry.AllowedPercentFromCaseDepthDifferenceBetweenPCandDeviceInMinutes
+    Dim altProzent As Double = AnwECSRegistry.AllowedPercentFromCaseDepthDifferenceBetweenPCandDeviceInPercent
     Try
       AnwECSRegistry.AllowedPercentFromCaseDepthDifferenceBetweenPCandDeviceInMinutes = 30UI
       Assert.Equal(30UI, AnwECSRegistry.AllowedPercentFromCaseDepthDifferenceBetweenPCandDeviceInMinutes)
       AnwECSRegistry.AllowedPercentFromCaseDepthDifferenceBetweenPCandDeviceInMinutes = 251UI
       Assert.Equal(0UI, AnwECSRegistry.AllowedPercentFromCaseDepthDifferenceBetweenPCandDeviceInMinutes)
+      ' The tolerance in percent keeps its own default.
+      AnwECSRegistry.AllowedPercentFromCaseDepthDifferenceBetweenPCandDeviceInPercent = AnwECSRegistry.DefaultPercentFromCaseDepthDifferenceInPercent()
+      Assert.Equal(1.5, AnwECSRegistry.AllowedPercentFromCaseDepthDifferenceBetweenPCandDeviceInPercent)
     Finally
       AnwECSRegistry.AllowedPercentFromCaseDepthDifferenceBetweenPCandDeviceInMinutes = alt
+      AnwECSRegistry.AllowedPercentFromCaseDepthDifferenceBetweenPCandDeviceInPercent = altProzent
     End Try
   End Sub
 
