@@ -15,11 +15,12 @@ Public Class SplashScreen
         m_frmSplashScreen.BringToFront()
     End Sub
     Public Shared Sub StartCloseTimer(Optional ByVal bBringToFront As Boolean = True)
-        ' BeginInvoke queues the call on the form's UI thread, so this may be called from another
-        ' thread, but only after Show has created the form's handle.
+        ' BeginInvoke queues the calls on the form's UI thread, whose message loop runs the timer,
+        ' so this may be called from another thread, but only after Show has created the form's
+        ' handle.
         If bBringToFront Then m_frmSplashScreen.BeginInvoke(New MethodInvoker(AddressOf p_BringToFront))
         ' The 3000 ms default from the designer applies unless SplashTime sets another interval.
-        m_frmSplashScreen.tmrHide.Enabled = True
+        m_frmSplashScreen.BeginInvoke(New MethodInvoker(AddressOf m_frmSplashScreen.tmrHide.Start))
     End Sub
     Public Shared Property SplashTime() As Integer
         Get

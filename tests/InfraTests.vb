@@ -60,23 +60,32 @@ Public Class InfraTests
   <Fact> Public Sub SplashScreenOpensOverItsMainFormAndClosesOnItsTimer()
     ' The shared form serves the one program of a process: a program that an earlier test started has closed it.
     Dim fSplash As Reflection.FieldInfo = GetType(ECS2000.SplashScreen).GetField("m_frmSplashScreen", Reflection.BindingFlags.Static Or Reflection.BindingFlags.NonPublic)
-    If CType(fSplash.GetValue(Nothing), Form).IsDisposed Then fSplash.SetValue(Nothing, New ECS2000.FRM_SplashScreen)
-    Using frmMain As New Form
-      frmMain.Show()
-      ECS2000.SplashScreen.SplashTime = 300
-      ECS2000.SplashScreen.Show(frmMain, "InfraTests")
-      Dim frmSplash As ECS2000.FRM_SplashScreen = Application.OpenForms.OfType(Of ECS2000.FRM_SplashScreen)().Single()
-      Assert.True(frmSplash.Visible)
-      Assert.Equal("InfraTests", frmSplash.ApplicationName)
-      Assert.NotNull(frmSplash.BackgroundImage)
-      ECS2000.SplashScreen.StartCloseTimer(True)
-      Dim dtEnd As Date = Now.AddSeconds(10)
-      While Not frmSplash.IsDisposed AndAlso Now < dtEnd
-        Application.DoEvents()
-        Threading.Thread.Sleep(20)
-      End While
-      Assert.True(frmSplash.IsDisposed)
-    End Using
+    ' The close timer is started on the UI thread, then from another thread, as its comment allows.
+    For Each bAndererThread As Boolean In {False, True}
+      If CType(fSplash.GetValue(Nothing), Form).IsDisposed Then fSplash.SetValue(Nothing, New ECS2000.FRM_SplashScreen)
+      Using frmMain As New Form
+        frmMain.Show()
+        ECS2000.SplashScreen.SplashTime = 300
+        ECS2000.SplashScreen.Show(frmMain, "InfraTests")
+        Dim frmSplash As ECS2000.FRM_SplashScreen = Application.OpenForms.OfType(Of ECS2000.FRM_SplashScreen)().Single()
+        Assert.True(frmSplash.Visible)
+        Assert.Equal("InfraTests", frmSplash.ApplicationName)
+        Assert.NotNull(frmSplash.BackgroundImage)
+        If bAndererThread Then
+          Dim t As New Threading.Thread(Sub() ECS2000.SplashScreen.StartCloseTimer(True))
+          t.Start()
+          t.Join()
+        Else
+          ECS2000.SplashScreen.StartCloseTimer(True)
+        End If
+        Dim dtEnd As Date = Now.AddSeconds(10)
+        While Not frmSplash.IsDisposed AndAlso Now < dtEnd
+          Application.DoEvents()
+          Threading.Thread.Sleep(20)
+        End While
+        Assert.True(frmSplash.IsDisposed)
+      End Using
+    Next
   End Sub
 
 End Class
