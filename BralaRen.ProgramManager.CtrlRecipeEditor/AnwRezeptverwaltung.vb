@@ -859,16 +859,20 @@ Public Class AnwRezeptverwaltung
                 If stelleXMLRecipeWiederherOPT(pfad_plus_dateiname, ecs_export, ist_DiffSim, abbrechen_rezepte_wiederherstellen, gleiches_rezept_wurde_nicht_wiederherstellt) Then
                     If Not gleiches_rezept_wurde_nicht_wiederherstellt Then
                         System.Diagnostics.Debug.WriteLine("rezept wurde importiert")
-                        wiederherstellen_fehlertexte.Add(New HlpBooleanInfo(True, sprache.translateText(3826, _
-                          ecs_sprachkuerzel, "Das Programm wurde wiederherstellt") & ": " & pfad_plus_dateiname))
+                        SyncLock wiederherstellen_fehlertexte
+                            wiederherstellen_fehlertexte.Add(New HlpBooleanInfo(True, sprache.translateText(3826, _
+                              ecs_sprachkuerzel, "Das Programm wurde wiederherstellt") & ": " & pfad_plus_dateiname))
+                        End SyncLock
                     Else
                         System.Diagnostics.Debug.WriteLine("rezept existiert und wurde nicht wiederherstellt = true")
                     End If
                 Else
                     If Not gleiches_rezept_wurde_nicht_wiederherstellt Then
                         System.Diagnostics.Debug.WriteLine("rezept wiederherstellungs fehler")
-                        wiederherstellen_fehlertexte.Add(New HlpBooleanInfo(False, sprache.translateText(616, _
-                         ecs_sprachkuerzel, "Das Programm konnte nicht gelesen werden") & ": " & pfad_plus_dateiname))
+                        SyncLock wiederherstellen_fehlertexte
+                            wiederherstellen_fehlertexte.Add(New HlpBooleanInfo(False, sprache.translateText(616, _
+                             ecs_sprachkuerzel, "Das Programm konnte nicht gelesen werden") & ": " & pfad_plus_dateiname))
+                        End SyncLock
                     Else
                         System.Diagnostics.Debug.WriteLine("rezept existiert und wurde nicht wiederherstellt = false")
                     End If

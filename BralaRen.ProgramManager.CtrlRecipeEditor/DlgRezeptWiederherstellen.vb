@@ -129,12 +129,15 @@ Public Class DlgRezeptWiederherstellen
 
         '================================================================================================================================
         'die meldungen eintragen.
-        For i As Int32 = Me.m_counter_wiederherstell_fehler To Me.m_wiederherstellen_fehlertexte.Count - 1
-            ' m_counter_wiederherstell_fehler counts the messages already shown, so each tick
-            ' appends only the new ones.
-            Me.fg_result.addResultRow(m_wiederherstellen_fehlertexte(Me.m_counter_wiederherstell_fehler).Wert, m_wiederherstellen_fehlertexte(Me.m_counter_wiederherstell_fehler).Bezeichnung)
-            Me.m_counter_wiederherstell_fehler += 1
-        Next
+        ' The worker adds to the list under the same lock, so no message is read half added.
+        SyncLock Me.m_wiederherstellen_fehlertexte
+            For i As Int32 = Me.m_counter_wiederherstell_fehler To Me.m_wiederherstellen_fehlertexte.Count - 1
+                ' m_counter_wiederherstell_fehler counts the messages already shown, so each tick
+                ' appends only the new ones.
+                Me.fg_result.addResultRow(m_wiederherstellen_fehlertexte(Me.m_counter_wiederherstell_fehler).Wert, m_wiederherstellen_fehlertexte(Me.m_counter_wiederherstell_fehler).Bezeichnung)
+                Me.m_counter_wiederherstell_fehler += 1
+            Next
+        End SyncLock
 
         '================================================================================================================================
         'die progress bar akutalisieren
