@@ -840,7 +840,7 @@ Public Class XMLProcstep
             Case enVElementTyp.AK_Makro_Diffusion
                 last_element_no_without_ende_element = p_ak_makro_element_no
 
-                If p_standard_ak_config.istCOundH2Eingebbar(AnwKonfiguration.enProcessStepWerteID.CDiff_Carburizing) Then
+                If p_standard_ak_config.istCOundH2Eingebbar(AnwKonfiguration.enProcessStepWerteID.CDiff_Diffusion) Then
 
                     next_element_no += 1
                     last_element_no_without_ende_element = next_element_no
